@@ -1,0 +1,271 @@
+using ELisansController;
+using Microsoft.VisualBasic.FileIO;
+using SharpCompress.Archive;
+using System;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Text.RegularExpressions;
+using System.Threading;
+using System.Windows.Forms;
+
+namespace ELisansExtensions
+{
+    #region Updates
+    /// <summary>
+    /// Update Manager Class
+    /// </summary>
+    public static class UpdateManager
+    {
+        /// <summary>
+        /// Update Process Progress Report Result List
+        /// </summary>
+        public static List<UpdateDownloadInfo> UpdateProgress = null;
+
+        /// <summary>
+        /// Update Downloadİnfo struct
+        /// </summary>
+        public struct UpdateDownloadInfo
+        {
+            /// <summary>
+            /// File Name 
+            /// </summary>
+            public string FileName { get; set; }
+
+            /// <summary>
+            /// Status enum
+            /// </summary>
+            public UpdateDownloadStatus Status { get; set; }
+        }
+
+        /// <summary>
+        /// Update Download Status enum
+        /// </summary>
+        public enum UpdateDownloadStatus
+        {
+            /// <summary>
+            /// Download Aborted
+            /// </summary>
+            Aborted = 0,
+
+            /// <summary>
+            /// Downloading
+            /// </summary>
+            Processing = 1,
+
+            /// <summary>
+            /// Completed
+            /// </summary>
+            Completed = 2
+        }
+
+        /// <summary>
+        /// Application versions save localize method
+        /// </summary>
+        /// <param name="path">Save folder path</param>
+        /// <param name="updates">Service result list</param>
+        public static void Save(string path, List<UpdateFile> updates)
+        {
+
+            UpdateProgress = new List<UpdateDownloadInfo>();
+
+            foreach (var update1 in updates)
+            {
+                var filePath = GetPathInFolder(path, update1.FileName);
+
+                var update_dl = new UpdateDownloadInfo() { FileName = update1.FileName, Status = UpdateDownloadStatus.Processing };
+                UpdateProgress.Add(update_dl);
+                var wClient = new WebClient();
+                var url = new Uri(update1.UpdatePath);
+                wClient.DownloadDataAsync(url);
+
+                wClient.DownloadDataCompleted += (o, e) =>
+                {
+                    byte[] file = e.Result;
+
+                    if (File.Exists(filePath))
+                        File.Delete(filePath);
+
+                    var fileStrm = new FileStream(filePath, FileMode.CreateNew);
+                    fileStrm.Write(file, 0, file.Length);
+                    fileStrm.Flush();
+                    fileStrm.Close();
+                    fileStrm.Dispose();
+
+                    for (int i = 0; i < UpdateProgress.Count; i++)
+                    {
+                        if (UpdateProgress[i].FileName == update1.FileName && UpdateProgress[i].Status != UpdateDownloadStatus.Completed)
+                        {
+                            UpdateProgress.Remove(UpdateProgress[i]);
+                            UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update1.FileName, Status = UpdateDownloadStatus.Completed });
+                        }
+
+                    }
+
+
+                    wClient.Dispose();
+                };
+
+            }
+        }
+
+        /// <summary>
+        /// Application versions localize method
+        /// </summary>
+        /// <param name="updates">Service result list</param>
+        /// <param name="savePath">Save folder path</param>
+        public static void Install(List<UpdateFile> updates, string savePath)
+        {
+            if (savePath != null) Save(savePath, updates);
+
+            while (RemainUpdateCount() > 0) Thread.Sleep(TimeSpan.FromSeconds(5));
+
+            foreach (var update1 in updates)
+            {
+                var tempFolderPath = Path.GetTempPath();
+                var folderName = Guid.NewGuid().ToString();
+
+                string tempPath = tempFolderPath + folderName;
+                Directory.CreateDirectory(tempPath);
+                var localFile = GetPathInFolder(savePath, update1.FileName);
+                var tempSaveFile = GetPathInFolder(tempPath, update1.FileName);
+                File.Copy(localFile, tempSaveFile, true);
+
+                IArchive zip = ArchiveFactory.Open(tempSaveFile, SharpCompress.Common.Options.LookForHeader);
+                foreach (var entry in zip.Entries)
+                {
+                    if (!entry.IsDirectory)
+                    {
+                        entry.WriteToDirectory(tempPath, SharpCompress.Common.ExtractOptions.Overwrite);
+                    }
+                }
+                zip.Dispose();
+
+                File.Delete(tempSaveFile);
+
+                if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad"))
+                {
+                    FileSystem.RenameFile(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad",
+                        "key.xad" + ".eskisurum");
+                }
+
+                var nameFiles = Directory.GetFiles(tempPath).ToList();
+
+                foreach (var file in nameFiles)
+                {
+                    var fileName = Path.GetFileName(file);
+                    fileName = fileName.Trim('"');
+                    Char lastChr = update1.ExtractPath.Last();
+                    if (lastChr != '\\' && !Char.IsLetterOrDigit(lastChr))
+                        update1.ExtractPath = update1.ExtractPath.Substring(0, update1.ExtractPath.Length - 1);
+
+                    if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName + ".eskisurum"))
+                    {
+                        File.Delete(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName + ".eskisurum");
+                    }
+                    if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName))
+                    {
+                        FileSystem.RenameFile(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName,
+                            fileName + ".eskisurum");
+                    }
+
+                    File.Copy(file, update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName, true);
+                    File.Delete(file);
+                }
+
+
+
+                Directory.Delete(tempPath);
+            }
+        }
+
+        /// <summary>
+        /// Kalan Güncelleme Sayısı
+        /// </summary>
+        /// <returns></returns>
+        public static int RemainUpdateCount()
+        {
+            return UpdateProgress.Count(sr => sr.Status != UpdateDownloadStatus.Completed);
+        }
+
+        /// <summary>
+        /// Launches updating tool
+        /// </summary>
+        /// <param name="arguments">All information needed by remote service</param>
+        public static void Launch(UpdateArguments arguments)
+        {
+            var strmWriter1 = new StreamWriter("updateTetik.txt", false);
+            strmWriter1.Write(Application.StartupPath + "\\UpdateTool.exe" + string.Format(" \"{0}\" \"{1}\" \"{2}\" {3} \"{4}\" \"{5}\"", arguments.UpdateTitle, arguments.LicenceCode, arguments.LicencePass, arguments.ProductName, arguments.AppExecutePath, arguments.ReportFolderPath));
+            strmWriter1.Flush();
+            strmWriter1.Close();
+            strmWriter1.Dispose();
+
+            Process.Start(Application.StartupPath + "\\UpdateTool.exe", string.Format("\"{0}\" \"{1}\" \"{2}\" {3} \"{4}\" \"{5}\"", EscapeArgument(arguments.UpdateTitle), EscapeArgument(arguments.LicenceCode), EscapeArgument(arguments.LicencePass), arguments.ProductName, EscapeArgument(arguments.AppExecutePath), EscapeArgument(arguments.ReportFolderPath)));
+
+            Environment.Exit(Environment.ExitCode);
+        }
+
+        /// <summary>
+        /// Builds the path of a file directly inside the given folder
+        /// </summary>
+        private static string GetPathInFolder(string folder, string fileName)
+        {
+            var filePath = folder + "\\" + fileName;
+            var root = Path.GetFullPath(folder + "\\");
+            var fullPath = Path.GetFullPath(filePath);
+            if (string.IsNullOrEmpty(fileName) || Path.GetFileName(fullPath) != fileName ||
+                !fullPath.StartsWith(root, StringComparison.OrdinalIgnoreCase))
+                throw new ArgumentException("Update file name must not contain a folder.", "fileName");
+            return filePath;
+        }
+
+        /// <summary>
+        /// Escapes a value for use inside a quoted command line argument
+        /// </summary>
+        private static string EscapeArgument(string value)
+        {
+            if (string.IsNullOrEmpty(value)) return value;
+
+            var escaped = Regex.Replace(value, "(\\\\*)\"", "$1$1\\\"");
+            return Regex.Replace(escaped, "(\\\\+)$", "$1$1");
+        }
+    }
+    #endregion
+
+    #region Arguments
+
+
+
+    public struct UpdateArguments
+    {
+        /// <summary>
+        /// Update Window Title
+        /// </summary>
+        public string UpdateTitle { get; set; }
+        /// <summary>
+        /// Product Name of Application
+        /// </summary>
+        public ProductName ProductName { get; set; }
+        /// <summary>
+        /// License Code of Product
+        /// </summary>
+        public string LicenceCode { get; set; }
+
+        /// <summary>
+        /// License Password of Product
+        /// </summary>
+        public string LicencePass { get; set; }
+        /// <summary>
+        /// New Application Path
+        /// </summary>
+        public string AppExecutePath { get; set; }
+
+        /// <summary>
+        /// Report File Location Path
+        /// </summary>
+        public string ReportFolderPath { get; set; }
+    }
+    #endregion
+}

@@ -1,0 +1,4 @@
+Partial Class Veri_Yolla
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,6 +1,6 @@
 using ELisansController;
 using Microsoft.VisualBasic.FileIO;
-using SharpCompress.Archive;
+using SharpCompress.Archives;
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
@@ -133,12 +133,12 @@ namespace ELisansExtensions
                 var tempSaveFile = GetPathInFolder(tempPath, update1.FileName);
                 File.Copy(localFile, tempSaveFile, true);
 
-                IArchive zip = ArchiveFactory.Open(tempSaveFile, SharpCompress.Common.Options.LookForHeader);
+                IArchive zip = ArchiveFactory.Open(tempSaveFile, new SharpCompress.Readers.ReaderOptions { LookForHeader = true });
                 foreach (var entry in zip.Entries)
                 {
                     if (!entry.IsDirectory)
                     {
-                        entry.WriteToDirectory(tempPath, SharpCompress.Common.ExtractOptions.Overwrite);
+                        entry.WriteToDirectory(tempPath, new SharpCompress.Common.ExtractionOptions { Overwrite = true });
                     }
                 }
                 zip.Dispose();

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Imports System.Text
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
-Imports lannolix.eyazdll4
+Imports eyaz.eyazdll4
 ''' <summary>
 ''' Shows one report layout. R_TUR picks the data: "DATA" to "DATA5" bind the tables passed in,
 ''' "SQL" runs the query stored for R_ID. R_ID 0 means no TBL_FR_RAPOR row, so saving and filtering

@@ -1,6 +1,6 @@
 Imports ELisansController
 Imports ELisansExtensions
-Imports lannolix.eyazdll4
+Imports eyaz.eyazdll4
 
 Public Class Lisanslama
 

@@ -1,4 +1,4 @@
-Imports lannolix.eyazdll4
+Imports eyaz.eyazdll4
 Public Class STOKFIYAT
     Public ST_KART2 As New STOK_BILGI()
     Sub DOLDUR()
@@ -65,7 +65,7 @@ Public Class STOKFIYAT
     Private Sub STOKFIYAT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Every FIYAT_BUL call in DOLDUR reads this date from Label2. Load runs once, before the
         ' form is first shown.
-        Label2.Text = lannolix.eyazdll4.TTAR.TARIH()
+        Label2.Text = eyaz.eyazdll4.TTAR.TARIH()
     End Sub
 
     Private Sub ListBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.DoubleClick

@@ -1,5 +1,4 @@
-Imports System.IO.File
-Imports lannolix.eyazdll4
+Imports eyaz.eyazdll4
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Columns

@@ -1,8 +1,8 @@
-Imports lannolix
-Imports lannolix.eyazdll4
-Imports lannolix.eyazdll4.TTAR
-Imports lannolix.eyazdll4.TSAY
-Imports lannolix.eyazdll4.BG
+Imports eyaz
+Imports eyaz.eyazdll4
+Imports eyaz.eyazdll4.TTAR
+Imports eyaz.eyazdll4.TSAY
+Imports eyaz.eyazdll4.BG
 
 Partial Module genel
     ''' <summary>

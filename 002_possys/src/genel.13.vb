@@ -1,5 +1,5 @@
 Imports Microsoft.Win32
-Imports lannolix.eyazdll4
+Imports eyaz.eyazdll4
 
 Partial Module genel
 

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO.Ports
-Imports lannolix.eyazdll4
+Imports eyaz.eyazdll4
 Imports DevExpress.Utils
 
 Partial Module genel
@@ -451,7 +451,7 @@ Partial Module genel
             Select Case NULA(F_DEKONTLAR, I, "a_tur")
                 Case "NAK"
                     Dek_Ack = "POS-SYS_Fiş " & Cihaz & " " & Tar & " Nakit Tahsilatı"
-                    Dim D As New lannolix.XKasa_Dekontlari
+                    Dim D As New eyaz.XKasa_Dekontlari
                     D.V00_id = 0
                     D.V00_tur = 29
                     D.V00_TurAdi = "Kasa Tahsilat Fişi"
@@ -561,7 +561,7 @@ Partial Module genel
                     End Select
                     Dek_Ack = "POS-SYS_Fiş " & Cihaz & " " & Tar & " Banka Tahsilatı"
 
-                    Dim D As New lannolix.XBanka_Dekontlari
+                    Dim D As New eyaz.XBanka_Dekontlari
                     D.V00_id = 0
                     D.V00_tur = 65
                     D.V00_TurAdi = "Kredi Kartı Satış Bankaya Yatan"
@@ -650,7 +650,7 @@ Partial Module genel
         s = "UPDATE " & KUL.tfrm & "sys_hrmas"
         s = s & " SET "
         s = s & " a_entegre = 'E' "
-        s = s & " WHERE (a_cihaz = " & Cihaz & ") AND (a_tarih = '" & lannolix.eyazdll4.TTAR.TR2UK(Tar) & "') AND (a_fistur = 'FIS') AND (a_carikod IN ('','K'))"
+        s = s & " WHERE (a_cihaz = " & Cihaz & ") AND (a_tarih = '" & eyaz.eyazdll4.TTAR.TR2UK(Tar) & "') AND (a_fistur = 'FIS') AND (a_carikod IN ('','K'))"
         SQL_KOS(s, False)
 
     End Sub

@@ -1,0 +1,3 @@
+Public Class A_MPANO
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class A_YONET
+    Inherits Form
+End Class

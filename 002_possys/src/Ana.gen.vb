@@ -1,0 +1,6 @@
+Public Class Ana
+    Inherits Form
+    Public Sub New()
+        IsMdiContainer = True
+    End Sub
+End Class

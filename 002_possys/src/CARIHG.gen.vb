@@ -1,0 +1,4 @@
+Public Class CARIHG
+    Inherits Form
+    Public KOD As String
+End Class

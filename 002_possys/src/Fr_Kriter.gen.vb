@@ -1,0 +1,4 @@
+Public Class Fr_Kriter
+    Inherits Form
+    Public RAPOR_ID As Long
+End Class

@@ -1,118 +1,28 @@
 Namespace eyaz
     Partial Public Module eyazdll4
         Public AVB_Prc_Id As Integer
-        Public Function Hexd(b As Byte) As String
-            Return Nothing
-        End Function
         Public Function Kosul_Uret(raporId As Long, p2 As Integer) As String
             Return Nothing
         End Function
         Public Function SQL_Donusum(sql As String) As String
             Return Nothing
         End Function
-        Public Function Uygulama_Calisiyormu(ad As String) As Boolean
-            Return Nothing
-        End Function
         Public ST_KART As STOK_BILGI
-        Public X_SQL_HATASI As SQL_Hatalari
-        Public B_SQL As System.Data.SqlClient.SqlConnection
-        Public L_LISAN As String
-        Public SQL_TUR As String
-        Public SQL_Tracert As Boolean
-        Public XL_Aktif As String
-        Public XL_Pasif As String
-        Public XL_Evet As String
-        Public XL_Hayir As String
-        Public XL_Tumu As String
-        Public XL_MALZEME As String
-        Public X_YENI_KAYIT As String
-        Public X_ESKI_KAYIT As String
-        Public Function NULA(kaynak As DataTable, satir As Integer, alan As String) As String
-            Return Nothing
-        End Function
-        Public Function NULA(kaynak As DataGridView, satir As Integer, alan As String) As String
-            Return Nothing
-        End Function
         Public Function NULA(kaynak As eyaz.XGrid, satir As Integer, alan As String) As String
-            Return Nothing
-        End Function
-        Public Function NULD(kaynak As DataTable, satir As Integer, alan As String) As Double
-            Return Nothing
-        End Function
-        Public Function NULD(kaynak As DataGridView, satir As Integer, alan As String) As Double
             Return Nothing
         End Function
         Public Function NULD(kaynak As eyaz.XGrid, satir As Integer, alan As String) As Double
             Return Nothing
         End Function
-        Public Function NULN(kaynak As DataTable, satir As Integer, alan As String) As Long
-            Return Nothing
-        End Function
-        Public Function NULN(kaynak As DataGridView, satir As Integer, alan As String) As Long
-            Return Nothing
-        End Function
         Public Function NULN(kaynak As eyaz.XGrid, satir As Integer, alan As String) As Long
-            Return Nothing
-        End Function
-        Public Function SQL_TABLO(sql As String, Optional tablo As String = "T", Optional p3 As Boolean = False, Optional p4 As Boolean = False, Optional p5 As Boolean = False) As DataTable
-            Return Nothing
-        End Function
-        Public Function SQL_TABLO(baglanti As System.Data.SqlClient.SqlConnection, sql As String, Optional tablo As String = "T", Optional p4 As Boolean = False, Optional p5 As Boolean = False, Optional p6 As Boolean = False) As DataTable
-            Return Nothing
-        End Function
-        Public Function SQL_TABLO_NoMsg(baglanti As System.Data.SqlClient.SqlConnection, sql As String, tablo As String, p4 As Boolean, p5 As Boolean, p6 As Boolean) As DataTable
-            Return Nothing
-        End Function
-        Public Function SQL_KOS(sql As String, Optional p2 As Boolean = False) As Boolean
             Return Nothing
         End Function
         Public Function SQL_KOS(baglanti As String, sql As String, p3 As Boolean) As Boolean
             Return Nothing
         End Function
-        Public Function SQL_KOS(baglanti As System.Data.SqlClient.SqlConnection, sql As String, p3 As Boolean) As Boolean
-            Return Nothing
-        End Function
         Public Sub SQL_Kos_mdb(sql As String, dosya As String, p3 As Boolean)
         End Sub
-        Public Function MKUTU(mesaj As String, tip As String, baslik As String) As String
-            Return Nothing
-        End Function
-        Public Function SORU(baslik As String, mesaj As String, tip As String) As String
-            Return Nothing
-        End Function
-        Public Sub FARE(frm As Form, durum As Integer)
-        End Sub
-        Public Function Yasla(metin As String, uzunluk As Integer, yon As String) As String
-            Return Nothing
-        End Function
-        Public Function TURK(metin As String, yon As Integer) As String
-            Return Nothing
-        End Function
-        Public Function VT_BILGI(tablo As String, araAlan As String, donAlan As String, deger As Object) As String
-            Return Nothing
-        End Function
-        Public Function Sozlukde_Bul(metin As String, dil As String) As String
-            Return Nothing
-        End Function
         Public Function Parametre(firmaId As Integer, kod As String) As String
-            Return Nothing
-        End Function
-        Public Function BARKOD_URET(tip As String) As String
-            Return Nothing
-        End Function
-        Public Function Kod_URET(kod As String, tablo As String, alan As String) As String
-            Return Nothing
-        End Function
-        Public Function VAR_MI(dosya As String) As Boolean
-            Return Nothing
-        End Function
-        Public Function V_SIL(metin As String) As String
-            Return Nothing
-        End Function
-        Public Function TIRNAK(metin As String) As String
-            Return Nothing
-        End Function
-        Public Function sifre_uret(uzunluk As Integer) As String
             Return Nothing
         End Function
         Public Function doviz_kuru(kurId As Long, tarih As String) As Double
@@ -121,50 +31,10 @@ Namespace eyaz
         Public Function kurus(deger As Double, basamak As Integer) As Double
             Return Nothing
         End Function
-        Public Function ColorFromString(s As String) As System.Drawing.Color
-            Return Nothing
-        End Function
-        Public Function FontFromString(s As String) As System.Drawing.Font
-            Return Nothing
-        End Function
-        Public Function LocationFromString(s As String) As System.Drawing.Point
-            Return Nothing
-        End Function
-        Public Function SizeFromString(s As String) As System.Drawing.Size
-            Return Nothing
-        End Function
         Public Sub KOLON_OKU(ad As String, dgv As DataGridView, frm As Form)
         End Sub
         Public Sub Tablo_Kolon_Kaydet(ad As String, dgv As DataGridView, frm As Form)
         End Sub
-        Public Sub LCD_doldur(tablo As DataTable, degerAlani As String, metinAlani As String, cb As ComboBox, ilkDeger As String, ilkMetin As String)
-        End Sub
-        Public Class KUL
-            Public Shared FIRAD As String
-            Public Shared Property tfrm As String
-            Public Shared tper As String
-            Public Shared KOD As String
-            Public Shared PERSONEL_ID As Long
-            Public Shared PRM_RaporDB As String
-            Public Shared PRM_RaporIP As String
-            Public Shared PRM_SFiyon As Integer
-            Public Shared PRM_Tipi As String
-        End Class
-        Public Class TTAR
-            Public Shared Function TARIH() As String
-                Return Nothing
-            End Function
-            Public Shared Function SAAT() As String
-                Return Nothing
-            End Function
-            Public Shared TAR As String
-            Public Shared Function KTAR(tarih As Object) As String
-                Return Nothing
-            End Function
-            Public Shared Function TR2UK(tarih As String) As String
-                Return Nothing
-            End Function
-        End Class
         Public Class BG
             Public Shared Sub cari_guncelle(cariId As Long, tutar As Double, islem As String)
             End Sub
@@ -237,16 +107,6 @@ Namespace eyaz
             Public Function BUL(id As Long) As Boolean
                 Return False
             End Function
-        End Class
-        Public Class SQL_Hatalari
-            Public Hata_Id As Object
-            Public Hata_Kodu As Object
-            Public Hata_Metni As Object
-            Public Hata_SQL_Baglantisi As String
-            Public Hata_SQL_Cumlesi As Object
-            Public Hata_SQL_Hata_SYNC As String
-            Public Sub Temizle()
-            End Sub
         End Class
     End Module
 End Namespace

@@ -94,17 +94,20 @@ Namespace eyaz
                 Dim dt = SQL_TABLO_P("SELECT a_colname, a_sira, a_genislik FROM tbl_DGV_COL_SET WHERE a_proje = @p0 AND a_form = @p1 " &
                                      "AND a_dgvname = @p2 AND a_userid = @p3 ORDER BY a_sira", proje, form, ad, CLng(Val(KUL.KOD)))
                 If dt.Rows.Count = 0 Then Exit Sub
-                Dim sira = 0
+                ' The saved columns are put in their order by moving them (Mono's DataGridView does not keep
+                ' DisplayIndex moves straight).
                 Dim kayitli As New List(Of String)
                 For r = 0 To dt.Rows.Count - 1
                     Dim ad1 = NULA(dt, r, "a_colname")
                     If Not dgv.Columns.Contains(ad1) OrElse kayitli.Contains(ad1) Then Continue For
                     Dim k = dgv.Columns(ad1)
+                    If k.Index <> kayitli.Count Then
+                        dgv.Columns.Remove(k)
+                        dgv.Columns.Insert(kayitli.Count, k)
+                    End If
                     k.Visible = True
-                    k.DisplayIndex = sira
                     If NULN(dt, r, "a_genislik") > 0 Then k.Width = Math.Max(CInt(NULN(dt, r, "a_genislik")), k.MinimumWidth)
                     kayitli.Add(ad1)
-                    sira += 1
                 Next
                 For Each k As DataGridViewColumn In dgv.Columns
                     If Not kayitli.Contains(k.Name) Then k.Visible = False
@@ -116,7 +119,7 @@ Namespace eyaz
                 Dim kullanici = CLng(Val(KUL.KOD))
                 SQL_KOS_P("DELETE FROM tbl_DGV_COL_SET WHERE a_proje = @p0 AND a_form = @p1 AND a_dgvname = @p2 AND a_userid = @p3", True, proje, form, ad, kullanici)
                 Dim sira = 0
-                For Each k In dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex)
+                For Each k In dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ThenBy(Function(c) c.Index)
                     SQL_KOS_P("INSERT INTO tbl_DGV_COL_SET (a_proje, a_form, a_dgvname, a_colname, a_userid, a_sira, a_genislik) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
                               True, proje, form, ad, k.Name, kullanici, sira, k.Width)
                     sira += 1

@@ -625,7 +625,7 @@ Partial Module genel
 
         ' On a fresh database the DEFAULT (0) applies to a_afiyat/a_sfiyat only when an INSERT
         ' leaves them out. The migration below always supplies them.
-        Sorgu$ = "CREATE TABLE [tbl_" & KUL.tfrm & "flisted] ("
+        Sorgu$ = "CREATE TABLE [" & KUL.tfrm & "flisted] ("
         Sorgu$ = Sorgu$ & " [a_fid]    [int] NOT NULL ,"
         Sorgu$ = Sorgu$ & " [a_sid]    [int] NOT NULL ,"
         Sorgu$ = Sorgu$ & " [a_id]     [int] NULL ,"
@@ -652,7 +652,7 @@ Partial Module genel
 
         ' Holds both the old a_bastar/a_bittar/a_aktif and the new a_btarih/a_starih/a_durum. The
         ' backfills below keep the new columns filled from the old.
-        Sorgu$ = "CREATE TABLE [tbl_" & KUL.tfrm & "flistem] ("
+        Sorgu$ = "CREATE TABLE [" & KUL.tfrm & "flistem] ("
         Sorgu$ = Sorgu$ & " [a_id]     [int] NOT NULL ,"
         Sorgu$ = Sorgu$ & " [a_kod]    [nvarchar] (10) COLLATE Turkish_CI_AS NULL ,"
         Sorgu$ = Sorgu$ & " [a_adi]    [nvarchar] (100) COLLATE Turkish_CI_AS NULL ,"

@@ -21,7 +21,7 @@ namespace ELisansExtensions
             {
 
                 var strmWriter = new StreamWriter($"{Application.StartupPath}\\WebServiceConfiguration.txt", false);
-                strmWriter.Write("\r\n    <system.serviceModel>\r\n        <bindings>\r\n            <basicHttpBinding>\r\n                <binding name=\"BasicHttpBinding_Lisans\" />\r\n            </basicHttpBinding>\r\n        </bindings>\r\n        <client>\r\n            <endpoint address=\"http://license-service.example/Lisans.svc\"\r\n                binding=\"basicHttpBinding\" bindingConfiguration=\"BasicHttpBinding_Lisans\"\r\n                contract=\"Lisans.Lisans\" name=\"BasicHttpBinding_Lisans\" />\r\n        </client>\r\n    </system.serviceModel>\r\n");
+                strmWriter.Write("\r\n    <system.serviceModel>\r\n        <bindings>\r\n            <basicHttpBinding>\r\n                <binding name=\"BasicHttpBinding_Lisans\" />\r\n            </basicHttpBinding>\r\n        </bindings>\r\n        <client>\r\n            <endpoint address=\"http://license-service.example/Lisans.svc\"\r\n                binding=\"basicHttpBinding\" bindingConfiguration=\"BasicHttpBinding_Lisans\"\r\n                contract=\"Lisans.ILisans\" name=\"BasicHttpBinding_Lisans\" />\r\n        </client>\r\n    </system.serviceModel>\r\n");
                 strmWriter.Flush();
                 strmWriter.Close();
             }

@@ -354,8 +354,8 @@ namespace ELisansExtensions.Lisans {
         }
         
         /// <remarks/>
-        public void LoadMenuListAsync(string licenseCode, string licensePass, string volumeMd5, string menuList) {
-            this.LoadMenuListAsync(licenseCode, licensePass, volumeMd5, menuList, null);
+        public void LoadMenuListAsync(string licenseCode, string licensePass, string volumeMd5, string menuList, ELisansController.ProductName productName) {
+            this.LoadMenuListAsync(licenseCode, licensePass, volumeMd5, menuList, productName, null);
         }
 
 		private BeginOperationDelegate onBeginLoadMenuListDelegate;
@@ -365,7 +365,7 @@ namespace ELisansExtensions.Lisans {
 		private System.Threading.SendOrPostCallback onLoadMenuListCompletedDelegate;
 
         /// <remarks/>
-        public void LoadMenuListAsync(string licenseCode, string licensePass, string volumeMd5, string menuList, object userState) {
+        public void LoadMenuListAsync(string licenseCode, string licensePass, string volumeMd5, string menuList, ELisansController.ProductName productName, object userState) {
             if ((this.onBeginLoadMenuListDelegate == null)) {
                 this.onBeginLoadMenuListDelegate = new BeginOperationDelegate(this.OnBeginLoadMenuList);
             }
@@ -379,7 +379,8 @@ namespace ELisansExtensions.Lisans {
                         licenseCode,
                         licensePass,
                         volumeMd5,
-                        menuList}, this.onEndLoadMenuListDelegate, this.onLoadMenuListCompletedDelegate, userState);
+                        menuList,
+                        productName}, this.onEndLoadMenuListDelegate, this.onLoadMenuListCompletedDelegate, userState);
         }
         
         /// <remarks/>

@@ -1,0 +1,103 @@
+' Stand-in for FastReport .NET (WinForms edition): FastReport.Design.StandardDesigner.DesignerControl.
+' Not the visual designer: it shows the report's objects (the elements of the .frx) as a tree and
+' lets the user change their properties (the attributes) in a grid; Kaydet writes the .frx back.
+Imports System.Xml
+
+Namespace FastReport.Design.StandardDesigner
+    Public Class DesignerControl
+        Inherits UserControl
+
+        Private ReadOnly Arac As New ToolStrip With {.Dock = DockStyle.Top}
+        Private ReadOnly Bolme As New SplitContainer With {.Dock = DockStyle.Fill, .SplitterDistance = 250}
+        Public ReadOnly Agac As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
+        Public ReadOnly Ozellikler As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False,
+            .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+        Public ReadOnly KaydetDugmesi As New ToolStripButton("Kaydet")
+        Private _report As FastReport.Report
+        Private _yukleniyor As Boolean
+
+        Public Property AskSave As Boolean
+        Public Property LayoutState As String
+
+        ''' <summary>Raised after the report was written to its file.</summary>
+        Public Event ReportSaved()
+
+        Public Sub New()
+            Ozellikler.Columns.Add("Ad", "Özellik")
+            Ozellikler.Columns.Add("Deger", "Değer")
+            Ozellikler.Columns(0).ReadOnly = True
+            Bolme.Panel1.Controls.Add(Agac)
+            Bolme.Panel2.Controls.Add(Ozellikler)
+            Arac.Items.Add(KaydetDugmesi)
+            Controls.Add(Bolme)
+            Controls.Add(Arac)
+            AddHandler KaydetDugmesi.Click, Sub() Kaydet()
+            AddHandler Agac.AfterSelect, Sub() OzellikleriGoster()
+            AddHandler Ozellikler.CellValueChanged, AddressOf Ozellikler_CellValueChanged
+        End Sub
+
+        Public Property Report As FastReport.Report
+            Get
+                Return _report
+            End Get
+            Set(value As FastReport.Report)
+                _report = value
+                Agac.Nodes.Clear()
+                If value IsNot Nothing AndAlso value.Xml IsNot Nothing Then
+                    Agac.Nodes.Add(Dugum(value.Xml.DocumentElement))
+                    Agac.ExpandAll()
+                    Agac.SelectedNode = Agac.Nodes(0)
+                End If
+            End Set
+        End Property
+
+        Private Function Dugum(el As XmlElement) As TreeNode
+            Dim ad As String = el.GetAttribute("Name")
+            Dim n As New TreeNode(If(ad = "", el.Name, ad & " (" & el.Name & ")")) With {.Tag = el}
+            For Each c As XmlNode In el.ChildNodes
+                If TypeOf c Is XmlElement Then n.Nodes.Add(Dugum(CType(c, XmlElement)))
+            Next
+            Return n
+        End Function
+
+        Private Sub OzellikleriGoster()
+            _yukleniyor = True
+            Ozellikler.Rows.Clear()
+            If Agac.SelectedNode IsNot Nothing Then
+                For Each a As XmlAttribute In CType(Agac.SelectedNode.Tag, XmlElement).Attributes
+                    Ozellikler.Rows.Add(a.Name, a.Value)
+                Next
+            End If
+            _yukleniyor = False
+        End Sub
+
+        Private Sub Ozellikler_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
+            If _yukleniyor OrElse e.RowIndex < 0 OrElse Agac.SelectedNode Is Nothing Then Return
+            Dim el As XmlElement = Agac.SelectedNode.Tag
+            el.SetAttribute(CStr(Ozellikler.Rows(e.RowIndex).Cells(0).Value), If(CStr(Ozellikler.Rows(e.RowIndex).Cells(1).Value), ""))
+            _report.SetModified()
+        End Sub
+
+        ''' <summary>Writes the report to its file.</summary>
+        Public Sub Kaydet()
+            If _report Is Nothing Then Return
+            Ozellikler.EndEdit()
+            _report.Save(_report.FileName)
+            RaiseEvent ReportSaved()
+        End Sub
+
+        Protected Overrides Sub OnParentChanged(e As EventArgs)
+            MyBase.OnParentChanged(e)
+            Dim f As Form = FindForm()
+            If f IsNot Nothing Then AddHandler f.FormClosing, AddressOf Form_FormClosing
+        End Sub
+
+        Private Sub Form_FormClosing(sender As Object, e As FormClosingEventArgs)
+            If Not AskSave OrElse _report Is Nothing OrElse Not _report.Modified Then Return
+            Select Case MessageBox.Show("Rapor değişti. Kaydedilsin mi?", "Rapor Tasarımı", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
+                Case DialogResult.Yes : Kaydet()
+                Case DialogResult.Cancel : e.Cancel = True
+            End Select
+        End Sub
+    End Class
+End Namespace

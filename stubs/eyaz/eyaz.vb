@@ -4,12 +4,6 @@ Namespace eyaz
         Public Function Hexd(b As Byte) As String
             Return Nothing
         End Function
-        Public Function Kosul_Uret(raporId As Long, p2 As Integer) As String
-            Return Nothing
-        End Function
-        Public Function SQL_Donusum(sql As String) As String
-            Return Nothing
-        End Function
         Public Function Uygulama_Calisiyormu(ad As String) As Boolean
             Return Nothing
         End Function

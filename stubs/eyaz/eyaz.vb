@@ -1,12 +1,6 @@
 Namespace eyaz
     Partial Public Module eyazdll4
         Public AVB_Prc_Id As Integer
-        Public Function Kosul_Uret(raporId As Long, p2 As Integer) As String
-            Return Nothing
-        End Function
-        Public Function SQL_Donusum(sql As String) As String
-            Return Nothing
-        End Function
         Public Function SQL_KOS(baglanti As String, sql As String, p3 As Boolean) As Boolean
             Return Nothing
         End Function

@@ -13,46 +13,38 @@ Public Class PickerTests
         SQL_BAGLAN("Data Source=" & IO.Path.Combine(IO.Path.GetTempPath(), "possys_pick_" & Guid.NewGuid().ToString("N") & ".db"))
         MesajKutusu.Sifirla()
         MesajKutusu.TestModu = True
-        For Each s In {
-            "CREATE TABLE " & TF & "cari (a_id int, a_kod nvarchar(30), a_adi nvarchar(60), a_bakiye float, a_bakiyetur nvarchar(1), a_barkod nvarchar(30), a_ftel nvarchar(20), a_fgsm nvarchar(20), a_aadi nvarchar(60), a_ilgili nvarchar(60), a_risklim float, a_htur nvarchar(30), a_hgrp nvarchar(30))",
-            "CREATE TABLE " & TF & "cariht (a_adi nvarchar(30))", "CREATE TABLE " & TF & "carihg (a_adi nvarchar(30))",
-            "CREATE TABLE " & TF & "stok (a_id int, a_kod nvarchar(30), a_adi nvarchar(60), a_tur nvarchar(20), a_kalan float, a_barkod nvarchar(30), a_okod nvarchar(30), a_afiyat float, a_sfiyat float, a_afkurid int, a_sfkurid int, " &
-                "a_grup1 nvarchar(30), a_grup2 nvarchar(30), a_grup3 nvarchar(30), a_grup4 nvarchar(30), a_grup5 nvarchar(30), a_grup6 nvarchar(30), a_aadi nvarchar(60), a_marka nvarchar(30), a_model nvarchar(30), a_raf nvarchar(20), a_birim nvarchar(10), " &
-                "a_ofiyat1 float, a_ofiyat2 float, a_ofiyat3 float, a_ofiyat4 float, a_ofiyat5 float, a_ofiyat6 float, a_ofkurid1 int, a_ofkurid2 int, a_ofkurid3 int, a_ofkurid4 int, a_ofkurid5 int, a_ofkurid6 int, " &
-                "a_renkadi nvarchar(20), a_beden nvarchar(10), a_kavala nvarchar(10), a_renk int, a_reftip nvarchar(1), a_yayinevi int, a_yazar int, a_akpas nvarchar(10), a_xen float, a_xboy float, a_xyuk float, a_ykasa nvarchar(10), " &
-                "a_fcarp float, a_flkul nvarchar(1), a_afliste int, a_sfliste int, a_son int, a_alkdvor float, a_sakdvor float, a_1birim nvarchar(10), a_1brmbar nvarchar(30), a_1brmcar float, a_2birim nvarchar(10), a_2brmbar nvarchar(30), a_2brmcar float)",
-            "CREATE TABLE tbl_doviz (a_id int, a_kod nvarchar(10))", "CREATE TABLE " & TF & "yayinevi (a_id int, a_adi nvarchar(30))", "CREATE TABLE " & TF & "yazar (a_id int, a_adi nvarchar(30))",
-            "CREATE TABLE " & TF & "marka (a_adi nvarchar(30))", "CREATE TABLE " & TF & "model (a_marka nvarchar(30), a_adi nvarchar(30))",
-            "CREATE TABLE " & TF & "stoktur (a_id int, a_adi nvarchar(30))", "CREATE TABLE " & TF & "stoktur1 (a_gid int, a_id int, a_adi nvarchar(30))",
-            "CREATE TABLE " & TF & "stoktur2 (a_gid int, a_gid1 int, a_id int, a_adi nvarchar(30))", "CREATE TABLE " & TF & "stoktur3 (a_gid int, a_gid1 int, a_gid2 int, a_id int, a_adi nvarchar(30))",
-            "CREATE TABLE tbl_arasira (a_modul nvarchar(10), a_baslik nvarchar(30), a_sira int)",
-            "CREATE TABLE tbl_fatklm (a_gc nvarchar(1), a_tur int, a_id int, a_sira int, a_user int, a_stok_id int, a_brmfiy float, a_isk float)",
-            "CREATE TABLE " & TP & "stkhdet (a_tarih smalldatetime, a_cari_id int, a_stok_id int, a_gc nvarchar(1), a_tur int, a_brmfiy float, a_tutar float, a_kdvtut float, a_mik float)",
-            "CREATE TABLE " & TP & "maxid (a_id int, a_deger int)", "CREATE TABLE " & TF & "flisted (a_fid int, a_sid int, a_afiyat float, a_sfiyat float)",
-            "INSERT INTO " & TF & "cari VALUES (1, 'C001', 'Ali Veli', 100, 'B', '8690001', '2125550001', '5325550001', 'Ali Ticaret', 'Ali', 0, 'Alıcı', 'Toptan')",
-            "INSERT INTO " & TF & "cari VALUES (2, 'C002', 'Ayşe Kaya', 50, 'A', '8690002', '2125550002', '5325550002', 'Kaya Gıda', 'Ayşe', 1000, 'Satıcı', 'Perakende')",
-            "INSERT INTO " & TF & "cari VALUES (3, 'C003', 'Mehmet Ali Demir', 0, 'B', '8690003', '2125550003', '5325550003', 'Demir Ltd', 'Mehmet', 0, 'Alıcı', 'Perakende')",
-            "INSERT INTO " & TF & "cariht VALUES ('Alıcı')", "INSERT INTO " & TF & "cariht VALUES ('Satıcı')",
-            "INSERT INTO " & TF & "carihg VALUES ('Toptan')", "INSERT INTO " & TF & "carihg VALUES ('Perakende')",
-            "INSERT INTO tbl_doviz VALUES (1, 'USD')", "INSERT INTO " & TF & "yazar VALUES (1, 'Yaşar Kemal')", "INSERT INTO " & TF & "yayinevi VALUES (1, 'YKY')",
-            "INSERT INTO " & TF & "marka VALUES ('Arçelik')", "INSERT INTO " & TF & "marka VALUES ('Vestel')",
-            "INSERT INTO " & TF & "model VALUES ('Arçelik', 'A100')", "INSERT INTO " & TF & "model VALUES ('Arçelik', 'A200')",
-            "INSERT INTO " & TF & "stoktur VALUES (1, 'Gıda')", "INSERT INTO " & TF & "stoktur VALUES (2, 'Beyaz Eşya')",
-            "INSERT INTO " & TF & "stoktur1 VALUES (1, 1, 'İçecek')", "INSERT INTO " & TF & "stoktur2 VALUES (1, 1, 1, 'Meyve Suyu')",
-            "INSERT INTO " & TF & "stoktur3 VALUES (1, 1, 1, 1, 'Şişe')"}
-            Assert.True(SQL_KOS(s, False), s)
+        Baslangic.Sema_Kur()
+        Const CK As String = "a_id, a_kod, a_adi, a_bakiye, a_bakiyetur, a_barkod, a_ftel, a_fgsm, a_aadi, a_ilgili, a_risklim, a_htur, a_hgrp"
+        Ekle("cari", CK, 1, "C001", "Ali Veli", 100, "B", "8690001", "2125550001", "5325550001", "Ali Ticaret", "Ali", 0, "Alıcı", "Toptan")
+        Ekle("cari", CK, 2, "C002", "Ayşe Kaya", 50, "A", "8690002", "2125550002", "5325550002", "Kaya Gıda", "Ayşe", 1000, "Satıcı", "Perakende")
+        Ekle("cari", CK, 3, "C003", "Mehmet Ali Demir", 0, "B", "8690003", "2125550003", "5325550003", "Demir Ltd", "Mehmet", 0, "Alıcı", "Perakende")
+        For Each t In {({"cariht", "Alıcı"}), ({"cariht", "Satıcı"}), ({"carihg", "Toptan"}), ({"carihg", "Perakende"}), ({"marka", "Arçelik"}), ({"marka", "Vestel"})}
+            Ekle(t(0), "a_adi", t(1))
         Next
-        Stok(1, "S001", "Elma Suyu", "8691", "Gıda", "İçecek", "Meyve Suyu", "Aktif", "", "", 10, 12.5, 0, "H")
-        Stok(2, "S002", "Portakal Suyu", "8692", "Gıda", "İçecek", "", "Aktif", "", "", 5, 20, 1, "E")
-        Stok(3, "S003", "Buzdolabı", "8693", "Beyaz Eşya", "", "", "Pasif", "Arçelik", "A100", -2, 400, 0, "H")
-        Stok(4, "S004", "Çamaşır Makinesi", "8694", "Beyaz Eşya", "", "", "Aktif", "Arçelik", "A200", 3, 300, 0, "H")
+        Ekle("model", "a_marka, a_adi", "Arçelik", "A100") : Ekle("model", "a_marka, a_adi", "Arçelik", "A200")
+        Ekle("yazar", "a_id, a_adi", 1, "Yaşar Kemal") : Ekle("yayinevi", "a_id, a_adi", 1, "YKY")
+        Ekle("stoktur", "a_id, a_adi", 1, "Gıda") : Ekle("stoktur", "a_id, a_adi", 2, "Beyaz Eşya")
+        Ekle("stoktur1", "a_gid, a_id, a_adi", 1, 1, "İçecek") : Ekle("stoktur2", "a_gid, a_gid1, a_id, a_adi", 1, 1, 1, "Meyve Suyu")
+        Ekle("stoktur3", "a_gid, a_gid1, a_gid2, a_id, a_adi", 1, 1, 1, 1, "Şişe")
+        Ekle("!tbl_doviz", "a_id, a_kod", 1, "USD")
+        Stok(1, "S001", "Elma Suyu", "8691", "Gıda", "İçecek", "Meyve Suyu", "Aktif", "", "", 10, 12.5, 0, 0)
+        Stok(2, "S002", "Portakal Suyu", "8692", "Gıda", "İçecek", "", "Aktif", "", "", 5, 20, 1, 1)
+        Stok(3, "S003", "Buzdolabı", "8693", "Beyaz Eşya", "", "", "Pasif", "Arçelik", "A100", -2, 400, 0, 0)
+        Stok(4, "S004", "Çamaşır Makinesi", "8694", "Beyaz Eşya", "", "", "Aktif", "Arçelik", "A200", 3, 300, 0, 0)
         Dim sira = 1
         For Each b In {"Kodu", "Adı", "Alternatif Adı", "Türü", "Barkod", "Özel Kod", "Grup1", "Grup2", "Grup3", "Grup4", "Grup5", "Grup6", "Yayın Evi", "Yazar", "Raf Yeri", "YK Kısım Kodu", "Kombine"}
-            SQL_KOS("INSERT INTO tbl_arasira VALUES ('STOK', '" & b & "', " & sira & ")", False) : sira += 1
+            Ekle("!tbl_arasira", "a_modul, a_baslik, a_sira", "STOK", b, sira) : sira += 1
         Next
     End Sub
 
-    Private Sub Stok(id As Integer, kod As String, adi As String, barkod As String, g1 As String, g2 As String, g3 As String, durum As String, marka As String, model As String, kalan As Double, sfiyat As Double, kur As Integer, liste As String)
+    ''' <summary>A row of {tfrm}tablo ("!tablo": a table without the firm prefix).</summary>
+    Private Sub Ekle(tablo As String, kolonlar As String, ParamArray d() As Object)
+        tablo = If(tablo.StartsWith("!"), tablo.Substring(1), TF & tablo)
+        Dim p = String.Join(", ", Enumerable.Range(0, d.Length).Select(Function(i) "@p" & i))
+        Assert.True(SQL_KOS_P("INSERT INTO " & tablo & " (" & kolonlar & ") VALUES (" & p & ")", False, d), tablo)
+    End Sub
+
+    Private Sub Stok(id As Integer, kod As String, adi As String, barkod As String, g1 As String, g2 As String, g3 As String, durum As String, marka As String, model As String, kalan As Double, sfiyat As Double, kur As Integer, liste As Integer)
         Assert.True(SQL_KOS_P("INSERT INTO " & TF & "stok (a_id, a_kod, a_adi, a_tur, a_kalan, a_barkod, a_okod, a_afiyat, a_sfiyat, a_afkurid, a_sfkurid, a_grup1, a_grup2, a_grup3, a_aadi, a_marka, a_model, a_birim, " &
                               "a_ofiyat1, a_ofkurid1, a_akpas, a_xen, a_yazar, a_yayinevi, a_fcarp, a_flkul, a_afliste, a_sfliste, a_son, a_alkdvor, a_sakdvor, a_renk, a_1birim, a_1brmbar, a_1brmcar) " &
                               "VALUES (@p0, @p1, @p2, 'MAMUL', @p3, @p4, @p5, @p6, @p7, @p8, @p8, @p9, @p10, @p11, @p12, @p13, @p14, 'ADET', @p15, @p8, @p16, @p17, 1, 1, 10, @p18, 1, 2, 0, 8, 18, 0, 'KOLİ', @p19, 6)",

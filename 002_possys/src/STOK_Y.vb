@@ -676,6 +676,8 @@ Public Class STOK_Y
         ComboBox6.Items.Add(Sozlukde_Bul("Eşit Değil", L_LISAN))
         ComboBox6.Items.Add(Sozlukde_Bul("Büyük", L_LISAN))
         ComboBox6.Items.Add(Sozlukde_Bul("Küçük", L_LISAN))
+        ' Rows 2 and 3 start on their blank items (Mono's GetItemText throws on no selection).
+        ComboBox2.SelectedIndex = 0 : ComboBox3.SelectedIndex = 0 : ComboBox5.SelectedIndex = 0 : ComboBox6.SelectedIndex = 0
 
     End Sub
     Private Sub XBUL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles XBUL.Click

@@ -58,9 +58,10 @@ Namespace eyaz
             Public Value As Object
         End Class
 
-        ''' <summary>The focused cell (row -1 when the grid has no rows).</summary>
+        ''' <summary>The focused cell; Nothing when the grid has no rows (as a DataGridView's CurrentCell).</summary>
         Public ReadOnly Property CurrentCell As XCell
             Get
+                If Izg.Rows.Count = 0 Then Return Nothing
                 Dim c As New XCell With {.RowIndex = GridView1.FocusedRowHandle, .ColIndex = -1}
                 If Izg.CurrentCell IsNot Nothing Then c.ColIndex = Izg.CurrentCell.ColumnIndex
                 Return c

@@ -27,6 +27,7 @@ Namespace eyaz
             Izg = GridView1.Grid
             Izg.Dock = DockStyle.Fill
             Izg.AllowUserToOrderColumns = True
+            Izg.MultiSelect = True
             Izg.BackgroundColor = Color.White
             Controls.Add(Izg)
         End Sub

@@ -105,6 +105,10 @@ Public Class PickerTests
         Assert.Equal({"C001", "C003"}, Kolon(f.DGV1, "a_kod"))
         CariAra(f, "", "", "", "Alıcı", "Perakende")
         Assert.Equal({"C003"}, Kolon(f.DGV1, "a_kod"))
+        Parametre(-1, "041")
+        Ekle("!tbl_parametre", "a_firma, a_kod, a_deger", -1, "041", XL_Evet)
+        CariAra(f, "Kodu", "Benzer", "C")
+        Assert.Equal({False, True, False}, Enumerable.Range(0, 3).Select(Function(i) f.DGV1("a_kod", i).Style.BackColor = Drawing.Color.Red).ToArray())
     End Sub
     <Fact>
     Public Sub CARI_Y_picks_with_the_button_a_double_click_and_Enter()

@@ -8,6 +8,8 @@
 '   FIRAD=DEMO FİRMA   tfrm=F001_   tper=F001_D<year>_   KOD=1   PERSONEL_ID=1
 '   PRM_RaporDB=eyaz   PRM_RaporIP=   PRM_SFiyon=0   PRM_Tipi=Yerel Ağ Kullanıcısı
 ' tfrm is the firm's table prefix, tper the firm-and-period prefix (KUL.tfrm & "stok", KUL.tper & "stkcmas").
+' Loading the session also sets the number format's decimal separator to "." (KUL.Sayi_Bicimi), since
+' the program splices numbers into SQL text.
 '
 ' TTAR: dates in the program are Turkish text "dd.MM.yyyy"; TR2UK turns one into the text the database
 ' stores and compares, "yyyy-MM-dd" (a time part is kept: "yyyy-MM-dd HH:mm"), so dates sort as text.
@@ -67,6 +69,22 @@ Namespace eyaz
                 FIRAD = d("FIRAD") : tfrm = d("tfrm") : tper = d("tper") : KOD = d("KOD")
                 PERSONEL_ID = CLng(Val(d("PERSONEL_ID"))) : PRM_RaporDB = d("PRM_RaporDB") : PRM_RaporIP = d("PRM_RaporIP")
                 PRM_SFiyon = CInt(Val(d("PRM_SFiyon"))) : PRM_Tipi = d("PRM_Tipi")
+                Sayi_Bicimi()
+            End Sub
+
+            ''' <summary>
+            ''' The session keeps the user's culture (Turkish dates, names) but writes numbers with a "."
+            ''' decimal point: the program splices Doubles into SQL text (" " &amp; NULD(..) &amp; ", "), which
+            ''' a "," decimal separator would break.
+            ''' </summary>
+            Public Shared Sub Sayi_Bicimi()
+                Dim k = CType(Globalization.CultureInfo.CurrentCulture.Clone(), Globalization.CultureInfo)
+                If k.NumberFormat.NumberDecimalSeparator = "." Then Return
+                k.NumberFormat.NumberDecimalSeparator = "." : k.NumberFormat.NumberGroupSeparator = ","
+                k.NumberFormat.CurrencyDecimalSeparator = "." : k.NumberFormat.CurrencyGroupSeparator = ","
+                k.NumberFormat.PercentDecimalSeparator = "." : k.NumberFormat.PercentGroupSeparator = ","
+                Globalization.CultureInfo.DefaultThreadCurrentCulture = k
+                Threading.Thread.CurrentThread.CurrentCulture = k
             End Sub
         End Class
 

@@ -1,3 +1,0 @@
-Public Class A_MPANO
-    Inherits Form
-End Class

@@ -1,3 +1,0 @@
-Public Class A_YONET
-    Inherits Form
-End Class

@@ -1,6 +1,0 @@
-Public Class Ana
-    Inherits Form
-    Public Sub New()
-        IsMdiContainer = True
-    End Sub
-End Class

@@ -61,6 +61,7 @@ Namespace eyaz
             ''' <summary>A text column for field alan (its Name and DataPropertyName); "HM"/"R" columns hold numbers.</summary>
             Friend Shared Function KolonYap(tip As String, baslik As String, alan As String, genislik As Integer, uzunluk As Integer, varsayilan As String, bicim As String, hiza As Integer, saltOkunur As Boolean, gorunur As Boolean, zemin As Color, yazi As Color, siralama As DataGridViewColumnSortMode, yaziTipi As Font) As DataGridViewColumn
                 Dim k As New DataGridViewTextBoxColumn
+                k.CellTemplate = New Metin_Hucresi
                 k.Name = alan
                 k.DataPropertyName = alan
                 k.HeaderText = baslik

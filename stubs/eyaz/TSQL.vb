@@ -2,7 +2,8 @@
 ' a statement runs (the program's SQL stays as written). Exactly the T-SQL features the program uses
 ' (inventory/schema.md section 3):
 '   SELECT TOP n ... -> SELECT ... LIMIT n;  TOP n PERCENT / TOP n inside CREATE VIEW -> dropped
-'   N'..' -> '..';  COLLATE Turkish_CI_AS -> a registered SQLite collation of that name (Turkish, case-insensitive)
+'   N'..' -> '..';  COLLATE Turkish_CI_AS -> a registered SQLite collation of that name (Turkish, case-insensitive);
+'   LIKE is replaced by one that ignores case as Turkish_CI_AS does (SQLite's folds ASCII only)
 '   PRIMARY KEY CLUSTERED / NONCLUSTERED -> PRIMARY KEY;  ON [PRIMARY] -> dropped;  [bracketed] names stay (SQLite reads them)
 '   ALTER TABLE t ADD c1 .., c2 .. -> one ALTER TABLE t ADD COLUMN per column, all or none (one transaction)
 '   ALTER TABLE t ALTER COLUMN c ... -> checks t.c exists (SQLite does not enforce nvarchar lengths)
@@ -36,6 +37,26 @@ Namespace eyaz
         End Function
     End Class
 
+    ''' <summary>LIKE as under Turkish_CI_AS: case-insensitive with the Turkish letters too (SQLite's own
+    ''' LIKE folds ASCII letters only). % any text, _ one character, [..] not used by the program.</summary>
+    <SqliteFunction(Name:="like", Arguments:=2, FuncType:=FunctionType.Scalar)>
+    Public Class Turkce_Like
+        Inherits SqliteFunction
+        Private Shared ReadOnly Onbellek As New Dictionary(Of String, Regex)
+        Public Overrides Function Invoke(args() As Object) As Object
+            If args(0) Is Nothing OrElse IsDBNull(args(0)) OrElse args(1) Is Nothing OrElse IsDBNull(args(1)) Then Return Nothing
+            Dim desen = Turkish_CI_AS.Buyut(Convert.ToString(args(0), Globalization.CultureInfo.InvariantCulture))
+            Dim r As Regex = Nothing
+            SyncLock Onbellek
+                If Not Onbellek.TryGetValue(desen, r) Then
+                    r = New Regex("^" & Regex.Escape(desen).Replace("%", ".*").Replace("_", ".") & "$", RegexOptions.Singleline)
+                    Onbellek(desen) = r
+                End If
+            End SyncLock
+            Return If(r.IsMatch(Turkish_CI_AS.Buyut(Convert.ToString(args(1), Globalization.CultureInfo.InvariantCulture))), 1, 0)
+        End Function
+    End Class
+
     Public Module TSQL
         Private Kayitli As Boolean = False
         Private Const M As Char = ChrW(1)
@@ -43,6 +64,7 @@ Namespace eyaz
         Friend Sub Kaydet()
             If Kayitli Then Return
             SqliteFunction.RegisterFunction(GetType(Turkish_CI_AS))
+            SqliteFunction.RegisterFunction(GetType(Turkce_Like))
             Kayitli = True
         End Sub
 

@@ -9,6 +9,8 @@
 ' ending in .db) is used as the file itself. B_SQL is the open connection; SQL_TABLO(sql)/SQL_KOS(sql)
 ' use it.
 '
+' With the environment variable EYAZ_SQL_LOG set to a file, each failing statement and its error are
+' appended there.
 ' Errors: a failing statement fills X_SQL_HATASI (read by genel.SQL_Hatalarini_Yakala) and, where the
 ' real library shows it, a message box (MKUTU): SQL_TABLO always, SQL_TABLO_NoMsg never, SQL_KOS when
 ' its Boolean argument is True. SQL_TABLO's trailing Boolean flags are accepted and not used here.
@@ -88,6 +90,13 @@ Namespace eyaz
                 ' Set last: the collector takes an entry once this text is not empty.
                 X_SQL_HATASI.Hata_SQL_Hata_SYNC = Now.ToString("yyyyMMddHHmmssfff") & "-" & Hata_Sayaci
             End SyncLock
+            Dim Gunluk = Environment.GetEnvironmentVariable("EYAZ_SQL_LOG")
+            If Gunluk <> "" Then
+                Try
+                    IO.File.AppendAllText(Gunluk, ex.Message & vbLf & sql & vbLf & "--" & vbLf)
+                Catch
+                End Try
+            End If
         End Sub
 
         Private Sub Hata_Goster(ex As Exception, sql As String)

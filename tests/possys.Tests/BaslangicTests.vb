@@ -40,6 +40,15 @@ Public Class BaslangicTests
         Assert.Contains(KUL.tfrm & "flistem", t)
         Assert.Equal(16, NULN(SQL_TABLO("SELECT COUNT(*) AS N FROM tbl_sys_cihaztur"), 0, "N"))
 
+        ' The SQL error collector (genel.SQL_Hatalarini_Yakala on its thread) picks up a failing statement.
+        Baslangic.Hata_Toplayici_Baslat()
+        SQL_KOS("DELETE FROM yok_tablo", False)
+        Dim bitis = Now.AddSeconds(3)
+        While Now < bitis AndAlso Not genel.SQL_RC.ToArray().Any(Function(h) CStr(h.Hata_SQL_Cumlesi) = "DELETE FROM yok_tablo")
+            Threading.Thread.Sleep(50)
+        End While
+        Assert.Contains(genel.SQL_RC.ToArray(), Function(h) CStr(h.Hata_SQL_Cumlesi) = "DELETE FROM yok_tablo")
+
         genel.F_ANA.Show()
         Dim mn = genel.F_ANA.MnSistem.DropDownItems.Cast(Of ToolStripItem).First(Function(m) m.Text = "Bağlantı Ayarları")
         mn.PerformClick()

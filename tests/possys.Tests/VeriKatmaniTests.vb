@@ -18,6 +18,7 @@ Public Class VeriKatmaniTests
         Dim dt = SQL_TABLO("SELECT a_fid, a_afiyat FROM x_flisted WHERE a_adi = N'terazi'")
         Assert.Equal(1, dt.Rows.Count)
         Assert.Equal(0.0, NULD(dt, 0, "a_afiyat"))
+        Assert.Equal(1, SQL_TABLO("SELECT a_fid FROM x_flisted WHERE a_adi Like N'terazi%'").Rows.Count)
     End Sub
 
     ' genel.3.vb: ALTER TABLE dbo.t ADD c1 .., c2 .. ; a column that exists makes the whole ADD fail.

@@ -40,7 +40,7 @@ namespace LisansServer
 
         public LicenseStatus ActivateLicense(string licenseCode, string licensePass, HwInfo info, ProductName productName)
         {
-            Log("ActivateLicense", LicenseStatus.InvalidInputParameter);
+            Log("ActivateLicense " + productName, LicenseStatus.InvalidInputParameter);
             return LicenseStatus.InvalidInputParameter;
         }
 
@@ -60,14 +60,14 @@ namespace LisansServer
         public UpdateStatus GetUpdateInformation(string licenseCode, string licensePass, ProductName productName, ref UpdateInfo updateInformation)
         {
             updateInformation = null;
-            Log("GetUpdateInformation", UpdateStatus.InvalidLicense);
+            Log("GetUpdateInformation " + productName, UpdateStatus.InvalidLicense);
             return UpdateStatus.InvalidLicense;
         }
 
         public bool LoadMenuList(string licenseCode, string licensePass, string volumeMd5, ref string menuList, ProductName productName)
         {
             menuList = null;
-            Log("LoadMenuList", false);
+            Log("LoadMenuList " + productName, false);
             return false;
         }
 

@@ -1,6 +1,6 @@
 // Stand-in for UpdateTool.exe, the maker's updater that ELisansExtensions.UpdateManager.Launch starts
 // (not to be had here). It takes Launch's arguments - "title" "licence code" "licence password" product
-// "application path" "report folder" - and records the request in UpdateTool.log beside itself; it installs
+// "application path" "report folder" - and records the request in UpdateTool.log in the current folder (where Launch writes updateTetik.txt); it installs
 // nothing (the licence service stand-in offers no updates).
 using System;
 using System.IO;
@@ -15,7 +15,7 @@ static class UpdateTool
             return 2;
         }
         var line = string.Format("{0:s} title={1} product={2} app={3} reports={4}", DateTime.Now, args[0], args[3], args[4], args[5]);
-        File.AppendAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateTool.log"), line + Environment.NewLine);
+        File.AppendAllText("UpdateTool.log", line + Environment.NewLine);
         Console.WriteLine(line);
         return 0;
     }

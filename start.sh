@@ -1,22 +1,31 @@
 #!/usr/bin/env bash
-# Starts POS-SYS: first the licence-service stand-in (stubs/LisansServer) on 127.0.0.1, at the address that
-# possys.exe.config gives the licence client, then the program; the server is stopped when the program ends.
-# The program must not start without it: with no licence service to answer, its offline path accepts the licence.
+# Starts POS-SYS: first the licence-service stand-in (stubs/LisansServer) on a free 127.0.0.1 port, whose
+# address it writes into the program's config (possys.exe.config, the licence client's endpoint), then the
+# program; the server is stopped when the program ends. The program must not start without it: with no
+# licence service to answer, the program's own offline path accepts the stored licence.
 # Build first: dotnet build possys.slnx. Needs a display (xvfb-run -a ./start.sh where there is no screen).
 set -euo pipefail
 cd "$(dirname "$0")"
 bin=002_possys/src/bin/Debug/net48
 server=stubs/LisansServer/bin/Debug/net48/LisansServer.exe
-url=$(sed -n 's/.*endpoint address="\([^"]*\)".*/\1/p' "$bin/possys.exe.config")
 export MONO_IOMAP=all
 log=$(mktemp)
-mono "$server" "$url" >"$log" 2>&1 &
-server_pid=$!
-trap 'kill "$server_pid" 2>/dev/null; rm -f "$log"' EXIT
-for _ in $(seq 100); do
-  grep -q '^listening' "$log" && break
-  kill -0 "$server_pid" 2>/dev/null || { cat "$log" >&2; echo "licence service stand-in did not start" >&2; exit 1; }
-  sleep 0.2
+server_pid=
+trap '[ -n "$server_pid" ] && kill "$server_pid" 2>/dev/null; rm -f "$log"' EXIT
+for try in 1 2 3; do
+  port=$((40000 + RANDOM % 20000))
+  (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null && continue   # taken
+  url="http://127.0.0.1:$port/Lisans.svc"
+  : >"$log"
+  mono "$server" "$url" >"$log" 2>&1 &
+  server_pid=$!
+  for _ in $(seq 150); do
+    grep -q '^listening' "$log" && break 2
+    kill -0 "$server_pid" 2>/dev/null || break
+    sleep 0.2
+  done
+  kill "$server_pid" 2>/dev/null || true; server_pid=
 done
-grep -q '^listening' "$log" || { echo "licence service stand-in did not start" >&2; exit 1; }
+[ -n "$server_pid" ] || { cat "$log" >&2; echo "licence service stand-in did not start" >&2; exit 1; }
+sed -i "s|endpoint address=\"[^\"]*\"|endpoint address=\"$url\"|" "$bin/possys.exe.config"
 mono "$bin/possys.exe" "$@"

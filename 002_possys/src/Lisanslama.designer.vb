@@ -113,7 +113,6 @@ Partial Class Lisanslama
         Me.Button5.Size = New System.Drawing.Size(119, 37)
         Me.Button5.TabIndex = 34
         Me.Button5.Text = "Çıkış"
-        Me.Button5.Visible = False
         '
         'Button6
         '

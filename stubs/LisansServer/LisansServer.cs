@@ -89,7 +89,7 @@ namespace LisansServer
                 return 2;
             }
             var host = new ServiceHost(new RefusingLisans(), address);
-            host.AddServiceEndpoint(typeof(ILisans), new BasicHttpBinding(), "");
+            host.AddServiceEndpoint(typeof(ILisans), new BasicHttpBinding { HostNameComparisonMode = HostNameComparisonMode.Exact }, ""); // listen on that address only
             host.Open();
             Console.WriteLine("listening " + address);
             Console.Out.Flush();

@@ -157,7 +157,15 @@ Namespace eyaz
                 Dim satir(r.FieldCount - 1) As Object
                 For i = 0 To r.FieldCount - 1
                     Try
-                        satir(i) = r.GetValue(i)
+                        ' Date columns are read as the text stored (Mono.Data.Sqlite would parse "datetime"/"date"
+                        ' columns into DateTime and fail on other layouts); "smalldatetime" ones already are.
+                        If r.IsDBNull(i) Then
+                            satir(i) = DBNull.Value
+                        ElseIf r.GetFieldType(i) Is GetType(Date) Then
+                            satir(i) = r.GetString(i)
+                        Else
+                            satir(i) = r.GetValue(i)
+                        End If
                     Catch
                         satir(i) = DBNull.Value
                     End Try
@@ -175,7 +183,7 @@ Namespace eyaz
                     t = GetType(String)
                     Try
                         Dim f = r.GetFieldType(i)
-                        If f IsNot Nothing AndAlso f IsNot GetType(Object) Then t = f
+                        If f IsNot Nothing AndAlso f IsNot GetType(Object) AndAlso f IsNot GetType(Date) Then t = f
                     Catch
                     End Try
                 End If

@@ -1,6 +1,5 @@
 Namespace eyaz
     Partial Public Module eyazdll4
-        Public AVB_Prc_Id As Integer
         Public Function Hexd(b As Byte) As String
             Return Nothing
         End Function
@@ -66,14 +65,9 @@ Namespace eyaz
         Public Function SQL_KOS(sql As String, Optional p2 As Boolean = False) As Boolean
             Return Nothing
         End Function
-        Public Function SQL_KOS(baglanti As String, sql As String, p3 As Boolean) As Boolean
-            Return Nothing
-        End Function
         Public Function SQL_KOS(baglanti As System.Data.SqlClient.SqlConnection, sql As String, p3 As Boolean) As Boolean
             Return Nothing
         End Function
-        Public Sub SQL_Kos_mdb(sql As String, dosya As String, p3 As Boolean)
-        End Sub
         Public Function MKUTU(mesaj As String, tip As String, baslik As String) As String
             Return Nothing
         End Function

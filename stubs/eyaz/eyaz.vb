@@ -1,6 +1,5 @@
 Namespace eyaz
     Partial Public Module eyazdll4
-        Public AVB_Prc_Id As Integer
         Public Function Kosul_Uret(raporId As Long, p2 As Integer) As String
             Return Nothing
         End Function

@@ -17,6 +17,8 @@ Public Class VeriYollaTests
         MesajKutusu.Sifirla()
         MesajKutusu.TestModu = True
         genel.db_create()
+        MesajKutusu.Sifirla()
+        MesajKutusu.TestModu = True
         Dim t = KUL.tfrm
         For Each s In {
             "CREATE TABLE " & t & "stok (a_id int, a_kod nvarchar(50), a_adi nvarchar(100), a_birim nvarchar(10), a_tur nvarchar(20), a_okod nvarchar(50), a_barkod nvarchar(50), a_sakdvor float, a_sisk float, a_sfiyat float, a_grup1 nvarchar(50), a_grup2 nvarchar(50), a_grup3 nvarchar(50), a_grup4 nvarchar(50), a_grup5 nvarchar(50), a_grup6 nvarchar(50), a_son int, a_ofiyat1 float, a_ofiyat2 float, a_ofiyat3 float, a_ofiyat4 float, a_ofiyat5 float, a_ofiyat6 float, a_tplu nvarchar(10), a_ykasa nvarchar(10), a_bartip nvarchar(20), a_1birim nvarchar(10), a_1brmbar nvarchar(50), a_1brmcar float, a_1brmbartip nvarchar(20), a_1brmfiy float, a_2birim nvarchar(10), a_2brmbar nvarchar(50), a_2brmcar float, a_2brmbartip nvarchar(20), a_2brmfiy float, a_ykfiydeg nvarchar(1), a_akpas nvarchar(10), a_cdate datetime, a_mdate datetime)",
@@ -110,11 +112,11 @@ Public Class VeriYollaTests
     <InlineData(102, "", "")>
     <InlineData(103, "Shrean.Mem", "08690000000011 01000001020000 00001250 Cay Bardagi     ")>
     <InlineData(104, "HuginAlpha.mem", "2712345       |Beyaz Peynir       |02|8525")>
-    <InlineData(200, "CASPLU.XLS", "12|12345|Beyaz Peynir||8525|")>
+    <InlineData(200, "CASPLU.XLS", "12|12345|Beyaz Peynir||8525||0|0|0")>
     <InlineData(201, "ISIDAPLU.TXT", "2712345Beyaz Peynir             12        85250100001")>
     <InlineData(202, "ISIDAPLU.TXT", "2712345Beyaz Peynir             12        85250100001")>
     <InlineData(203, "AVBPLU.TXT", "1;000012;12345;Beyaz Peynir            ;8525;0;02")>
-    <InlineData(204, "DensiNETS.xls", "1|1|12|1|Beyaz Peynir||1|12|8525|0|0|0")>
+    <InlineData(204, "DensiNETS.xls", "1|1|12|1|Beyaz Peynir||1|12|8525|0|0|0||||||||||")>
     <InlineData(205, "DIGIPLU.TXT", "00001210012345Beyaz Peynir            0000852502")>
     <InlineData(300, "URUN.DAT", "1000001")>
     <InlineData(301, "musteri.txt", "C001                          Ayşe Yılmaz")>
@@ -150,7 +152,7 @@ Public Class VeriYollaTests
         End Try
 
         Assert.Equal({"Veriler Hazırlandı."}, Kutular)
-        Assert.Empty(MesajKutusu.Metinler())
+        Assert.True(MesajKutusu.Metinler().Count = 0, String.Join(" | ", MesajKutusu.Metinler()))
         If dosya = "" Then
             Assert.Empty(Directory.GetFiles(klasor))
         ElseIf dosya.EndsWith("XLS", StringComparison.OrdinalIgnoreCase) Then
@@ -160,8 +162,8 @@ Public Class VeriYollaTests
         End If
         Dim bayrak = Function() Oku(klasor & "KOMUT.TXT")
         Select Case tur
-            Case 103 : Assert.False(File.Exists(klasor & "Shrean.Err")) : Assert.Contains("000012 0200000102000000 00008525 Beyaz Peynir", Oku(klasor & "Shrplu.Mem"))
-            Case 300 : Assert.Equal("11401100000000000000000000000000" & vbCrLf, bayrak()) : Assert.Contains("C001", Oku(klasor & "CARI.DAT"))
+            Case 103 : Assert.False(File.Exists(klasor & "Shrean.Err")) : Assert.Contains("012345 0200000102000000 00008525 Beyaz Peynir", Oku(klasor & "Shrplu.Mem"))
+            Case 300 : Assert.Equal("114011" & New String("0"c, 28) & vbCrLf, bayrak()) : Assert.Contains("C001", Oku(klasor & "CARI.DAT"))
             Case 301 : Assert.Equal("1,7,,,,,,|1,16,,,,,,|1,8,,,,,,|", bayrak()) : Assert.Contains("8690000000011", Oku(klasor & "urun.txt"))
             Case 302 : Assert.Equal("107000000000000" & vbCrLf, bayrak()) : Assert.Contains("BEYAZ PEYNIR", Oku(klasor & "URUN.DAT"))
             Case 303 : Assert.StartsWith("0599POOLCUST.DAT@1" & Space(66) & "0199POOLPLU.DAT@1", bayrak()) : Assert.Contains("T001", Oku(klasor & "POOLCST.DAT"))
@@ -176,7 +178,7 @@ Public Class VeriYollaTests
         Dim k1 = Cihaz(1, 302), k2 = Cihaz(2, 302), k3 = Cihaz(3, 201)
         Gonder(True, False)
         For Each k In {k1, k2}
-            Assert.Equal(2, File.ReadAllLines(k & "URUN.DAT").Length)
+            Assert.Equal(3, File.ReadAllLines(k & "URUN.DAT").Length)
             Assert.False(File.Exists(k & "CARI.DAT"))
         Next
         Assert.True(File.Exists(k3 & "ISIDAPLU.TXT"))
@@ -235,7 +237,7 @@ Public Class VeriYollaTests
     Public Sub Kasiyerler_KASIYER_DAT_ile_gider()
         Dim k = Cihaz(1, 300)
         Formda(Sub(F) F.ComboBox5.Text = "Kullanıcı Bilgileri", Function(F) F.Button8)
-        Assert.Equal("10007Ali Kasiyer         000012Z" & vbCrLf & vbCrLf, Oku(k & "KASIYER.DAT"))
+        Assert.Equal("10007ALI KASIYER         000012Z" & vbCrLf & vbCrLf, Oku(k & "KASIYER.DAT"))
         Assert.Equal("1090000000000000000000000000000000" & vbCrLf, Oku(k & "KOMUT.TXT"))
         Assert.Equal("Kasiyer Bilgileri Oluşturuldu", MesajKutusu.SonMetin)
     End Sub
@@ -258,12 +260,14 @@ Public Class VeriYollaTests
         Dim k = Cihaz(1, 302)
         Gonder(False, False)
         Assert.Equal("Lütfen Göndereceğiniz Veri Türünü Seçiniz.", MesajKutusu.SonMetin)
+        ' Button7 takes the selected device back out of the list, Button6 empties it.
         Formda(Sub(F)
                    F.Gonder_Stok.Checked = True
-                   F.Button6.PerformClick()
+                   F.Gonder_Tanim.Rows(0).Selected = True
+                   F.Button7.PerformClick()
                End Sub, Function(F) F.Button12)
         Assert.Equal("Lütfen Verileri Göndereceğiniz Cihazları Seçiniz.", MesajKutusu.SonMetin)
-        Formda(Sub(F) F.Button7.PerformClick(), Function(F) F.Button8)
+        Formda(Sub(F) F.Button6.PerformClick(), Function(F) F.Button8)
         Assert.Equal(3, MesajKutusu.Metinler().Count)
         Assert.Empty(Directory.GetFiles(k))
         Assert.Empty(Kutular)

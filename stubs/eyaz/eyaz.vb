@@ -1,11 +1,5 @@
 Namespace eyaz
     Partial Public Module eyazdll4
-        Public Function Kosul_Uret(raporId As Long, p2 As Integer) As String
-            Return Nothing
-        End Function
-        Public Function SQL_Donusum(sql As String) As String
-            Return Nothing
-        End Function
         Public Class BG
             Public Shared Sub cari_guncelle(cariId As Long, tutar As Double, islem As String)
             End Sub

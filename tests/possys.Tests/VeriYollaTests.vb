@@ -16,33 +16,19 @@ Public Class VeriYollaTests
         SQL_BAGLAN("Data Source=" & Path.Combine(Kok, "vy.db"))
         MesajKutusu.Sifirla()
         MesajKutusu.TestModu = True
-        genel.db_create()
-        MesajKutusu.Sifirla()
-        MesajKutusu.TestModu = True
+        Baslangic.Sema_Kur()
         Dim t = KUL.tfrm
         For Each s In {
-            "CREATE TABLE " & t & "stok (a_id int, a_kod nvarchar(50), a_adi nvarchar(100), a_birim nvarchar(10), a_tur nvarchar(20), a_okod nvarchar(50), a_barkod nvarchar(50), a_sakdvor float, a_sisk float, a_sfiyat float, a_grup1 nvarchar(50), a_grup2 nvarchar(50), a_grup3 nvarchar(50), a_grup4 nvarchar(50), a_grup5 nvarchar(50), a_grup6 nvarchar(50), a_son int, a_ofiyat1 float, a_ofiyat2 float, a_ofiyat3 float, a_ofiyat4 float, a_ofiyat5 float, a_ofiyat6 float, a_tplu nvarchar(10), a_ykasa nvarchar(10), a_bartip nvarchar(20), a_1birim nvarchar(10), a_1brmbar nvarchar(50), a_1brmcar float, a_1brmbartip nvarchar(20), a_1brmfiy float, a_2birim nvarchar(10), a_2brmbar nvarchar(50), a_2brmcar float, a_2brmbartip nvarchar(20), a_2brmfiy float, a_ykfiydeg nvarchar(1), a_akpas nvarchar(10), a_cdate datetime, a_mdate datetime)",
-            "CREATE TABLE " & t & "stoklot (a_sid int, a_lotadi nvarchar(50), a_birim nvarchar(10), a_bcarp float, a_fiyat float, a_bartip nvarchar(20))",
-            "CREATE TABLE " & t & "cari (a_id int, a_kod nvarchar(50), a_adi nvarchar(100), a_fadres1 nvarchar(50), a_fadres2 nvarchar(50), a_fadres3 nvarchar(50), a_vd nvarchar(50), a_vn nvarchar(50), a_iskoran float, a_grup1 nvarchar(50), a_grup2 nvarchar(50), a_grup3 nvarchar(50), a_barkod nvarchar(50), a_fsehir nvarchar(50), a_fpkod nvarchar(10), a_ftel nvarchar(20), a_fgsm nvarchar(20), a_ffax nvarchar(20), a_femail nvarchar(50), a_fweb nvarchar(50), a_htur nvarchar(20), a_hgrp nvarchar(20), a_cdate datetime, a_mdate datetime)",
-            "CREATE TABLE " & t & "personel (a_id int, a_kod nvarchar(20), a_adi nvarchar(50), a_sirano nvarchar(10), a_statu nvarchar(10))",
-            "CREATE TABLE " & t & "flistem (a_id int, a_subeid int, a_durum nvarchar(1), a_hgrp nvarchar(20), a_c_id int)",
-            "CREATE TABLE " & t & "flisted (a_fid int, a_sid int, a_fiyat float)",
-            "CREATE TABLE " & t & "sube (a_id int, a_adi nvarchar(50))",
-            "CREATE TABLE " & t & "ambar (a_id int, a_adi nvarchar(50))",
-            "CREATE TABLE " & t & "stoktur (a_id int, a_adi nvarchar(50))",
-            "CREATE TABLE " & t & "stoktur1 (a_id int, a_gid int, a_adi nvarchar(50))",
-            "CREATE TABLE " & t & "stoktur2 (a_id int, a_gid int, a_gid1 int, a_adi nvarchar(50))",
-            "CREATE TABLE " & t & "stoktur3 (a_id int, a_gid int, a_gid1 int, a_gid2 int, a_adi nvarchar(50))",
-            "INSERT INTO " & t & "sube VALUES (1, 'Merkez')",
-            "INSERT INTO " & t & "stoktur VALUES (1, 'GIDA')",
-            "INSERT INTO " & t & "stoktur VALUES (2, 'CAM')",
+            "INSERT INTO " & t & "sube (a_id, a_adi) VALUES (1, 'Merkez')",
+            "INSERT INTO " & t & "stoktur (a_id, a_adi) VALUES (1, 'GIDA')",
+            "INSERT INTO " & t & "stoktur (a_id, a_adi) VALUES (2, 'CAM')",
             "INSERT INTO " & t & "stok (a_id, a_kod, a_adi, a_birim, a_barkod, a_sakdvor, a_sisk, a_sfiyat, a_ofiyat1, a_grup1, a_bartip, a_akpas, a_ykasa, a_cdate, a_mdate) VALUES (1, 'S001', 'Çay Bardağı', 'ADET', '8690000000011', 18, 0, 12.5, 11, 'CAM', '', 'Aktif', '', '2024-01-10', '2024-02-10')",
             "INSERT INTO " & t & "stok (a_id, a_kod, a_adi, a_birim, a_barkod, a_sakdvor, a_sisk, a_sfiyat, a_ofiyat1, a_grup1, a_bartip, a_akpas, a_ykasa, a_tplu, a_cdate, a_mdate) VALUES (2, 'T001', 'Beyaz Peynir', 'KG', '12345', 8, 0, 85.25, 80, 'GIDA', 'TERAZİ', 'Aktif', '', '12', '2024-03-10', '2024-04-10')",
             "INSERT INTO " & t & "stok (a_id, a_kod, a_adi, a_birim, a_barkod, a_sakdvor, a_sisk, a_sfiyat, a_ofiyat1, a_grup1, a_bartip, a_akpas, a_ykasa, a_cdate, a_mdate) VALUES (3, 'P001', 'Eski Ürün', 'ADET', '', 18, 0, 0, 0, 'CAM', '', 'Pasif', '', '2023-01-10', '2023-01-10')",
             "INSERT INTO " & t & "cari (a_id, a_kod, a_adi, a_fadres1, a_vd, a_vn, a_iskoran, a_htur, a_hgrp, a_cdate, a_mdate) VALUES (1, 'C001', 'Ayşe Yılmaz', 'Çarşı Cd. 1', 'Kadıköy', '1234567890', 5, 'ALICI', 'G1', '2024-01-10', '2024-02-10')",
             "INSERT INTO " & t & "cari (a_id, a_kod, a_adi, a_fadres1, a_vd, a_vn, a_iskoran, a_htur, a_hgrp, a_cdate, a_mdate) VALUES (2, 'C002', 'Mehmet Kaya', 'Liman Sk. 2', 'Konak', '9876543210', 0, 'SATICI', 'G2', '2023-01-10', '2023-01-10')",
-            "INSERT INTO " & t & "personel VALUES (1, '7', 'Ali Kasiyer', '12', 'Aktif')",
-            "INSERT INTO " & t & "personel VALUES (2, '8', 'Eski Kasiyer', '13', 'Pasif')"}
+            "INSERT INTO " & t & "personel (a_id, a_kod, a_adi, a_sirano, a_statu) VALUES (1, '7', 'Ali Kasiyer', '12', 'Aktif')",
+            "INSERT INTO " & t & "personel (a_id, a_kod, a_adi, a_sirano, a_statu) VALUES (2, '8', 'Eski Kasiyer', '13', 'Pasif')"}
             Assert.True(SQL_KOS(s, False), s)
         Next
     End Sub

@@ -114,6 +114,16 @@ Partial Public Class Veri_Yolla
         Dim DV As New DataView(Cihaz_Tablo)
         DV.RowFilter = Suz
         DGV1.DataSource = DV
+        Basliklar(DGV1)
+        Basliklar(Gonder_Tanim)
+    End Sub
+
+    Private Sub Basliklar(ByVal DGV As DataGridView)
+        Dim Ad As New Dictionary(Of String, String) From {{"a_id", "No"}, {"a_kod", "Kodu"}, {"a_adi", "Adı"}, {"a_chztur", "Tür"},
+            {"a_tipadi", "Cihaz Tipi"}, {"a_tur", "Grubu"}, {"a_vklas", "Veri Klasörü"}, {"a_cklas", "Komut Dosyası"}}
+        For Each K As DataGridViewColumn In DGV.Columns
+            If Ad.ContainsKey(K.Name) Then K.HeaderText = Ad(K.Name) Else K.Visible = False
+        Next
     End Sub
 
     ' Listele: süzgeçlerle cihaz listesini yeniden okur.

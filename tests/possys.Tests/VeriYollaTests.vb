@@ -171,6 +171,20 @@ Public Class VeriYollaTests
         Assert.Equal({"Veriler Hazırlandı."}, Kutular)
     End Sub
 
+    ' The device list is narrowed by group (Button2 lists) and shown whole again (Button3).
+    <Fact>
+    Public Sub Cihaz_listesi_suzulur()
+        Cihaz(1, 302) : Cihaz(2, 201)
+        Using F As New Veri_Yolla
+            F.Show()
+            F.ComboBox2.Text = "Terazi"
+            F.Button2.PerformClick()
+            Assert.Equal({"Cihaz 2"}, F.DGV1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("a_adi").Value)))
+            F.Button3.PerformClick()
+            Assert.Equal(2, F.DGV1.Rows.Count)
+        End Using
+    End Sub
+
     ' Each stock and customer filter narrows what goes out (URUN.DAT / CARI.DAT of an EsPos 4000).
     <Theory>
     <InlineData("durum", "S001,T001", "C001,C002")>

@@ -21,6 +21,7 @@ Public Class Ana
         ' --- rep
         ' --- imp
         ' --- veri
+        Ekle(MnIslem, "Cihazlara Veri Gönder", Function() New Veri_Yolla)
         ' --- ent
         ' --- lic
     End Sub

@@ -3,8 +3,7 @@ Imports eyaz.eyazdll4
 Partial Public Class Veri_Yolla
     Inherits System.Windows.Forms.Form
 
-    ' Shell'den dönen işlem numarası gibi, her gönderimde Button12_Click sıfırlar; Avery Berkel
-    ' dosyasındaki kayıt sıra numarası buradan yürür.
+    ' Avery Berkel dosyasındaki kayıt sıra numarası; her gönderimde Button12_Click sıfırlar.
     Public AVB_Prc_Id As Integer = 0
 
     Dim Cihaz_Tablo As New DataTable

@@ -119,18 +119,7 @@ Public Class VeriYollaTests
             Next
         End If
         If tur = 104 Then File.WriteAllText(ini, "Dosya=" & klasor & "HuginAlpha.txt" & vbLf & "Kasa=" & klasor & "HuginAlpha.mem" & vbLf)
-        If tur = 200 Then
-            Dim app = CreateObject("Excel.Application")
-            Dim kitap = app.Workbooks.Add()
-            Dim sayfa = kitap.Worksheets(1)
-            sayfa.Name = "PLUSHEET"
-            Dim k = 0
-            For Each b In {"PLUNo", "ItemCode", "Name1", "Name2", "UPrice", "ValidDate", "Tare", "GCode", "MessageNo"}
-                k += 1 : sayfa.Range(Chr(64 + k) & "1").Value = b
-            Next
-            kitap.SaveAs(klasor & "bos.XLS", 56)
-            app.Quit()
-        End If
+        If tur = 200 Then Sablon(klasor, "PLUSHEET")
         Try
             Gonder(True, True, hepsi:=False)
         Finally
@@ -142,7 +131,9 @@ Public Class VeriYollaTests
         If dosya = "" Then
             Assert.Empty(Directory.GetFiles(klasor))
         ElseIf dosya.EndsWith("XLS", StringComparison.OrdinalIgnoreCase) Then
-            Assert.Contains(icerik, Satirlar(klasor & dosya).Select(Function(r) String.Join("|", r)))
+            Dim r = Satirlar(klasor & dosya)
+            Assert.Equal(2, r.Count)
+            Assert.Equal(icerik, String.Join("|", r(1)))
         Else
             Assert.Contains(icerik, Oku(klasor & dosya))
         End If
@@ -156,6 +147,31 @@ Public Class VeriYollaTests
             Case 304 : Assert.Contains("REYON NO 1", Oku(klasor & "CONDTIMP.DAT"))
             Case 305 : Assert.Contains("SIGNATURE=GNDPLU.GDF", Oku(klasor & "GNDPLUF.GTF"))
         End Select
+    End Sub
+
+    ' CasLp1's empty sheet bos.XLS, made in Excel (the stand-in) with the PLUSHEET columns.
+    Private Shared Sub Sablon(klasor As String, sayfaAdi As String)
+        Dim app = CreateObject("Excel.Application")
+        Dim kitap = app.Workbooks.Add()
+        Dim sayfa = kitap.Worksheets(1)
+        sayfa.Name = sayfaAdi
+        Dim k = 0
+        For Each b In {"PLUNo", "ItemCode", "Name1", "Name2", "UPrice", "ValidDate", "Tare", "GCode", "MessageNo"}
+            k += 1 : sayfa.Range(Chr(64 + k) & "1").Value = b
+        Next
+        kitap.SaveAs(klasor & "bos.XLS", 56)
+        app.Quit()
+    End Sub
+
+    ' A CasLp1 template without the PLUSHEET sheet: Jet's error is shown for the item and the copy
+    ' keeps only the template's rows.
+    <Fact>
+    Public Sub CasLp1_sablonunda_PLUSHEET_yoksa_Jet_hatasi_gosterilir()
+        Dim k = Cihaz(1, 200)
+        Sablon(k, "Sayfa1")
+        Gonder(True, False)
+        Assert.Equal({"Hata (2000) : The Microsoft Jet database engine could not find the object 'PLUSHEET'."}, MesajKutusu.Metinler())
+        Assert.Single(Satirlar(k & "CASPLU.XLS"))
     End Sub
 
     ' Several devices at once (Button4 takes every listed device): each gets its own files.

@@ -196,9 +196,11 @@ CREATE TABLE IF NOT EXISTS {tfrm}stok (
 CREATE TABLE IF NOT EXISTS {tfrm}cari (
   a_aadi nvarchar(100) COLLATE Turkish_CI_AS,
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
+  a_alacak float,
   a_bakiye float,
   a_bakiyetur nvarchar(100) COLLATE Turkish_CI_AS,
   a_barkod nvarchar(100) COLLATE Turkish_CI_AS,
+  a_borc float,
   a_cdate smalldatetime,
   a_fadres1 nvarchar(100) COLLATE Turkish_CI_AS,
   a_fadres2 nvarchar(100) COLLATE Turkish_CI_AS,
@@ -245,11 +247,17 @@ CREATE TABLE IF NOT EXISTS {tfrm}ambar (
 
 CREATE TABLE IF NOT EXISTS {tfrm}kasa (
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
+  a_alacak float,
+  a_bakiye float,
+  a_borc float,
   a_id int
 );
 
 CREATE TABLE IF NOT EXISTS {tfrm}banka (
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
+  a_alacak float,
+  a_bakiye float,
+  a_borc float,
   a_id int,
   a_kod nvarchar(100) COLLATE Turkish_CI_AS,
   a_sadi nvarchar(100) COLLATE Turkish_CI_AS,
@@ -671,19 +679,35 @@ CREATE TABLE IF NOT EXISTS {tper}faturakapat (
 );
 
 CREATE TABLE IF NOT EXISTS {tper}nakitgc (
+  a_ack nvarchar(255) COLLATE Turkish_CI_AS,
   a_banka_id int,
+  a_belgeno nvarchar(100) COLLATE Turkish_CI_AS,
   a_cari_id int,
+  a_cekimtaksit int,
+  a_cekimturu nvarchar(100) COLLATE Turkish_CI_AS,
   a_id int,
+  a_islemno nvarchar(100) COLLATE Turkish_CI_AS,
   a_kasa_id int,
   a_kkt_mas int,
   a_mebla float,
   a_personel_id int,
   a_ref_id int,
+  a_sube_id int,
   a_tarih smalldatetime,
   a_tur int,
+  a_vadetarihi smalldatetime,
   a_yer nvarchar(100) COLLATE Turkish_CI_AS,
   a_yerid int,
   a_yertur int
+);
+
+-- Stock by depot, kept by the eyaz stand-in's BG.depo_stok_miktar.
+CREATE TABLE IF NOT EXISTS {tfrm}ambarstok (
+  a_ambar_id int,
+  a_stok_id int,
+  a_giren float,
+  a_cikan float,
+  a_kalan float
 );
 
 CREATE TABLE IF NOT EXISTS {tper}maxid (
@@ -691,6 +715,16 @@ CREATE TABLE IF NOT EXISTS {tper}maxid (
   a_gc nvarchar(100) COLLATE Turkish_CI_AS,
   a_id int
 );
+
+-- The movement types the posting writes: a_gc is a voucher's direction (G in, C out), a_deger a
+-- stock document's (+1 in, -1 out).
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 10, 'C', -1 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 10);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 12, 'G', 1 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 12);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 88, 'G', 1 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 88);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 28, 'C', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 28);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 29, 'G', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 29);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 30, 'C', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 30);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 65, 'G', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 65);
 
 CREATE TABLE IF NOT EXISTS {tper}idefter (
   a_tur nvarchar(255) COLLATE Turkish_CI_AS

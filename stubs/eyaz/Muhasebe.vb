@@ -8,31 +8,14 @@
 Namespace eyaz
     Partial Public Module eyazdll4
 
-        ' Runs one statement with its values as parameters (@p0, @p1 ...) on B_SQL.
-        Friend Function P_TABLO(sql As String, ParamArray degerler() As Object) As DataTable
-            Dim cmd = B_SQL.CreateCommand()
-            cmd.CommandText = sql
-            For i As Integer = 0 To degerler.Length - 1
-                Dim p = cmd.CreateParameter()
-                p.ParameterName = "@p" & i
-                p.Value = If(degerler(i), DBNull.Value)
-                cmd.Parameters.Add(p)
-            Next
-            Dim dt As New DataTable
-            Using rd = cmd.ExecuteReader()
-                dt.Load(rd)
-            End Using
-            Return dt
-        End Function
-
         ' Adds tutar to one side ("A" alacak / "B" borç, "+" or "-") of a card and recomputes its balance.
         Private Sub Bakiye(tablo As String, id As Long, tutar As Double, islem As String, Optional turlu As Boolean = False)
             Dim alan As String = If(Left(islem, 1) = "A", "a_alacak", "a_borc")
             If Mid(islem, 2, 1) = "-" Then tutar = -tutar
-            P_TABLO("UPDATE " & tablo & " SET " & alan & " = IFNULL(" & alan & ", 0) + @p0 WHERE a_id = @p1", tutar, id)
-            P_TABLO("UPDATE " & tablo & " SET a_bakiye = ABS(IFNULL(a_borc, 0) - IFNULL(a_alacak, 0))" &
+            SQL_KOS_P("UPDATE " & tablo & " SET " & alan & " = IFNULL(" & alan & ", 0) + @p0 WHERE a_id = @p1", False, tutar, id)
+            SQL_KOS_P("UPDATE " & tablo & " SET a_bakiye = ABS(IFNULL(a_borc, 0) - IFNULL(a_alacak, 0))" &
                     If(turlu, ", a_bakiyetur = CASE WHEN IFNULL(a_borc, 0) >= IFNULL(a_alacak, 0) THEN 'B' ELSE 'A' END", "") &
-                    " WHERE a_id = @p0", id)
+                    " WHERE a_id = @p0", False, id)
         End Sub
 
         ' Adds miktar to the in ("G") or out ("C") quantity, "+" or "-", and recomputes what is left.
@@ -41,8 +24,8 @@ Namespace eyaz
             If Mid(islem, 2, 1) = "-" Then miktar = -miktar
             Dim d As New List(Of Object) From {miktar}
             d.AddRange(anahtar)
-            P_TABLO("UPDATE " & tablo & " SET " & alan & " = IFNULL(" & alan & ", 0) + @p0, a_kalan = IFNULL(a_giren, 0) - IFNULL(a_cikan, 0) + " &
-                    If(alan = "a_giren", "@p0", "-@p0") & " WHERE " & kosul, d.ToArray())
+            SQL_KOS_P("UPDATE " & tablo & " SET " & alan & " = IFNULL(" & alan & ", 0) + @p0, a_kalan = IFNULL(a_giren, 0) - IFNULL(a_cikan, 0) + " &
+                    If(alan = "a_giren", "@p0", "-@p0") & " WHERE " & kosul, False, d.ToArray())
         End Sub
 
         Public Class BG
@@ -60,8 +43,8 @@ Namespace eyaz
             End Sub
             Public Shared Sub depo_stok_miktar(depoId As Long, stokId As Long, miktar As Double, islem As String)
                 Dim t As String = KUL.tfrm & "ambarstok"
-                If P_TABLO("SELECT a_stok_id FROM " & t & " WHERE a_ambar_id = @p0 AND a_stok_id = @p1", depoId, stokId).Rows.Count = 0 Then
-                    P_TABLO("INSERT INTO " & t & " (a_ambar_id, a_stok_id, a_giren, a_cikan, a_kalan) VALUES (@p0, @p1, 0, 0, 0)", depoId, stokId)
+                If SQL_TABLO_P("SELECT a_stok_id FROM " & t & " WHERE a_ambar_id = @p0 AND a_stok_id = @p1", depoId, stokId).Rows.Count = 0 Then
+                    SQL_KOS_P("INSERT INTO " & t & " (a_ambar_id, a_stok_id, a_giren, a_cikan, a_kalan) VALUES (@p0, @p1, 0, 0, 0)", False, depoId, stokId)
                 End If
                 Miktar_Ekle(t, "a_ambar_id = @p1 AND a_stok_id = @p2", miktar, islem, depoId, stokId)
             End Sub
@@ -70,7 +53,7 @@ Namespace eyaz
         ' Next document numbers: the highest id of the type so far plus artis.
         Public Class TSAY
             Private Shared Function Sonraki(tablo As String, tur As Object, artis As Integer) As Long
-                Dim dt = P_TABLO("SELECT IFNULL(MAX(a_id), 0) AS m FROM " & tablo & If(tur Is Nothing, "", " WHERE a_tur = @p0"), tur)
+                Dim dt = SQL_TABLO_P("SELECT IFNULL(MAX(a_id), 0) AS m FROM " & tablo & If(tur Is Nothing, "", " WHERE a_tur = @p0"), tur)
                 Return CLng(dt.Rows(0)(0)) + artis
             End Function
             Public Shared Function MAX_FIS_SCFAT(tur As Integer, artis As Integer) As Long
@@ -84,21 +67,21 @@ Namespace eyaz
             End Function
         End Class
 
-        ' Writes a nakitgc row and returns its id (a new one per type).
+        ' Writes a nakitgc row and returns its id (a new one per type), 0 when it could not.
         Friend Function Nakit_Ekle(tur As Integer, kasaId As Long, cariId As Long, bankaId As Long, refId As Long, tarih As String, vade As String,
                                    mebla As Double, yer As String, yerTur As Long, yerId As Long, ack As String, islemNo As String, belgeNo As String,
                                    subeId As Long, Optional kktMas As Long = 0, Optional cekimTuru As String = "", Optional taksit As Integer = 0) As Long
-            Dim id As Long = CLng(P_TABLO("SELECT IFNULL(MAX(a_id), 0) + 1 FROM " & KUL.tper & "nakitgc WHERE a_tur = @p0", tur).Rows(0)(0))
-            P_TABLO("INSERT INTO " & KUL.tper & "nakitgc (a_tur, a_id, a_kasa_id, a_cari_id, a_banka_id, a_personel_id, a_ref_id, a_tarih, a_vadetarihi, a_mebla, a_yer, a_yertur, a_yerid, a_ack, a_islemno, a_belgeno, a_sube_id, a_kkt_mas, a_cekimturu, a_cekimtaksit)" &
+            Dim id As Long = CLng(SQL_TABLO_P("SELECT IFNULL(MAX(a_id), 0) + 1 FROM " & KUL.tper & "nakitgc WHERE a_tur = @p0", tur).Rows(0)(0))
+            If Not SQL_KOS_P("INSERT INTO " & KUL.tper & "nakitgc (a_tur, a_id, a_kasa_id, a_cari_id, a_banka_id, a_personel_id, a_ref_id, a_tarih, a_vadetarihi, a_mebla, a_yer, a_yertur, a_yerid, a_ack, a_islemno, a_belgeno, a_sube_id, a_kkt_mas, a_cekimturu, a_cekimtaksit)" &
                     " VALUES (@p0, @p1, @p2, @p3, @p4, 0, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15, @p16, @p17, @p18)",
-                    tur, id, kasaId, cariId, bankaId, refId, TTAR.TR2UK(tarih), TTAR.TR2UK(vade), mebla, yer, yerTur, yerId, ack, islemNo, belgeNo, subeId,
-                    If(kktMas = -1, id, kktMas), cekimTuru, taksit)
+                    False, tur, id, kasaId, cariId, bankaId, refId, TTAR.TR2UK(tarih), TTAR.TR2UK(vade), mebla, yer, yerTur, yerId, ack, islemNo, belgeNo, subeId,
+                    If(kktMas = -1, id, kktMas), cekimTuru, taksit) Then Return 0
             Return id
         End Function
 
         ' The direction of a voucher type, from {tper}maxid.
         Friend Function Yon(tur As Integer) As String
-            Dim dt = P_TABLO("SELECT a_gc FROM " & KUL.tper & "maxid WHERE a_id = @p0", tur)
+            Dim dt = SQL_TABLO_P("SELECT a_gc FROM " & KUL.tper & "maxid WHERE a_id = @p0", tur)
             Return If(dt.Rows.Count = 0, "", Trim(dt.Rows(0)(0).ToString))
         End Function
 
@@ -119,20 +102,13 @@ Namespace eyaz
             Public T14_VTARIH As String
             Public T18_SUBE_ID As Long
             Public Function EKLE(tur As Integer) As Boolean
-                Try
-                    Nakit_Ekle(tur, 0, T03_T_ID, 0, T06_REF_ID, T07_TARIH, T14_VTARIH, T09_MEBLA, T10_YER, T12_YER_TUR, T11_YER_ID, T08_ACK, T04_ISLEM_NO, T05_BELGE_NO, T18_SUBE_ID)
-                    Return True
-                Catch ex As Exception
-                    MKUTU(ex.Message, "T", "Hata")
-                    Return False
-                End Try
+                Return Nakit_Ekle(tur, 0, T03_T_ID, 0, T06_REF_ID, T07_TARIH, T14_VTARIH, T09_MEBLA, T10_YER, T12_YER_TUR, T11_YER_ID, T08_ACK, T04_ISLEM_NO, T05_BELGE_NO, T18_SUBE_ID) <> 0
             End Function
             ' Removes the customer entries of document (tur, fisId); True when there was one.
             Public Function ISLEM_SIL(tur As Long, fisId As Long) As Boolean
                 Dim t As String = KUL.tper & "nakitgc WHERE a_tur = @p0 AND a_yertur = @p0 AND a_yerid = @p1"
-                If P_TABLO("SELECT a_id FROM " & t, tur, fisId).Rows.Count = 0 Then Return False
-                P_TABLO("DELETE FROM " & t, tur, fisId)
-                Return True
+                If SQL_TABLO_P("SELECT a_id FROM " & t, tur, fisId).Rows.Count = 0 Then Return False
+                Return SQL_KOS_P("DELETE FROM " & t, False, tur, fisId)
             End Function
         End Class
     End Module

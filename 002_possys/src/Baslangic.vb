@@ -78,23 +78,10 @@ Public Module Baslangic
         genel.SQL_TH.Start()
     End Sub
 
-    ''' <summary>
-    ''' The Turkish culture the program reads and writes dates in (dd.MM.yyyy), with the point as the
-    ''' decimal separator, since the program writes numbers into its SQL as they print.
-    ''' </summary>
-    Public Sub Kultur_Ayarla()
-        Dim K As New Globalization.CultureInfo("tr-TR")
-        K.NumberFormat.NumberDecimalSeparator = "." : K.NumberFormat.NumberGroupSeparator = ","
-        K.NumberFormat.CurrencyDecimalSeparator = "." : K.NumberFormat.CurrencyGroupSeparator = ","
-        Globalization.CultureInfo.DefaultThreadCurrentCulture = K
-        Thread.CurrentThread.CurrentCulture = K
-    End Sub
-
     ''' <summary>The whole start; False when the program is to end (no licence or no database).</summary>
     Public Function Baslat() As Boolean
         ' dbcon.ini and the program's other relative files live beside the exe.
         IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        Kultur_Ayarla()
         If Not Lisans_Kontrol() Then Return False
         If Not Veritabani_Ac() Then Return False
         Hata_Toplayici_Baslat()

@@ -22,6 +22,8 @@ Public Class Ana
         ' --- imp
         ' --- veri
         ' --- ent
+        Ekle(MnIslem, "Kasa Hareketleri Entegrasyonu", Function() New Kasa_Entegre)
+        Ekle(MnIslem, "Entegrasyon İptali", Function() New Kasa_Ent_Ipt)
         ' --- lic
     End Sub
 

@@ -69,6 +69,20 @@ Public Class EntegreTests
         Fis("11:00", "FIS", "K", {{"111", 1, 11.8, "SAT"}, {"999", 1, 2, "SAT"}}, {{"KRD", "1", 13.8, 0}})
         Dim F = Entegre_Et(False)
         Assert.Contains("999", F.TextBox1.Text)
+        ' The summary (device row and totals row) and the drill-down of the device, by type.
+        F.ComboBox5.SelectedIndex = 2
+        F.Button1.PerformClick()
+        Assert.Equal(2, F.DGV3.Rows.Count)
+        Assert.Equal(54.2, NULD(F.DGV3, 1, "SAT"), 2)
+        Assert.Equal(20.4, NULD(F.DGV3, 1, "NAK"), 2)
+        Assert.Equal(5.0, NULD(F.DGV3, 1, "IPT"), 2)
+        F.DGV3.CurrentCell = F.DGV3.Item("a_kod", 1)
+        F.DGV3.CurrentCell = F.DGV3.Item("a_kod", 0)
+        Assert.Equal(1, F.DGV4.Rows.Count)
+        Assert.Equal("222", NULA(F.DGV4, 0, "a_sbar"))
+        F.DGV2.Rows(0).Selected = True
+        F.Button7.PerformClick()
+        Assert.Equal(0, F.DGV2.Rows.Count)
         Assert.Equal(1.0, Deger("SELECT COUNT(*) AS d FROM " & KUL.tper & "stkcmas WHERE a_tur = 10"))
         Assert.Equal(4.0, Deger("SELECT a_cikan AS d FROM " & KUL.tfrm & "stok WHERE a_id = 1"))
         Assert.Equal(0.0, Deger("SELECT IFNULL(a_cikan, 0) AS d FROM " & KUL.tfrm & "stok WHERE a_id = 2"))

@@ -23,6 +23,8 @@ Public Class Ana
         ' --- veri
         Ekle(MnIslem, "Cihazlara Veri Gönder", Function() New Veri_Yolla)
         ' --- ent
+        Ekle(MnIslem, "Kasa Hareketleri Entegrasyonu", Function() New Kasa_Entegre)
+        Ekle(MnIslem, "Entegrasyon İptali", Function() New Kasa_Ent_Ipt)
         ' --- lic
     End Sub
 

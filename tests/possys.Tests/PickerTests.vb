@@ -392,7 +392,8 @@ Public Class PickerTests
         Hareket("03.03.2024", 1, 1, "C", 42, 40, 1, 40, 0)
         Hareket("04.03.2024", 1, 1, "C", 49, 99, 9, 891, 0)
         Hareket("05.03.2024", 1, 1, "G", 17, 6, 4, 24, 4)
-        For Each t In {({10, -1}), ({11, -1}), ({42, -1}), ({49, -1}), ({17, 1})}
+        ' Type 10 (sales invoice, -1) comes with the schema.
+        For Each t In {({11, -1}), ({42, -1}), ({49, -1}), ({17, 1})}
             Ekle("!" & TP & "maxid", "a_id, a_deger", t(0), t(1))
         Next
         Assert.Equal(20.0, genel.FIYAT_BUL("6", "S001", "", "", True), 6)

@@ -42,7 +42,7 @@ Public Class Hareket_Al
             DYOL = EYAZ.NULA(CIHAZLAR, SAY, "a_vklas")
             UZANTI = Mid(IO.Path.GetExtension(EYAZ.NULA(CIHAZLAR, SAY, "a_cklas")), 2)
             ' The incremental readers only UPDATE the device's offset row, so it is made here.
-            If Not CheckBox1.Checked Then EYAZ.SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_okuma (a_cihaz, a_byte, a_zaman) SELECT @p0, 0, '' WHERE NOT EXISTS (SELECT a_cihaz FROM " & KUL.tfrm & "sys_okuma WHERE a_cihaz = @p0)", CID)
+            If Not CheckBox1.Checked Then EYAZ.SQL_KOS_P("INSERT INTO " & KUL.tfrm & "sys_okuma (a_cihaz, a_byte, a_zaman) SELECT @p0, 0, '' WHERE NOT EXISTS (SELECT a_cihaz FROM " & KUL.tfrm & "sys_okuma WHERE a_cihaz = @p0)", False, CID)
             Select Case EYAZ.NULN(CIHAZLAR, SAY, "a_chztur")
                 Case 100
                     Oli7000_Hareket_Kayit(CID, TextBox1.Text, UZANTI, Me)

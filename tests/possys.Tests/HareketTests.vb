@@ -108,11 +108,11 @@ Public Class HareketTests
     End Sub
 
     <Fact>
-    Public Sub Oli7000_one_receipt_per_chosen_file()
-        Dim F = Al(Nothing, 6, Oli:=VERI & "OLI1.TXT")
-        Threading.Thread.Sleep(1100)
-        Al(F, 6, Oli:=VERI & "OLI2.TXT")
-        Assert.Equal("FIS2=90 | SAT=90 | |", Ozet(6))
+    Public Sub Oli7000_chosen_file_is_one_receipt_with_its_cancelled_line_negative()
+        ' The header is stamped with today and TTAR.SAAT (HH:mm): one file per minute.
+        Al(Nothing, 6, Oli:=VERI & "OLI1.TXT")
+        Assert.Equal("FIS1=50 | SAT=50 | |", Ozet(6))
+        Assert.Equal(-20.0, NULD(SQL_TABLO_P("SELECT a_miktar * 20 AS T FROM " & KUL.tfrm & "sys_hrsdet WHERE a_cihaz = 6 AND a_sira = 3 AND a_tutar = -20"), 0, "T"))
         Assert.Equal(TTAR.TR2UK(TTAR.TARIH), NULA(SQL_TABLO_P("SELECT MIN(a_tarih) AS T FROM " & KUL.tfrm & "sys_hrmas WHERE a_cihaz = 6"), 0, "T"))
     End Sub
 

@@ -20,6 +20,8 @@ Public Class Ana
         ' --- pick
         ' --- rep
         ' --- imp
+        Ekle(MnIslem, "Kasa Hareketlerini Al", Function() New Hareket_Al)
+        Ekle(MnIslem, "Kasa Satış / Tahsilat Hareketleri", Function() New Kasa_Hareket)
         ' --- veri
         ' --- ent
         ' --- lic

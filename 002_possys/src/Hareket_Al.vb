@@ -35,15 +35,17 @@ Public Class Hareket_Al
         Dim CID As Long = 0
         Dim DYOL As String = ""
         Dim UZANTI As String = ""
+        Dim TUR As Long = 0
         Dim TARIH As String = TbTarih1.TextBox1.Text
 
         For Each SAY As Integer In CheckedListBox1.CheckedIndices
             CID = EYAZ.NULN(CIHAZLAR, SAY, "a_id")
             DYOL = EYAZ.NULA(CIHAZLAR, SAY, "a_vklas")
             UZANTI = Mid(IO.Path.GetExtension(EYAZ.NULA(CIHAZLAR, SAY, "a_cklas")), 2)
-            ' The incremental readers only UPDATE the device's offset row, so it is made here.
-            If Not CheckBox1.Checked Then EYAZ.SQL_KOS_P("INSERT INTO " & KUL.tfrm & "sys_okuma (a_cihaz, a_byte, a_zaman) SELECT @p0, 0, '' WHERE NOT EXISTS (SELECT a_cihaz FROM " & KUL.tfrm & "sys_okuma WHERE a_cihaz = @p0)", False, CID)
-            Select Case EYAZ.NULN(CIHAZLAR, SAY, "a_chztur")
+            TUR = EYAZ.NULN(CIHAZLAR, SAY, "a_chztur")
+            ' The incremental readers (Inter, Wincor, EsPos) only UPDATE the device's offset row, so it is made here.
+            If Not CheckBox1.Checked And TUR >= 300 And TUR <= 302 Then EYAZ.SQL_KOS_P("INSERT INTO " & KUL.tfrm & "sys_okuma (a_cihaz, a_byte, a_zaman) SELECT @p0, 0, '' WHERE NOT EXISTS (SELECT a_cihaz FROM " & KUL.tfrm & "sys_okuma WHERE a_cihaz = @p0)", False, CID)
+            Select Case TUR
                 Case 100
                     Oli7000_Hareket_Kayit(CID, TextBox1.Text, UZANTI, Me)
                 Case 300

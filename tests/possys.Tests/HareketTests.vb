@@ -78,6 +78,20 @@ Public Class HareketTests
         Assert.EndsWith("Hareket Dosyası Bulunamadı : " & VERI & "HR060324.002", F.ListBox1.Items(1).ToString())
     End Sub
 
+    ' The stored offset: a second incremental read takes only the receipt appended since the first.
+    <Fact>
+    Public Sub Incremental_read_takes_only_what_was_appended()
+        Dim Klasor = IO.Path.Combine(IO.Path.GetTempPath(), "possys_hareket_" & Guid.NewGuid().ToString("N")) & "/"
+        IO.Directory.CreateDirectory(Klasor)
+        IO.File.Copy(VERI & "HR050324.002", Klasor & "HR050324.002")
+        SQL_KOS_P("UPDATE " & KUL.tfrm & "sys_cihaz SET a_vklas = @p0 WHERE a_id = 2", True, Klasor)
+        Dim F = Al(Nothing, 2, Butun:=False)
+        IO.File.AppendAllText(Klasor & "HR050324.002", String.Join(vbCrLf, {"16,002,00,FIS,K02,000203", "17,002,00,TAR,05/03/2024,09:45:00",
+            "18,002,00,SAT,000001000001,00000000000000002500", "19,002,00,TOP,,2500", "20,002,00,NAK,,2500", "21,002,00,SON,,,"}) & vbCrLf)
+        F.Button1.PerformClick()
+        Assert.Equal("FIS3=115 | IPT=20 SAT=135 | KRD2=40 NAK0=75 |", Ozet(2))
+    End Sub
+
     <Fact>
     Public Sub WinCore_receipts_and_a_return_invoice()
         Al(Nothing, 3)

@@ -36,7 +36,9 @@ Public Class HareketTests
         F.TbTarih1.TextBox1.Text = Tarih
         F.CheckBox1.Checked = Butun
         F.TextBox1.Text = Oli
-        F.CheckedListBox1.SetItemChecked(Cihaz - 1, True)
+        For I = 0 To F.CheckedListBox1.Items.Count - 1
+            F.CheckedListBox1.SetItemChecked(I, I = Cihaz - 1)
+        Next
         F.Button1.PerformClick()
         Return F
     End Function

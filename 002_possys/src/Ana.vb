@@ -20,8 +20,13 @@ Public Class Ana
         ' --- pick
         ' --- rep
         ' --- imp
+        Ekle(MnIslem, "Kasa Hareketlerini Al", Function() New Hareket_Al)
+        Ekle(MnIslem, "Kasa Satış / Tahsilat Hareketleri", Function() New Kasa_Hareket)
         ' --- veri
+        Ekle(MnIslem, "Cihazlara Veri Gönder", Function() New Veri_Yolla)
         ' --- ent
+        Ekle(MnIslem, "Kasa Hareketleri Entegrasyonu", Function() New Kasa_Entegre)
+        Ekle(MnIslem, "Entegrasyon İptali", Function() New Kasa_Ent_Ipt)
         ' --- lic
     End Sub
 

@@ -114,7 +114,8 @@ Namespace eyaz
                 Dim y, ay, g As Integer
                 If m.Groups(1).Value.Length = 4 Then
                     y = a : ay = b : g = c
-                ElseIf m.Groups(0).Value.Contains("/") AndAlso Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern.StartsWith("M") AndAlso b > 12 Then
+                ElseIf m.Groups(0).Value.Contains("/") AndAlso Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern.StartsWith("M") Then
+                    ' Date.ToShortDateString under a month-first culture (en-US, invariant).
                     ay = a : g = b : y = c
                 Else
                     g = a : ay = b : y = c

@@ -1,4 +1,0 @@
-Public Class CARIHG
-    Inherits Form
-    Public KOD As String
-End Class

@@ -602,22 +602,22 @@ Public Class FListe
             '--------------------------------------------------------------------
 
         End If
-        ' Every stock id in the grid is copied into tbl_gstok. Any id found twice blocks the save.
+        ' Every stock id in the grid is copied into tbl_sys_gstok. Any id found twice blocks the save.
         FARE(Me, 1)
         '----------------------------------tüm kalemlerdeki ürünleri bir ayrı tabloya aktar--------------------
         SQL = ""
         ' The scratch table is emptied first, so only this grid's rows are counted.
         SQL = "DELETE "
-        SQL += " FROM tbl_gstok"
+        SQL += " FROM tbl_sys_gstok"
         SQL_KOS(SQL)
         For i = 0 To XGrid1.RowCount - 1
-            SQL = "INSERT INTO tbl_gstok (a_sira, a_id) Values (" & i & " , " & NULN(XGrid1, i, "a_id") & ")"
+            SQL = "INSERT INTO tbl_sys_gstok (a_user, a_sira, a_id) Values (" & Val(KUL.KOD) & " , " & i & " , " & NULN(XGrid1, i, "a_id") & ")"
             SQL_KOS(SQL, False)
         Next i
 
         SQL = ""
         SQL = "SELECT a_id, SUM(1) AS Adet"
-        SQL += " FROM tbl_gstok"
+        SQL += " FROM tbl_sys_gstok"
         SQL += " GROUP BY a_id"
         SQL += " HAVING(SUM(1) > 1)"
 
@@ -960,7 +960,7 @@ Public Class FListe
         Dim VT_2 As New DataTable
 
         SQL = ""
-        SQL = "SELECT     FDET.a_id, FDET.a_a_id, FDET.a_fiyat, STK.a_kod, STK.a_adi, STK.a_aadi, STK.a_birim, STK.a_tur, STK.a_ekod, STK.a_eadi, STK.a_okod, STK.a_barkod, "
+        SQL = "SELECT     FDET.a_id, FDET.a_sid AS a_a_id, FDET.a_fiyat, STK.a_kod, STK.a_adi, STK.a_aadi, STK.a_birim, STK.a_tur, STK.a_ekod, STK.a_eadi, STK.a_okod, STK.a_barkod, "
         SQL += " STK.a_1birim, STK.a_1brmcar, STK.a_2birim, STK.a_2brmcar, STK.a_alkdvor, STK.a_sakdvor, STK.a_aisk, STK.a_sisk, STK.a_acik, STK.a_giren, STK.a_cikan, "
         SQL += " STK.a_kalan, STK.a_afiyat, STK.a_sfiyat, STK.a_flkul, STK.a_afliste, STK.a_sfliste, STK.a_cuser, STK.a_cdate, STK.a_ctime, STK.a_muser, STK.a_mdate, "
         SQL += " STK.a_mtime, STK.a_bloke, STK.a_grup1, STK.a_grup2, STK.a_grup3, STK.a_aon, STK.a_son, STK.a_afkurid, STK.a_sfkurid, STK.a_fcarp, STK.a_yazar, "
@@ -973,7 +973,7 @@ Public Class FListe
         SQL += " STK.a_mauretimtar, STK.a_xen, STK.a_xboy, STK.a_xyuk, STK.a_xagir, STK.a_xrenk, STK.a_xursur, STK.a_resim, STK.a_selo, STK.a_kdvdh"
         SQL += " FROM         "
         SQL += " " & KUL.tfrm & "flisted AS FDET INNER JOIN"
-        SQL += " " & KUL.tfrm & "stok AS STK ON FDET.a_a_id = STK.a_id"
+        SQL += " " & KUL.tfrm & "stok AS STK ON FDET.a_sid = STK.a_id"
         SQL += " WHERE(FDET.a_id = " & Val(L_KKON.Tag) & ")"
 
         VT_1 = SQL_TABLO(SQL, "VERI", True, True, True)

@@ -3,7 +3,8 @@
 '
 ' A stored report (TBL_FR_RAPOR) keeps its SQL with placeholders: @tper@ @tfrm@ (table prefixes),
 ' @frmkod@ @frmadi@ (firm), and for each criterion row n of TBL_FR_RAPKR (a_sira = n): @n@ (the
-' whole condition), @n-1@ and @n-2@ (its first and second value). A criterion row holds:
+' whole condition), @n-1@ and @n-2@ (its first and second value). @frmkod@ has no value in this
+' stand-in's session (KUL has no firm code) and is left as written. A criterion row holds:
 '   a_adi  the column (or expression) it filters        a_kos  =, <>, >, >=, <, <=, LIKE, BETWEEN
 '   a_tur  0 text, 1 number, 2 date (dd.MM.yyyy)        a_deg1, a_deg2  the values
 '   a_bag  AND / OR, joining it to the criteria before  a_sanal  1: used only through placeholders
@@ -20,10 +21,10 @@ Namespace eyaz
         ''' p2 leaves every criterion out (1=1, empty values).
         ''' </summary>
         Public Function Kosul_Uret(raporId As Long, p2 As Integer) As String
-            Dim rapor As DataTable = SQL_TABLO("SELECT a_sql FROM TBL_FR_RAPOR WHERE a_id = " & raporId, "T", False, False, False)
+            Dim rapor As DataTable = SQL_TABLO_P("SELECT a_sql FROM TBL_FR_RAPOR WHERE a_id = @p0", raporId)
             If rapor Is Nothing OrElse rapor.Rows.Count = 0 Then Return ""
             Dim sql As String = NULA(rapor, 0, "a_sql")
-            Dim kr As DataTable = SQL_TABLO("SELECT a_sira, a_tur, a_sanal, a_adi, a_kos, a_deg1, a_deg2, a_bag FROM TBL_FR_RAPKR WHERE a_id = " & raporId & " ORDER BY a_sira", "T", False, False, False)
+            Dim kr As DataTable = SQL_TABLO_P("SELECT a_sira, a_tur, a_sanal, a_adi, a_kos, a_deg1, a_deg2, a_bag FROM TBL_FR_RAPKR WHERE a_id = @p0 ORDER BY a_sira", raporId)
             Dim ek As String = ""
             If kr IsNot Nothing Then
                 For i As Integer = 0 To kr.Rows.Count - 1
@@ -67,14 +68,13 @@ Namespace eyaz
             Return alan & " " & kos & " " & Deger_Yaz(d1, tur, True)
         End Function
 
-        ''' <summary>A value as SQL: a number as is, a date as 'yyyy-MM-dd', text as N'..'.</summary>
+        ''' <summary>A value as SQL: a number as is, a date as the database stores it (TTAR.TR2UK), text as N'..'.</summary>
         Private Function Deger_Yaz(d As String, tur As Integer, tirnakli As Boolean) As String
             Select Case tur
                 Case 1
                     Return Val(Replace(d, ",", ".")).ToString(CultureInfo.InvariantCulture)
                 Case 2
-                    Dim t As Date
-                    If Date.TryParseExact(Trim(d), {"dd.MM.yyyy", "d.M.yyyy", "yyyy-MM-dd"}, CultureInfo.InvariantCulture, DateTimeStyles.None, t) Then d = t.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
+                    d = TTAR.TR2UK(Trim(d))
             End Select
             If Not tirnakli Then Return Replace(d, "'", "''")
             Return If(tur = 2, "'", "N'") & Replace(d, "'", "''") & "'"

@@ -1,4 +1,0 @@
-Public Class STOK_GRUP6
-    Inherits Form
-    Public KOD As String
-End Class

@@ -17,6 +17,7 @@ Public Class Ana
         Ekle(MnSistem, "Bağlantı Ayarları", Function() New A_BAGLANTI)
         ' --- cihaz
         ' --- fliste
+        Ekle(MnTanim, "Fiyat Listeleri", Function() New FListe)
         ' --- pick
         ' --- rep
         ' --- imp

@@ -1,7 +1,7 @@
 -- POS-SYS base schema: the tables the program reads and writes but never creates itself
 -- (inventory/schema.md sections 1.3-1.6: the ERP's firm tables {tfrm}..., its period tables {tper}...,
 -- the shared tbl_... tables, and the price-list tables {tfrm}flistem/flisted with the columns no DDL in
--- the program declares, a_c_id and a_a_id). Column types follow the program's own DDL where it has one
+-- the program declares, a_c_id). Column types follow the program's own DDL where it has one
 -- and the values the program writes otherwise. Run at every start before genel.db_create, on SQLite, with
 -- {tfrm}/{tper} replaced by KUL.tfrm/KUL.tper; every statement is CREATE ... IF NOT EXISTS.
 
@@ -29,7 +29,6 @@ CREATE TABLE IF NOT EXISTS {tfrm}flistem (
 );
 
 CREATE TABLE IF NOT EXISTS {tfrm}flisted (
-  a_a_id int,
   a_afiyat float DEFAULT 0,
   a_cdate smalldatetime,
   a_ctime smalldatetime,
@@ -777,11 +776,6 @@ CREATE TABLE IF NOT EXISTS tbl_fatklm (
   a_stok_id int,
   a_tur int,
   a_user int
-);
-
-CREATE TABLE IF NOT EXISTS tbl_gstok (
-  a_id int,
-  a_sira int
 );
 
 CREATE TABLE IF NOT EXISTS TBL_FR_RAPOR (

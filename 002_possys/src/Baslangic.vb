@@ -82,6 +82,8 @@ Public Module Baslangic
     Public Function Baslat() As Boolean
         ' dbcon.ini and the program's other relative files live beside the exe.
         IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        ' Under Mono, a dialog that hides itself would leave the other forms disabled (eyaz.ModalUyum).
+        eyaz.ModalUyum.Kur()
         If Not Lisans_Kontrol() Then Return False
         If Not Veritabani_Ac() Then Return False
         Hata_Toplayici_Baslat()

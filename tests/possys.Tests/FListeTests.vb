@@ -13,6 +13,7 @@ Public Class FListeTests
     Private ReadOnly EskiDizin As String = Directory.GetCurrentDirectory()
     Private ReadOnly F As FListe
     Private ReadOnly Yil As Integer = Now.Year
+    Private AnaAcik As Boolean
 
     Public Sub New()
         Directory.CreateDirectory(Dizin)
@@ -20,6 +21,7 @@ Public Class FListeTests
         SQL_BAGLAN("Data Source=" & Path.Combine(Dizin, "vt.db"))
         MesajKutusu.Sifirla()
         MesajKutusu.TestModu = True
+        ModalUyum.Kur()
         Baslangic.Sema_Kur()
         Ekle("sube", "a_id, a_adi", 1, "Merkez")
         Ekle("sube", "a_id, a_adi", 2, "Şube 2")
@@ -42,6 +44,7 @@ Public Class FListeTests
             acik.Dispose()
         Next
         genel.F_STOK.Visible = False
+        If AnaAcik Then genel.F_ANA.Hide()
         MesajKutusu.Sifirla()
         Directory.SetCurrentDirectory(EskiDizin)
     End Sub
@@ -91,7 +94,6 @@ Public Class FListeTests
         If bas <> "" Then F.TbTarih1.TextBox1.Text = bas
         If bit <> "" Then F.TbTarih2.TextBox1.Text = bit
         Isle(F, "Button1_Click")
-        IO.File.AppendAllText("/tmp/fl_sql.txt", F.V_SQL.Text & " => " & F.Label48.Text & vbLf)
     End Sub
 
     Private Sub Sec(kod As String)
@@ -203,10 +205,8 @@ Public Class FListeTests
         Assert.Equal("Şeker", F.XGrid1.X_NULA(1, "a_adi"))
         ' F3 in the sale price cell: the stock-price picker; price 16 "Özel Fiyat 1" is not set, 1 "Kart Alış" is 20
         F.XGrid1.GridView1.FocusedColumn = F.XGrid1.GridView1.Columns("a_sfiyat")
-        IO.File.WriteAllText("/tmp/fl_dbg0.txt", F.XGrid1.GridView1.FocusedColumn.Name & "|" & F.XGrid1.CurrentCell.RowIndex & "|" & F.Button7.Enabled & "|" & F.Enabled & "|" & F.Panel1.Enabled & "|" & F.TabPage1.Enabled & "|" & F.TabControl1.Enabled)
         Diyalogda(Of STOKFIYAT)(Sub(s)
                                     s.ListBox1.SelectedIndex = 1
-                                    IO.File.WriteAllText("/tmp/fl_dbg.txt", s.ListBox1.Items.Count & "|" & s.FIYAT.Text & "|" & F.XGrid1.CurrentCell.RowIndex)
                                     Isle(s, "Button1_Click")
                                 End Sub)
         Isle(F, "XGrid1_XGrid_KeyDown", New KeyEventArgs(Keys.F3))
@@ -354,10 +354,9 @@ Public Class FListeTests
         SQL_KOS_P("INSERT INTO tbl_psraserver (a_ip, a_user, a_pas, a_dataname, a_rapyol) VALUES ('127.0.0.1', 'sa', '', 'eyaz', @p0)", False, Dizin & "/")
         Ara("Tümü", "Tümü", 0) : Sec("L2")
         Isle(F, "Button3_Click")
-        genel.F_ANA.Show()
+        genel.F_ANA.Show() : AnaAcik = True
         Isle(F, "Button12_Click_1")
         Dim g = genel.F_ANA.MdiChildren.OfType(Of FR_Goster)().Single()
-        Assert.True(False, String.Join("|", MesajKutusu.Metinler()) & " vis=" & g.Visible & " created=" & g.IsHandleCreated)
         Assert.Equal(Path.Combine(Dizin, "r_gbarkod.frx"), g.Label1.Text)
         Dim veri = g.FReport.GetRegisteredData("VERI")
         Assert.Equal({"S003", "S004"}, veri.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("a_kod"))).ToArray())

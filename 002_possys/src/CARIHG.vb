@@ -14,6 +14,7 @@ Public Class CARIHG
         SQL += " FROM " & KUL.tfrm & "carihg"
         SQL += " ORDER BY a_adi"
         DGV1.DataSource = SQL_TABLO(SQL, "T", False, False, False)
+        If DGV1.Columns.Contains("a_adi") Then DGV1.Columns("a_adi").HeaderText = "Cari Hesap Grubu"
     End Sub
 
     Public Sub sec()

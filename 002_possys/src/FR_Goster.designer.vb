@@ -59,7 +59,6 @@ Partial Class FR_Goster
         Me.Button1.Size = New System.Drawing.Size(75, 23)
         Me.Button1.TabIndex = 2
         Me.Button1.Text = "Göster"
-        Me.Button1.Visible = False
         '
         'Panel1
         '
@@ -147,7 +146,6 @@ Partial Class FR_Goster
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(62, 20)
         Me.TextBox1.TabIndex = 3
-        Me.TextBox1.Visible = False
         '
         'Button3
         '

@@ -126,8 +126,10 @@ Namespace FastReport
                 Dim komut As String = el.GetAttribute("SelectCommand")
                 If komut = "" Then komut = "SELECT * FROM " & el.GetAttribute("TableName")
                 If el.ParentNode Is Nothing OrElse Not el.ParentNode.Name.EndsWith("Connection") Then Continue For
-                Dim t As DataTable = eyaz.eyazdll4.SQL_TABLO(komut, "T", False, False, False)
-                If t Is Nothing Then t = New DataTable
+                ' A failing query fails Prepare, as the real connection's would (no message box here).
+                Dim hata As Object = eyaz.eyazdll4.X_SQL_HATASI.Hata_Id
+                Dim t As DataTable = eyaz.eyazdll4.SQL_TABLO_NoMsg(eyaz.eyazdll4.B_SQL, komut, "T", False, False, False)
+                If Not Object.Equals(hata, eyaz.eyazdll4.X_SQL_HATASI.Hata_Id) Then Throw New InvalidOperationException(CStr(eyaz.eyazdll4.X_SQL_HATASI.Hata_Metni))
                 t.TableName = If(el.GetAttribute("Alias") <> "", el.GetAttribute("Alias"), el.GetAttribute("Name"))
                 _hazir.Add(t)
             Next

@@ -11,9 +11,7 @@ Public Class RaporTests
 
     Public Sub New()
         SQL_BAGLAN("Data Source=" & RYOL & "vt.db")
-        Dim sema = IO.File.ReadAllText(Path.Combine(Kok(), "002_possys", "src", "schema.sql"))
-        SQL_KOS(sema.Replace("{tfrm}", KUL.tfrm).Replace("{tper}", KUL.tper), False)
-        genel.db_create()
+        Baslangic.Sema_Kur()
         For Each dosya As String In IO.Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Raporlar"))
             IO.File.Copy(dosya, RYOL & Path.GetFileName(dosya))
         Next
@@ -28,14 +26,6 @@ Public Class RaporTests
         Next
         MesajKutusu.Sifirla()
     End Sub
-
-    Private Shared Function Kok() As String
-        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.File.Exists(Path.Combine(d.FullName, "possys.slnx"))
-            d = d.Parent
-        End While
-        Return d.FullName
-    End Function
 
     ''' <summary>Runs a form's private event handler as the click/load would.</summary>
     Private Shared Sub Tikla(frm As Object, ad As String)

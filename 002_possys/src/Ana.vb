@@ -19,6 +19,19 @@ Public Class Ana
         ' --- fliste
         ' --- pick
         ' --- rep
+        Ekle(MnRapor, "Kayıtlı Raporlar", Function() New Fr_Rapor)
+        Ekle(MnRapor, "Rapor Ana Türleri", Function() New Fr_tur)
+        Ekle(MnRapor, "Rapor Alt Türleri", Function() New Fr_Tur2)
+        Ekle(MnRapor, "Kayda Göre Rapor Seçimi", Function() New Fr_rapor_Sec With {.X_SINIF = Val(InputBox("Rapor Sınıfı (TBL_FR_SINIF a_id)", "Rapor Seçimi", "1")), .X_Id = Val(InputBox("Kayıt No (a_id)", "Rapor Seçimi", "0"))}, True)
+        Ekle(MnRapor, "Rapor Göstericisi (Stok Listesi)", Function() New FR_Goster With {.R_DOSYA = "stok.frx"})
+        Ekle(MnRapor, "Rapor Tasarım Penceresi", Function() New FR_Tasarla)
+        Ekle(MnRapor, "Pos Sys Satış Raporu", Function() New Rapor_Satis)
+        Ekle(MnSistem, "Form Özellikleri (Aktif Pencere)", Function() New Ozellik With {.F = If(ActiveMdiChild, CType(Me, Form))})
+        MnSistem.DropDownItems.Add("Kayıt Bilgisi", Nothing, Sub()
+                                                                 Dim TBL As String = InputBox("Tablo", "Kayıt Bilgisi", KUL.tfrm & "stok")
+                                                                 Dim TUR As String = InputBox("Hareket Türü (a_tur; kart bilgisi için boş)", "Kayıt Bilgisi")
+                                                                 If TBL <> "" Then genel.INFO_GORSER(TBL, If(TUR = "", "K", "H"), Val(TUR), Val(InputBox("Kayıt No (a_id)", "Kayıt Bilgisi", "1")))
+                                                             End Sub)
         ' --- imp
         ' --- veri
         ' --- ent

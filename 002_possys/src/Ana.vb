@@ -46,8 +46,10 @@ Public Class Ana
         Return M
     End Function
 
-    ''' <summary>Shows a form: as a dialog, or as an MDI child of this window.</summary>
+    ''' <summary>Shows a form: as a dialog, or as an MDI child of this window, with the saved form properties.</summary>
     Public Sub Ac(F As Form, Optional Diyalog As Boolean = False)
+        ' The user's saved form properties (Ozellik) are applied once the form's own Load has run.
+        AddHandler F.Load, Sub() genel.Ozellik_Yukle("T-SET", F)
         If Diyalog Then
             F.ShowDialog(Me)
         Else

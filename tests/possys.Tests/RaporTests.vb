@@ -15,7 +15,7 @@ Public Class RaporTests
         For Each dosya As String In IO.Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Raporlar"))
             IO.File.Copy(dosya, RYOL & Path.GetFileName(dosya))
         Next
-        SQL_KOS_P("INSERT INTO tbl_psraserver (a_ip, a_user, a_pas, a_dataname, a_rapyol) VALUES ('127.0.0.1', 'sa', '', 'eyaz', @p0)", False, RYOL)
+        SQL_KOS_P("UPDATE tbl_psraserver SET a_rapyol = @p0", False, RYOL)
         MesajKutusu.Sifirla()
         MesajKutusu.TestModu = True
     End Sub

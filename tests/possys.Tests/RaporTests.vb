@@ -36,6 +36,22 @@ Public Class RaporTests
         Return frm.PreviewControl1.Grids.Select(Function(g) CType(g.DataSource, DataTable)).ToList()
     End Function
 
+    ''' <summary>Runs islem on the next modal window once it is up (from the modal loop's idle time).</summary>
+    Private Shared Sub Modalda(islem As Action(Of Form))
+        Dim h As EventHandler = Nothing
+        h = Sub()
+                Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal)
+                If f Is Nothing Then Return
+                RemoveHandler Application.Idle, h
+                islem(f)
+            End Sub
+        AddHandler Application.Idle, h
+    End Sub
+
+    Private Shared Function Sayi(sql As String) As Integer
+        Return SQL_TABLO(sql).Rows.Count
+    End Function
+
     ' 1.6 job 2 / 1.18: the stock list report makes VIEW1 (RAPOR_YARAT) and stok.frx reads it through its connection.
     <Fact>
     Public Sub Stock_list_report_shows_the_stock_through_VIEW1()
@@ -50,5 +66,76 @@ Public Class RaporTests
         Assert.Equal("S1", NULA(veri, 0, "a_kod"))
         Assert.Equal(1, veri.Rows.Count)
         Assert.StartsWith("Data Source=127.0.0.1;", CType(frm.FReport.FindObject("Connection"), Object).ConnectionString)
+    End Sub
+
+    ' 1.9: report types: add (empty name, duplicate), search, edit, view, delete (refused, then confirmed).
+    <Fact>
+    Public Sub Report_types_add_search_edit_view_delete()
+        Dim frm As New Fr_tur
+        frm.Show()
+        Tikla(frm, "B_Ekle_Click")
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Ad boş bırakılamaz.", MesajKutusu.SonMetin)
+        frm.Tmetin2.Metin.Text = "Satış"
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Kayıt Eklendi", MesajKutusu.SonMetin)
+        Tikla(frm, "B_Ekle_Click")
+        frm.Tmetin2.Metin.Text = "Satış"
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Bu Kayıt Zaten Var. Lütfen Adı değiştiriniz.", MesajKutusu.SonMetin)
+        frm.TextBox1.Text = "Sat"
+        Tikla(frm, "B_Bul_Click")
+        Assert.Equal("1", frm.LKAYSAY.Text)
+        Tikla(frm, "B_Duzelt_Click")
+        Assert.Equal("ESKİ KAYIT", frm.L_KKON.Text)
+        frm.Tmetin2.Metin.Text = "Satışlar"
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Kayıt Güncellendi", MesajKutusu.SonMetin)
+        Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_GRUP1 WHERE a_adi = 'Satışlar'"))
+        Tikla(frm, "B_incele_Click")
+        Assert.False(frm.B_Kaydet.Enabled)
+        MesajKutusu.Cevaplar.Enqueue(XL_Hayir)
+        Tikla(frm, "B_Sil_Click")
+        Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_GRUP1"))
+        MesajKutusu.Cevaplar.Enqueue(XL_Evet)
+        Tikla(frm, "B_Sil_Click")
+        Assert.Equal("Kayıt Silindi", MesajKutusu.SonMetin)
+        Assert.Equal(0, Sayi("SELECT * FROM TBL_FR_GRUP1"))
+    End Sub
+
+    ' 1.10: report subtypes belong to a type; the same name is refused under the same type only.
+    <Fact>
+    Public Sub Report_subtypes_add_search_edit_view_delete()
+        SQL_KOS("INSERT INTO TBL_FR_GRUP1 (a_id, a_adi) VALUES (1, 'Satış')", False)
+        SQL_KOS("INSERT INTO TBL_FR_GRUP1 (a_id, a_adi) VALUES (2, 'Stok')", False)
+        Dim frm As New Fr_Tur2
+        frm.Show()
+        Tikla(frm, "B_Ekle_Click")
+        frm.ComboBox3.SelectedIndex = 0
+        frm.Tmetin2.Metin.Text = "Günlük"
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Kayıt Eklendi", MesajKutusu.SonMetin)
+        Tikla(frm, "B_Ekle_Click")
+        frm.ComboBox3.SelectedIndex = 0
+        frm.Tmetin2.Metin.Text = "Günlük"
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Günlük kayıt Zaten Var. Lütfen değiştiriniz.", MesajKutusu.SonMetin)
+        frm.ComboBox3.SelectedIndex = 1
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Kayıt Eklendi", MesajKutusu.SonMetin)
+        frm.TextBox1.Text = "Gün"
+        Tikla(frm, "B_Bul_Click")
+        Assert.Equal("2", frm.LKAYSAY.Text)
+        Tikla(frm, "B_Duzelt_Click")
+        frm.Tmetin2.Metin.Text = "Aylık"
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Kayıt Güncellendi", MesajKutusu.SonMetin)
+        Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_GRUP2 WHERE a_adi = 'Aylık'"))
+        Tikla(frm, "B_incele_Click")
+        Assert.False(frm.B_Kaydet.Enabled)
+        MesajKutusu.Cevaplar.Enqueue(XL_Evet)
+        Tikla(frm, "B_Sil_Click")
+        Assert.Equal("Kayıt Silindi", MesajKutusu.SonMetin)
+        Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_GRUP2"))
     End Sub
 End Class

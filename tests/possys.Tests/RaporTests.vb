@@ -138,4 +138,80 @@ Public Class RaporTests
         Assert.Equal("Kayıt Silindi", MesajKutusu.SonMetin)
         Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_GRUP2"))
     End Sub
+
+    Private Shared Sub Turler()
+        SQL_KOS("INSERT INTO TBL_FR_GRUP1 (a_id, a_adi) VALUES (1, 'Satış')", False)
+        SQL_KOS("INSERT INTO TBL_FR_GRUP2 (a_id, a_adi, a_a_id) VALUES (1, 'Günlük', 1)", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_adi, a_grup6) VALUES (1, 'S1', 'ELMA', 'MEYVE')", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_adi, a_grup6) VALUES (2, 'S2', 'ARMUT', 'MEYVE')", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_adi, a_grup6) VALUES (3, 'S3', 'SU', 'İÇECEK')", False)
+    End Sub
+
+    ''' <summary>A report saved through Fr_Rapor (class 1, type 1, subtype 1) with the given SQL; its id.</summary>
+    Private Shared Function Rapor_Kaydet(frm As Fr_Rapor, ad As String, sql As String) As Long
+        Tikla(frm, "B_Ekle_Click")
+        frm.Tmetin1.Metin.Text = ad
+        frm.Tmetin2.Metin.Text = "stok.frx"
+        frm.TextBox2.Text = sql
+        Tikla(frm, "B_Kaydet_Click")
+        Return Val(frm.L_KKON.Tag)
+    End Function
+
+    ''' <summary>The layout text kept in TBL_FR_RAPOR.a_file (hex of the gzipped .frx).</summary>
+    Private Shared Function Sablon(id As Long) As String
+        Dim hex = NULA(SQL_TABLO("SELECT a_file FROM TBL_FR_RAPOR WHERE a_id = " & id), 0, "a_file")
+        Dim b = Enumerable.Range(0, hex.Length \ 2).Select(Function(i) Convert.ToByte(hex.Substring(i * 2, 2), 16)).ToArray()
+        Using z As New IO.Compression.GZipStream(New MemoryStream(b), IO.Compression.CompressionMode.Decompress), r As New StreamReader(z)
+            Return r.ReadToEnd()
+        End Using
+    End Function
+
+    ' 1.8 jobs 1-4, 6, 10: add (checks), SQL placeholders both ways, search, edit, copy with its criteria, delete.
+    <Fact>
+    Public Sub Stored_reports_add_convert_search_edit_copy_delete()
+        Turler()
+        Dim frm As New Fr_Rapor
+        frm.Show()
+        Assert.Equal(0, Rapor_Kaydet(frm, "", "x"))
+        Assert.Equal("Rapor Adı boş bırakılamaz.", MesajKutusu.SonMetin)
+        Rapor_Kaydet(frm, "Stok Listesi", "")
+        Assert.Equal("Rapor SQL Cümlesi boş bırakılamaz.", MesajKutusu.SonMetin)
+        frm.TextBox2.Text = "SELECT a_kod FROM " & KUL.tfrm & "stok, " & KUL.tper & "stkcmas"
+        Tikla(frm, "Button7_Click")
+        Assert.Equal("SELECT a_kod FROM @tfrm@stok, @tper@stkcmas", frm.TextBox2.Text)
+        Tikla(frm, "Button8_Click")
+        Assert.Equal("SELECT a_kod FROM " & KUL.tfrm & "stok, " & KUL.tper & "stkcmas", frm.TextBox2.Text)
+        Assert.Equal(1, Rapor_Kaydet(frm, "Stok Listesi", "SELECT a_kod FROM @tfrm@stok"))
+        Assert.Equal("Kayıt Eklendi", MesajKutusu.SonMetin)
+        Assert.Contains("<Report", Sablon(1))
+        Rapor_Kaydet(frm, "Stok Listesi", "SELECT 1")
+        Assert.Equal("Stok Listesi kaydı zaten var. Lütfen değiştiriniz.", MesajKutusu.SonMetin)
+
+        Tikla(frm, "B_Cik2_Click")
+        frm.TextBox1.Text = "Stok"
+        Tikla(frm, "B_Bul_Click")
+        Assert.Equal("1", frm.LKAYSAY.Text)
+        Assert.Equal("Günlük", NULA(frm.DGV1, 0, "G2_ADI"))
+        Tikla(frm, "B_Duzelt_Click")
+        Assert.Equal("SELECT a_kod FROM @tfrm@stok", frm.TextBox2.Text)
+        frm.Tmetin1.Metin.Text = "Stoklar"
+        Tikla(frm, "B_Kaydet_Click")
+        Assert.Equal("Kayıt Güncellendi", MesajKutusu.SonMetin)
+
+        SQL_KOS("INSERT INTO TBL_FR_RAPKR (a_id, a_sira, a_adi, a_kos, a_deg1) VALUES (1, 1, 'a_kod', '=', 'S1')", False)
+        frm.TextBox1.Text = ""
+        Tikla(frm, "B_Cik2_Click")
+        Tikla(frm, "Button5_Click")
+        Assert.Equal("Rapor Kopyalandı", MesajKutusu.SonMetin)
+        Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_RAPOR WHERE a_id = 2 AND a_adi = 'Kopya Stoklar'"))
+        Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_RAPKR WHERE a_id = 2 AND a_deg1 = 'S1'"))
+
+        frm.DGV1.CurrentCell = frm.DGV1.Rows(Enumerable.Range(0, 2).First(Function(i) NULN(frm.DGV1, i, "a_id") = 2)).Cells("a_adi")
+        MesajKutusu.Cevaplar.Enqueue(XL_Evet)
+        Tikla(frm, "B_Sil_Click")
+        Assert.Equal("Kayıt Silindi", MesajKutusu.SonMetin)
+        Assert.Equal(0, Sayi("SELECT * FROM TBL_FR_RAPOR WHERE a_id = 2"))
+        Assert.Equal(0, Sayi("SELECT * FROM TBL_FR_RAPKR WHERE a_id = 2"))
+        Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_RAPKR WHERE a_id = 1"))
+    End Sub
 End Class

@@ -1,6 +1,6 @@
 ' Stand-in for FastReport .NET (WinForms edition): FastReport.Design.StandardDesigner.DesignerControl.
 ' Not the visual designer: it shows the report's objects (the elements of the .frx) as a tree and
-' lets the user change their properties (the attributes) in a grid; Kaydet writes the .frx back.
+' lets the user change or add their properties (the attributes) in a grid; Kaydet writes the .frx back.
 Imports System.Xml
 
 Namespace FastReport.Design.StandardDesigner
@@ -10,7 +10,7 @@ Namespace FastReport.Design.StandardDesigner
         Private ReadOnly Arac As New ToolStrip With {.Dock = DockStyle.Top}
         Private ReadOnly Bolme As New SplitContainer With {.Dock = DockStyle.Fill, .SplitterDistance = 250}
         Public ReadOnly Agac As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
-        Public ReadOnly Ozellikler As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False,
+        Public ReadOnly Ozellikler As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = True,
             .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
         Public ReadOnly KaydetDugmesi As New ToolStripButton("Kaydet")
         Private _report As FastReport.Report
@@ -25,7 +25,6 @@ Namespace FastReport.Design.StandardDesigner
         Public Sub New()
             Ozellikler.Columns.Add("Ad", "Özellik")
             Ozellikler.Columns.Add("Deger", "Değer")
-            Ozellikler.Columns(0).ReadOnly = True
             Bolme.Panel1.Controls.Add(Agac)
             Bolme.Panel2.Controls.Add(Ozellikler)
             Arac.Items.Add(KaydetDugmesi)
@@ -34,6 +33,7 @@ Namespace FastReport.Design.StandardDesigner
             AddHandler KaydetDugmesi.Click, Sub() Kaydet()
             AddHandler Agac.AfterSelect, Sub() OzellikleriGoster()
             AddHandler Ozellikler.CellValueChanged, AddressOf Ozellikler_CellValueChanged
+            AddHandler Ozellikler.CellBeginEdit, AddressOf Ozellikler_CellBeginEdit
         End Sub
 
         Public Property Report As FastReport.Report
@@ -65,17 +65,36 @@ Namespace FastReport.Design.StandardDesigner
             Ozellikler.Rows.Clear()
             If Agac.SelectedNode IsNot Nothing Then
                 For Each a As XmlAttribute In CType(Agac.SelectedNode.Tag, XmlElement).Attributes
-                    Ozellikler.Rows.Add(a.Name, a.Value)
+                    Ozellikler.Rows(Ozellikler.Rows.Add(a.Name, a.Value)).Tag = a.Name
                 Next
             End If
             _yukleniyor = False
         End Sub
 
         Private Sub Ozellikler_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
-            If _yukleniyor OrElse e.RowIndex < 0 OrElse Agac.SelectedNode Is Nothing Then Return
+            If _yukleniyor OrElse e.RowIndex < 0 Then Return
+            Dim ad As String = CStr(Ozellikler.Rows(e.RowIndex).Cells(0).Value)
+            If ad <> "" Then OzellikYaz(ad, If(CStr(Ozellikler.Rows(e.RowIndex).Cells(1).Value), ""))
+        End Sub
+
+        Private Sub Ozellikler_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs)
+            ' A property's name is typed only on a new row; the names read from the report stay.
+            If e.ColumnIndex = 0 AndAlso Ozellikler.Rows(e.RowIndex).Tag IsNot Nothing Then e.Cancel = True
+        End Sub
+
+        ''' <summary>Sets a property (attribute) of the selected object; a new name adds it.</summary>
+        Public Sub OzellikYaz(ad As String, deger As String)
+            If Agac.SelectedNode Is Nothing OrElse _report Is Nothing Then Return
             Dim el As XmlElement = Agac.SelectedNode.Tag
-            el.SetAttribute(CStr(Ozellikler.Rows(e.RowIndex).Cells(0).Value), If(CStr(Ozellikler.Rows(e.RowIndex).Cells(1).Value), ""))
+            If el.HasAttribute(ad) AndAlso el.GetAttribute(ad) = deger Then Return
+            Dim yeni As Boolean = Not el.HasAttribute(ad)
+            el.SetAttribute(ad, deger)
             _report.SetModified()
+            If yeni Then BeginInvokeOrNow(AddressOf OzellikleriGoster)
+        End Sub
+
+        Private Sub BeginInvokeOrNow(islem As MethodInvoker)
+            If IsHandleCreated Then BeginInvoke(islem) Else islem()
         End Sub
 
         ''' <summary>Writes the report to its file.</summary>

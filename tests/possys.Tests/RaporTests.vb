@@ -18,10 +18,12 @@ Public Class RaporTests
         SQL_KOS_P("UPDATE tbl_psraserver SET a_rapyol = @p0", False, RYOL)
         MesajKutusu.Sifirla()
         MesajKutusu.TestModu = True
+        ' Reports open as MDI children of the main window, which must be up for them to load.
+        If Not genel.F_ANA.Visible Then genel.F_ANA.Show()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each acik As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot genel.F_ANA).ToList()
+        For Each acik As Form In Application.OpenForms.Cast(Of Form).Concat(genel.F_ANA.MdiChildren).Where(Function(x) x IsNot genel.F_ANA).Distinct().ToList()
             acik.Dispose()
         Next
         MesajKutusu.Sifirla()
@@ -213,5 +215,68 @@ Public Class RaporTests
         Assert.Equal(0, Sayi("SELECT * FROM TBL_FR_RAPOR WHERE a_id = 2"))
         Assert.Equal(0, Sayi("SELECT * FROM TBL_FR_RAPKR WHERE a_id = 2"))
         Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_RAPKR WHERE a_id = 1"))
+    End Sub
+
+    ' 1.8 job 7: the criteria of a saved report (Fr_Kriter) are kept in TBL_FR_RAPKR and put into its SQL:
+    ' one through its @2@ place, one (with no place in the SQL) on the rows.
+    <Fact>
+    Public Sub Stored_report_criteria_filter_its_rows()
+        Turler()
+        Dim frm As New Fr_Rapor
+        frm.Show()
+        Tikla(frm, "B_Ekle_Click")
+        Tikla(frm, "Button3_Click")
+        Assert.Equal("Henüz kaydedilmemiş rapora filtre oluşturulamaz.", MesajKutusu.SonMetin)
+        Dim id = Rapor_Kaydet(frm, "Gruba Göre", "SELECT a_kod, a_grup6 FROM @tfrm@stok WHERE @2@ ORDER BY a_kod")
+        Modalda(Sub(f)
+                    Dim k = CType(f, Fr_Kriter)
+                    Tikla(k, "B_Ekle_Click")
+                    Tikla(k, "B_Kaydet_Click")
+                    Assert.Equal("Kriter Alanı boş bırakılamaz.", MesajKutusu.SonMetin)
+                    Tikla(k, "B_Ekle_Click")
+                    k.KRITER.Rows(0)("a_adi") = "a_grup6"
+                    k.KRITER.Rows(0)("a_deg1") = "MEYVE"
+                    k.KRITER.Rows(1)("a_adi") = "a_kod"
+                    k.KRITER.Rows(1)("a_kos") = "BETWEEN"
+                    k.KRITER.Rows(1)("a_deg1") = "S2"
+                    k.KRITER.Rows(1)("a_deg2") = "S9"
+                    Tikla(k, "B_Kaydet_Click")
+                    k.Close()
+                End Sub)
+        Tikla(frm, "Button3_Click")
+        Assert.Equal("Kriterler Kaydedildi", MesajKutusu.SonMetin)
+        Assert.Equal(2, Sayi("SELECT * FROM TBL_FR_RAPKR WHERE a_id = " & id))
+        Dim satirlar = SQL_TABLO(SQL_Donusum(Kosul_Uret(id, 0)))
+        Assert.Equal({"S2"}, satirlar.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("a_kod"))))
+    End Sub
+
+    ' 1.8 job 5 / 1.6 jobs 1, 3, 4: the stored layout is written out as .frx and shown with the report's
+    ' rows; its design is saved back into TBL_FR_RAPOR; closing removes the written file.
+    <Fact>
+    Public Sub Stored_report_is_shown_designed_and_saved_back()
+        Turler()
+        Dim frm As New Fr_Rapor
+        frm.Show()
+        Dim id = Rapor_Kaydet(frm, "Stoklar", "SELECT a_kod, a_adi FROM @tfrm@stok ORDER BY a_kod")
+        Tikla(frm, "Button4_Click")
+        Dim gos = genel.F_ANA.MdiChildren.OfType(Of FR_Goster).Single()
+        Dim dosya = gos.Label1.Text
+        Assert.True(IO.File.Exists(dosya))
+        Assert.Equal({"VERI", "VERI1"}, Onizleme(gos).Select(Function(t) t.TableName))
+        Assert.Equal("S3", NULA(Onizleme(gos)(0), 2, "a_kod"))
+        Modalda(Sub(f)
+                    Dim d = f.Controls.OfType(Of FastReport.Design.StandardDesigner.DesignerControl).Single()
+                    d.Agac.SelectedNode = d.Agac.Nodes(0)
+                    d.OzellikYaz("ReportInfo.Name", "Tasarlanan Rapor")
+                    d.KaydetDugmesi.PerformClick()
+                    f.Close()
+                End Sub)
+        Tikla(gos, "Button3_Click")
+        Assert.Equal("Tasarlanan Rapor", gos.PreviewControl1.Report.ReportName)
+        Tikla(gos, "Button5_Click")
+        Assert.Equal("Rapor Veri Tabanına Kaydedildi.", MesajKutusu.SonMetin)
+        Assert.Contains("ReportInfo.Name=""Tasarlanan Rapor""", Sablon(id))
+        Tikla(gos, "Button2_Click")
+        Assert.False(IO.File.Exists(dosya))
     End Sub
 End Class

@@ -351,7 +351,7 @@ Public Class FListeTests
         For Each d In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Raporlar"))
             File.Copy(d, Path.Combine(Dizin, Path.GetFileName(d)))
         Next
-        SQL_KOS_P("INSERT INTO tbl_psraserver (a_ip, a_user, a_pas, a_dataname, a_rapyol) VALUES ('127.0.0.1', 'sa', '', 'eyaz', @p0)", False, Dizin & "/")
+        SQL_KOS_P("UPDATE tbl_psraserver SET a_rapyol = @p0", False, Dizin & "/")
         Ara("Tümü", "Tümü", 0) : Sec("L2")
         Isle(F, "Button3_Click")
         genel.F_ANA.Show() : AnaAcik = True

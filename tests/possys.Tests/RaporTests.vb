@@ -20,6 +20,9 @@ Public Class RaporTests
         MesajKutusu.TestModu = True
         ' Reports open as MDI children of the main window, which must be up for them to load.
         If Not genel.F_ANA.Visible Then genel.F_ANA.Show()
+        ' A dialog disposed while shown leaves Ana disabled under Mono; Ana enables itself again when its
+        ' message loop goes idle, and no loop runs between tests.
+        genel.F_ANA.Enabled = True
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -278,5 +281,139 @@ Public Class RaporTests
         Assert.Contains("ReportInfo.Name=""Tasarlanan Rapor""", Sablon(id))
         Tikla(gos, "Button2_Click")
         Assert.False(IO.File.Exists(dosya))
+    End Sub
+
+    ' 1.11: the reports of class X_SINIF are listed; the one picked is shown for record X_Id, which goes
+    ' into its first criterion; the viewer cannot design, save or filter it.
+    <Fact>
+    Public Sub Report_of_a_class_is_printed_for_a_record()
+        Turler()
+        Dim frm As New Fr_Rapor
+        frm.Show()
+        Dim id = Rapor_Kaydet(frm, "Stok Kartı", "SELECT a_kod FROM @tfrm@stok WHERE a_id = @1-1@")
+        Rapor_Kaydet(frm, "Başka Sınıf", "SELECT 1")
+        SQL_KOS("UPDATE TBL_FR_RAPOR SET a_sinif = 2 WHERE a_id = " & id, False)
+        SQL_KOS("INSERT INTO TBL_FR_RAPKR (a_id, a_sira, a_tur, a_sanal, a_adi, a_kos) VALUES (" & id & ", 1, 1, 1, 'a_id', '=')", False)
+        Dim sec As New Fr_rapor_Sec With {.X_SINIF = 2, .X_Id = 2}
+        sec.Show()
+        Assert.Equal({"Stok Kartı"}, Enumerable.Range(0, sec.DGV1.Rows.Count).Select(Function(i) NULA(sec.DGV1, i, "a_adi")))
+        Tikla(sec, "Button23_Click")
+        Assert.True(sec.IsDisposed)
+        Dim gos = genel.F_ANA.MdiChildren.OfType(Of FR_Goster).Single()
+        Assert.False(gos.Button3.Enabled Or gos.Button5.Enabled Or gos.Button6.Enabled)
+        Assert.Equal("S2", NULA(Onizleme(gos)(0), 0, "a_kod"))
+        Assert.Equal(1, Onizleme(gos)(0).Rows.Count)
+    End Sub
+
+    ' 1.6 jobs 1, 3: the viewer shows the tables it is given and refreshes them; with "Orjinal Raporu
+    ' Koru" on, the design edits a copy under kultanrap, which later refreshes load.
+    <Fact>
+    Public Sub Viewer_shows_refreshes_and_designs_a_protected_copy()
+        Dim veri As New DataTable
+        veri.Columns.Add("a_kod")
+        veri.Rows.Add("S1")
+        Dim banka As New DataTable
+        banka.Columns.Add("a_adi")
+        Dim gos As New FR_Goster With {.R_TUR = "DATA1", .R_DOSYA = "r_pos_sat.frx", .R_VERI = veri, .R_VERI1 = banka, .MdiParent = genel.F_ANA}
+        gos.Show()
+        Assert.True(gos.CheckBox1.Checked)
+        Assert.Equal({"VERI", "VERI1"}, Onizleme(gos).Select(Function(t) t.TableName))
+        veri.Rows.Add("S2")
+        gos.Button4.PerformClick()
+        Assert.Equal(2, Onizleme(gos)(0).Rows.Count)
+        Modalda(Sub(f)
+                    Dim d = f.Controls.OfType(Of FastReport.Design.StandardDesigner.DesignerControl).Single()
+                    d.Agac.SelectedNode = d.Agac.Nodes(0)
+                    d.OzellikYaz("ReportInfo.Name", "Kullanıcı Kopyası")
+                    d.KaydetDugmesi.PerformClick()
+                    f.Close()
+                End Sub)
+        gos.Button3.PerformClick()
+        Assert.Contains("Kullanıcı Kopyası", IO.File.ReadAllText(RYOL & "kultanrap/r_pos_sat.frx"))
+        Assert.DoesNotContain("Kullanıcı Kopyası", IO.File.ReadAllText(RYOL & "r_pos_sat.frx"))
+        gos.Button4.PerformClick()
+        Assert.Equal("Kullanıcı Kopyası", gos.PreviewControl1.Report.ReportName)
+    End Sub
+
+    ' 1.17: sales and their payments per product for a device and dates, shared out by line; with stock
+    ' group 6 picked (STOK_GRUP6) only that group's products.
+    <Fact>
+    Public Sub Sales_report_for_a_device_and_dates_with_and_without_group_6()
+        Turler()
+        SQL_KOS("UPDATE " & KUL.tfrm & "stok SET a_barkod = '86' || a_id", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "banka (a_id, a_kod, a_adi) VALUES (10, 'B1', 'ZİRAAT')", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_cihaz (a_id, a_kod, a_adi, a_bank1) VALUES (1, 'K1', 'KASA 1', 10)", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_hrmas (a_cihaz, a_tarih, a_saat, a_tutar) VALUES (1, '2024-03-05', '10:00', 100)", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_hrsdet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_sbar, a_miktar, a_tutar) VALUES (1, '2024-03-05', '10:00', 1, 'SAT', '861', 2, 60)", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_hrsdet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_sbar, a_miktar, a_tutar) VALUES (1, '2024-03-05', '10:00', 2, 'SAT', '863', 1, 40)", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_hrsdet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_sbar, a_miktar, a_tutar) VALUES (1, '2024-04-05', '10:00', 1, 'SAT', '861', 9, 900)", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_hrndet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_nkod, a_tutar) VALUES (1, '2024-03-05', '10:00', 1, 'NAK', '', 50)", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_hrndet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_nkod, a_tutar) VALUES (1, '2024-03-05', '10:00', 2, 'KRD', '1', 50)", False)
+        Dim frm As New Rapor_Satis With {.MdiParent = genel.F_ANA}
+        frm.Show()
+        frm.TbTarih1.TextBox1.Text = "01.03.2024"
+        frm.TbTarih2.TextBox1.Text = "31.03.2024"
+        frm.Button1.PerformClick()
+        Dim veri = Onizleme(genel.F_ANA.MdiChildren.OfType(Of FR_Goster).Single())
+        Dim elma = veri(0).Select("a_kod = 'S1'")(0)
+        Assert.Equal({60.0, 30.0, 30.0}, {CDbl(elma("Sat_Tut")), CDbl(elma("Nak_Tah")), CDbl(elma("Ban1_Tah"))})
+        Assert.Equal(10L, CLng(elma("Ban1_id")))
+        Assert.Equal(20.0, CDbl(veri(0).Select("a_kod = 'S3'")(0)("Nak_Tah")))
+        Assert.Equal("ZİRAAT", NULA(veri(1), 0, "a_adi"))
+
+        Modalda(Sub(f)
+                    Dim g = CType(f, STOK_GRUP6)
+                    g.TextBox1.Text = "ME"
+                    Assert.Equal(1, g.DGV1.Rows.Count)
+                    g.B_Sec.PerformClick()
+                End Sub)
+        frm.Button6.PerformClick()
+        Assert.Equal("MEYVE", frm.TextBox9.Text)
+        frm.Button1.PerformClick()
+        veri = Onizleme(genel.F_ANA.MdiChildren.OfType(Of FR_Goster).Last())
+        Assert.Equal({"S1", "S2"}, veri(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("a_kod"))).OrderBy(Function(k) k))
+    End Sub
+
+    ' 1.16: a control changed in Ozellik is shown at once and saved for the user; Ana applies it when it
+    ' opens the form again; "İlk Değerlere Dön" removes it.
+    <Fact>
+    Public Sub Form_properties_change_save_apply_on_open_and_reset()
+        SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi, a_frmdiz) VALUES (" & Val(KUL.KOD) & ", 'U1', 'Ali', 'Evet')", False)
+        Dim hedef As New Fr_tur
+        genel.F_ANA.Ac(hedef)
+        Dim oz As New Ozellik With {.F = hedef}
+        oz.Show()
+        oz.ComboBox1.SelectedItem = "B_Bul"
+        CType(oz.PropertyGrid1.SelectedObject, oz1).Yazi = "Ara"
+        oz.GetType().GetMethod("PropertyGrid1_PropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oz, {oz, Nothing})
+        Assert.Equal("Ara", hedef.B_Bul.Text)
+        Tikla(oz, "Button1_Click")
+        Assert.Equal("Kayıt Tamamlandı", MesajKutusu.SonMetin)
+        Assert.Equal(1, Sayi("SELECT * FROM tbl_ozellikler WHERE a_fadi = 'Fr_tur' AND a_Name = 'B_Bul' AND a_Text = 'Ara'"))
+        Dim ikinci As New Fr_tur
+        genel.F_ANA.Ac(ikinci)
+        Assert.Equal("Ara", ikinci.B_Bul.Text)
+        MesajKutusu.Cevaplar.Enqueue(XL_Evet)
+        Tikla(oz, "Button3_Click")
+        Assert.Equal("Formu ilk haline alındı. Kapatıp Tekrar Açınız.", MesajKutusu.SonMetin)
+        Dim ucuncu As New Fr_tur
+        genel.F_ANA.Ac(ucuncu)
+        Assert.Equal("&Bul", ucuncu.B_Bul.Text)
+    End Sub
+
+    ' 1.2: record info (genel.INFO_GORSER) shows who created and who last changed a card.
+    <Fact>
+    Public Sub Record_info_shows_creator_and_last_changer()
+        SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi) VALUES (1, 'U1', 'Ali')", False)
+        SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi) VALUES (2, 'U2', 'Veli')", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_cuser, a_cdate, a_ctime, a_muser, a_mdate, a_mtime) VALUES (5, 'S5', 1, '2024-03-05', '2024-03-05 10:15:00', 2, '2024-03-06', '2024-03-06 11:20:00')", False)
+        Dim gorulen As String = ""
+        Modalda(Sub(f)
+                    Dim a = CType(f, A_INFO)
+                    gorulen = String.Join("|", a.CKOD.Text, a.CAD.Text, a.CTAR.Text, a.CSAAT.Text, a.MAD.Text, a.MTAR.Text, a.MSAAT.Text)
+                    Tikla(a, "Button2_Click")
+                End Sub)
+        genel.INFO_GORSER(KUL.tfrm & "stok", "K", 0, 5)
+        Assert.Equal("U1|Ali|05.03.2024| 10:15:00|Veli|06.03.2024| 11:20:00", gorulen)
     End Sub
 End Class

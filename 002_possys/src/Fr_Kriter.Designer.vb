@@ -69,6 +69,7 @@ Partial Class Fr_Kriter
         '
         Me.C_TUR.DataPropertyName = "a_tur"
         Me.C_TUR.HeaderText = "Tür"
+        Me.C_TUR.Items.AddRange(New Object() {"Metin", "Sayı", "Tarih"})
         Me.C_TUR.Name = "C_TUR"
         Me.C_TUR.Width = 70
         '

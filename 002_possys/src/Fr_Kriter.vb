@@ -14,20 +14,10 @@ Public Class Fr_Kriter
         DT = SQL_TABLO_P("SELECT a_adi FROM TBL_FR_RAPOR WHERE a_id = @p0", RAPOR_ID)
         Text = "Rapor Filtre Kriterleri ( " & NULA(DT, 0, "a_adi") & " )"
 
-        Dim TURLER As New DataTable
-        TURLER.Columns.Add("a_id", GetType(Integer))
-        TURLER.Columns.Add("a_adi", GetType(String))
-        TURLER.Rows.Add(0, "Metin")
-        TURLER.Rows.Add(1, "Sayı")
-        TURLER.Rows.Add(2, "Tarih")
-        C_TUR.DataSource = TURLER
-        C_TUR.ValueMember = "a_id"
-        C_TUR.DisplayMember = "a_adi"
-
         KRITER = New DataTable("KRITER")
         KRITER.Columns.Add("a_sira", GetType(Integer))
         KRITER.Columns.Add("a_adi", GetType(String))
-        KRITER.Columns.Add("a_tur", GetType(Integer))
+        KRITER.Columns.Add("a_tur", GetType(String))
         KRITER.Columns.Add("a_kos", GetType(String))
         KRITER.Columns.Add("a_deg1", GetType(String))
         KRITER.Columns.Add("a_deg2", GetType(String))
@@ -37,7 +27,7 @@ Public Class Fr_Kriter
 
         DT = SQL_TABLO_P("SELECT a_sira, a_adi, a_tur, a_kos, a_deg1, a_deg2, a_bag, a_sanal, a_bsql FROM TBL_FR_RAPKR WHERE a_id = @p0 ORDER BY a_sira", RAPOR_ID)
         For I = 0 To DT.Rows.Count - 1
-            KRITER.Rows.Add(NULN(DT, I, "a_sira"), NULA(DT, I, "a_adi"), NULN(DT, I, "a_tur") Mod 3, Kosul(NULA(DT, I, "a_kos")),
+            KRITER.Rows.Add(NULN(DT, I, "a_sira"), NULA(DT, I, "a_adi"), C_TUR.Items(NULN(DT, I, "a_tur") Mod 3), Kosul(NULA(DT, I, "a_kos")),
                             NULA(DT, I, "a_deg1"), NULA(DT, I, "a_deg2"), If(UCase(NULA(DT, I, "a_bag")) = "OR", "OR", "AND"),
                             NULN(DT, I, "a_sanal") <> 0, NULA(DT, I, "a_bsql"))
         Next
@@ -56,7 +46,7 @@ Public Class Fr_Kriter
         For Each R As DataRow In KRITER.Rows
             If R.RowState <> DataRowState.Deleted AndAlso Not IsDBNull(R("a_sira")) AndAlso R("a_sira") > SIRA Then SIRA = R("a_sira")
         Next
-        KRITER.Rows.Add(SIRA + 1, "", 0, "=", "", "", "AND", False, "")
+        KRITER.Rows.Add(SIRA + 1, "", C_TUR.Items(0), "=", "", "", "AND", False, "")
         DGV1.CurrentCell = DGV1.Rows(DGV1.Rows.Count - 1).Cells("C_ADI")
         DGV1.Focus()
     End Sub
@@ -142,7 +132,7 @@ Public Class Fr_Kriter
         For I = 0 To SATIRLAR.Count - 1
             Dim R As DataRowView = SATIRLAR(I)
             If SQL_KOS_P("INSERT INTO TBL_FR_RAPKR (a_id, a_sira, a_tur, a_sanal, a_adi, a_kos, a_deg1, a_deg2, a_bag, a_bsql) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)", True,
-                         RAPOR_ID, CInt(R("a_sira")), Val(R("a_tur") & ""), If(R("a_sanal") Is DBNull.Value OrElse R("a_sanal") = False, 0, 1),
+                         RAPOR_ID, CInt(R("a_sira")), Math.Max(C_TUR.Items.IndexOf(R("a_tur") & ""), 0), If(R("a_sanal") Is DBNull.Value OrElse R("a_sanal") = False, 0, 1),
                          Trim(R("a_adi") & ""), R("a_kos") & "", R("a_deg1") & "", R("a_deg2") & "", R("a_bag") & "", R("a_bsql") & "") = False Then
                 MKUTU("Kriterler Kaydedilirken Hata Oluştu.", "T", "Hata")
                 Exit Sub

@@ -13,6 +13,7 @@ Namespace FastReport.Design.StandardDesigner
         Public ReadOnly Ozellikler As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = True,
             .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
         Public ReadOnly KaydetDugmesi As New ToolStripButton("Kaydet")
+        Public ReadOnly KapatDugmesi As New ToolStripButton("Kapat")
         Private _report As FastReport.Report
         Private _yukleniyor As Boolean
 
@@ -28,9 +29,11 @@ Namespace FastReport.Design.StandardDesigner
             Bolme.Panel1.Controls.Add(Agac)
             Bolme.Panel2.Controls.Add(Ozellikler)
             Arac.Items.Add(KaydetDugmesi)
+            Arac.Items.Add(KapatDugmesi)
             Controls.Add(Bolme)
             Controls.Add(Arac)
             AddHandler KaydetDugmesi.Click, Sub() Kaydet()
+            AddHandler KapatDugmesi.Click, Sub() If FindForm() IsNot Nothing Then FindForm().Close()
             AddHandler Agac.AfterSelect, Sub() OzellikleriGoster()
             AddHandler Ozellikler.CellValueChanged, AddressOf Ozellikler_CellValueChanged
             AddHandler Ozellikler.CellBeginEdit, AddressOf Ozellikler_CellBeginEdit
@@ -103,6 +106,11 @@ Namespace FastReport.Design.StandardDesigner
             Ozellikler.EndEdit()
             _report.Save(_report.FileName)
             RaiseEvent ReportSaved()
+        End Sub
+
+        Protected Overrides Sub OnLoad(e As EventArgs)
+            MyBase.OnLoad(e)
+            Bolme.SplitterDistance = Math.Max(150, Math.Min(320, Width \ 3))
         End Sub
 
         Protected Overrides Sub OnParentChanged(e As EventArgs)

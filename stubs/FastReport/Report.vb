@@ -152,7 +152,7 @@ Namespace FastReport
         ''' <summary>Opens the designer window for this report; True when the report was changed.</summary>
         Public Function Design() As Boolean
             If _belge Is Nothing Then Throw New InvalidOperationException("No report loaded.")
-            Using f As New Form With {.Text = "Rapor Tasarımı - " & FileName, .Size = New Size(900, 650)}
+            Using f As New Form With {.Text = "Rapor Tasarımı - " & FileName, .Size = New Size(900, 650), .StartPosition = FormStartPosition.CenterScreen}
                 Dim d As New FastReport.Design.StandardDesigner.DesignerControl With {.Dock = DockStyle.Fill, .AskSave = True}
                 f.Controls.Add(d)
                 d.Report = Me

@@ -1,7 +1,7 @@
 -- POS-SYS base schema: the tables the program reads and writes but never creates itself
 -- (inventory/schema.md sections 1.3-1.6: the ERP's firm tables {tfrm}..., its period tables {tper}...,
 -- the shared tbl_... tables, and the price-list tables {tfrm}flistem/flisted with the columns no DDL in
--- the program declares, a_c_id and a_a_id). Column types follow the program's own DDL where it has one
+-- the program declares, a_c_id). Column types follow the program's own DDL where it has one
 -- and the values the program writes otherwise. Run at every start before genel.db_create, on SQLite, with
 -- {tfrm}/{tper} replaced by KUL.tfrm/KUL.tper; every statement is CREATE ... IF NOT EXISTS.
 
@@ -29,7 +29,6 @@ CREATE TABLE IF NOT EXISTS {tfrm}flistem (
 );
 
 CREATE TABLE IF NOT EXISTS {tfrm}flisted (
-  a_a_id int,
   a_afiyat float DEFAULT 0,
   a_cdate smalldatetime,
   a_ctime smalldatetime,
@@ -196,9 +195,11 @@ CREATE TABLE IF NOT EXISTS {tfrm}stok (
 CREATE TABLE IF NOT EXISTS {tfrm}cari (
   a_aadi nvarchar(100) COLLATE Turkish_CI_AS,
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
+  a_alacak float,
   a_bakiye float,
   a_bakiyetur nvarchar(100) COLLATE Turkish_CI_AS,
   a_barkod nvarchar(100) COLLATE Turkish_CI_AS,
+  a_borc float,
   a_cdate smalldatetime,
   a_fadres1 nvarchar(100) COLLATE Turkish_CI_AS,
   a_fadres2 nvarchar(100) COLLATE Turkish_CI_AS,
@@ -245,11 +246,17 @@ CREATE TABLE IF NOT EXISTS {tfrm}ambar (
 
 CREATE TABLE IF NOT EXISTS {tfrm}kasa (
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
+  a_alacak float,
+  a_bakiye float,
+  a_borc float,
   a_id int
 );
 
 CREATE TABLE IF NOT EXISTS {tfrm}banka (
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
+  a_alacak float,
+  a_bakiye float,
+  a_borc float,
   a_id int,
   a_kod nvarchar(100) COLLATE Turkish_CI_AS,
   a_sadi nvarchar(100) COLLATE Turkish_CI_AS,
@@ -671,19 +678,35 @@ CREATE TABLE IF NOT EXISTS {tper}faturakapat (
 );
 
 CREATE TABLE IF NOT EXISTS {tper}nakitgc (
+  a_ack nvarchar(255) COLLATE Turkish_CI_AS,
   a_banka_id int,
+  a_belgeno nvarchar(100) COLLATE Turkish_CI_AS,
   a_cari_id int,
+  a_cekimtaksit int,
+  a_cekimturu nvarchar(100) COLLATE Turkish_CI_AS,
   a_id int,
+  a_islemno nvarchar(100) COLLATE Turkish_CI_AS,
   a_kasa_id int,
   a_kkt_mas int,
   a_mebla float,
   a_personel_id int,
   a_ref_id int,
+  a_sube_id int,
   a_tarih smalldatetime,
   a_tur int,
+  a_vadetarihi smalldatetime,
   a_yer nvarchar(100) COLLATE Turkish_CI_AS,
   a_yerid int,
   a_yertur int
+);
+
+-- Stock by depot, kept by the eyaz stand-in's BG.depo_stok_miktar.
+CREATE TABLE IF NOT EXISTS {tfrm}ambarstok (
+  a_ambar_id int,
+  a_stok_id int,
+  a_giren float,
+  a_cikan float,
+  a_kalan float
 );
 
 CREATE TABLE IF NOT EXISTS {tper}maxid (
@@ -691,6 +714,16 @@ CREATE TABLE IF NOT EXISTS {tper}maxid (
   a_gc nvarchar(100) COLLATE Turkish_CI_AS,
   a_id int
 );
+
+-- The movement types the posting writes: a_gc is a voucher's direction (G in, C out), a_deger a
+-- stock document's (+1 in, -1 out).
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 10, 'C', -1 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 10);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 12, 'G', 1 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 12);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 88, 'G', 1 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 88);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 28, 'C', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 28);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 29, 'G', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 29);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 30, 'C', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 30);
+INSERT INTO {tper}maxid (a_id, a_gc, a_deger) SELECT 65, 'G', 0 WHERE NOT EXISTS (SELECT 1 FROM {tper}maxid WHERE a_id = 65);
 
 CREATE TABLE IF NOT EXISTS {tper}idefter (
   a_tur nvarchar(255) COLLATE Turkish_CI_AS
@@ -779,11 +812,6 @@ CREATE TABLE IF NOT EXISTS tbl_fatklm (
   a_user int
 );
 
-CREATE TABLE IF NOT EXISTS tbl_gstok (
-  a_id int,
-  a_sira int
-);
-
 CREATE TABLE IF NOT EXISTS TBL_FR_RAPOR (
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
   a_fadi nvarchar(100) COLLATE Turkish_CI_AS,
@@ -823,3 +851,22 @@ CREATE TABLE IF NOT EXISTS TBL_FR_SINIF (
   a_adi nvarchar(100) COLLATE Turkish_CI_AS,
   a_id int
 );
+
+-- Report set-up rows nothing in the program writes (rep). The report server row that FR_Goster, Fr_Rapor
+-- and Fr_rapor_Sec read first: a_rapyol is the report folder Raporlar beside the exe (the start makes the
+-- exe's folder current); the table is the one genel.db_create makes, created here first to hold the row.
+-- The report classes TBL_FR_SINIF that Fr_Rapor files reports under and Fr_rapor_Sec lists by.
+CREATE TABLE IF NOT EXISTS tbl_psraserver (
+  a_ip char(20) NOT NULL,
+  a_user char(10),
+  a_pas char(50),
+  a_dataname char(50),
+  a_rapyol nvarchar(200)
+);
+
+INSERT INTO tbl_psraserver (a_ip, a_user, a_pas, a_dataname, a_rapyol)
+SELECT '127.0.0.1', 'sa', '', 'eyaz', 'Raporlar\' WHERE NOT EXISTS (SELECT * FROM tbl_psraserver);
+
+INSERT INTO TBL_FR_SINIF (a_id, a_adi)
+SELECT 1, 'Genel' UNION ALL SELECT 2, 'Stok' UNION ALL SELECT 3, 'Cari' UNION ALL SELECT 4, 'Cihaz'
+EXCEPT SELECT a_id, a_adi FROM TBL_FR_SINIF;

@@ -281,7 +281,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
     ''' raises RowCellStyle with this view as sender.
     ''' </summary>
     Public Class GridView
-        Public WithEvents Grid As New System.Windows.Forms.DataGridView
+        Public WithEvents Grid As New GridIzgara
         Private ReadOnly _Columns As DevExpress.XtraGrid.Columns.GridColumnCollection
         Private ReadOnly _OptionsView As New DevExpress.XtraGrid.Views.Grid.GridOptionsView
         Private ReadOnly _OptionsSelection As DevExpress.XtraGrid.Views.Grid.GridOptionsSelection
@@ -290,6 +290,33 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Event RowCellStyle(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowCellStyleEventArgs)
         Public Event KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
         Public Event DoubleClick(sender As Object, e As EventArgs)
+
+        ''' <summary>The DataGridView underneath. Enter and Escape on the grid (not in a cell editor) go to the
+        ''' view's KeyDown, as a DevExpress grid raises them, instead of moving to the next row.</summary>
+        Public Class GridIzgara
+            Inherits System.Windows.Forms.DataGridView
+            Friend Event TusBasildi(e As System.Windows.Forms.KeyEventArgs)
+            Protected Overrides Function ProcessDialogKey(keyData As System.Windows.Forms.Keys) As Boolean
+                Dim k = keyData And System.Windows.Forms.Keys.KeyCode
+                If Not IsCurrentCellInEditMode AndAlso (k = System.Windows.Forms.Keys.Enter OrElse k = System.Windows.Forms.Keys.Escape) Then
+                    RaiseEvent TusBasildi(New System.Windows.Forms.KeyEventArgs(keyData))
+                    Return True
+                End If
+                Return MyBase.ProcessDialogKey(keyData)
+            End Function
+            Protected Overrides Sub OnKeyDown(e As System.Windows.Forms.KeyEventArgs)
+                If Not IsCurrentCellInEditMode AndAlso (e.KeyCode = System.Windows.Forms.Keys.Enter OrElse e.KeyCode = System.Windows.Forms.Keys.Escape) Then
+                    RaiseEvent TusBasildi(e)
+                    e.Handled = True
+                    Exit Sub
+                End If
+                MyBase.OnKeyDown(e)
+            End Sub
+        End Class
+
+        Private Sub Grid_TusBasildi(e As System.Windows.Forms.KeyEventArgs) Handles Grid.TusBasildi
+            RaiseEvent KeyDown(Me, e)
+        End Sub
 
         Public Sub New()
             Grid.AllowUserToAddRows = False

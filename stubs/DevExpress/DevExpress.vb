@@ -312,6 +312,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 End If
                 MyBase.OnKeyDown(e)
             End Sub
+            ''' <summary>A click gives the grid the keyboard (Mono's DataGridView does not take focus on a click).</summary>
+            Protected Overrides Sub OnMouseDown(e As System.Windows.Forms.MouseEventArgs)
+                If Not ContainsFocus Then Focus()
+                MyBase.OnMouseDown(e)
+            End Sub
         End Class
 
         Private Sub Grid_TusBasildi(e As System.Windows.Forms.KeyEventArgs) Handles Grid.TusBasildi

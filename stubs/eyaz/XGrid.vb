@@ -160,6 +160,11 @@ Namespace eyaz
             Kuruluyor = False
         End Sub
 
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Izg.Focus()
+        End Sub
+
         Private Function FormAdi() As String
             Dim f = FindForm()
             Return If(f Is Nothing, "", f.Name)

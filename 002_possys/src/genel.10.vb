@@ -41,9 +41,8 @@ Partial Module genel
         Dim BK_ID As Long = 0
 
         TUR = 12
-        ' Type 12 and this ID are shared by every header, line, account, stock and settlement row
-        ' written below.
-        ID = TSAY.MAX_FIS_SCFAT(TUR, 1)
+        ' Type 12 and the receipt's ID (taken in the loop below) are shared by every header, line,
+        ' account, stock and settlement row written for that receipt.
 
         B = ""
         B = "SELECT a_id, a_kod, a_adi, a_chztur, a_magaza, a_depo, a_port, a_hiz, a_limtut, a_cklas, a_vklas, a_carid, a_kasid, "
@@ -68,6 +67,7 @@ Partial Module genel
         If DT_ENTEGRE.Rows.Count = 0 Then Exit Sub
 
         For L = 0 To DT_ENTEGRE.Rows.Count - 1
+            ID = TSAY.MAX_FIS_SCFAT(TUR, 1)
             B = ""
             B = "INSERT INTO " & KUL.tper & "stkcmas"
             B = B & " (a_tur, a_id, a_kod, a_bno, a_ack, a_tarih, a_cari_id, a_ambar_id, a_giskonto, a_isktop, a_kdvtop, a_tuttop, a_cuser, a_cdate, a_ctime, a_muser, a_mdate, a_mtime, a_bloke, a_kesin, a_fcari, a_fadres1, a_fadres2, a_fvno, a_fvda, a_ka, a_irsaliye, a_irsaliyetar, a_vadetarihi, a_fattur, a_katur, a_kayer, a_taksay, a_dkatur, a_dkayer, a_dtaksay, a_harpuan, a_kdvtevora, a_kdvtevtut, a_otvtop, a_kdvyuv, a_sube_id) "

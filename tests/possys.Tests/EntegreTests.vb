@@ -116,15 +116,17 @@ Public Class EntegreTests
         Fis("10:10", "FIS", "200", {{"111", 1, 10, "SAT"}}, {{"NAK", "0", 10, 0}})
         Fis("10:20", "FAT", "C2", {{"222", 1, 5, "SAT"}}, {{"NAK", "0", 5, 0}})
         Fis("10:30", "IADE FAT", "", {{"111", 1, 10, "ISAT"}}, {{"INAK", "0", 10, 0}})
+        Fis("10:35", "IADE FAT", "", {{"222", 1, 5, "ISAT"}}, {{"INAK", "0", 5, 0}})
         Fis("10:40", "GPS", "C2", {{"222", 4, 1, "GAL"}}, {{"NAK", "0", 4, 0}})
         Entegre_Et(True)
         Assert.Equal(4.0, Deger("SELECT COUNT(*) AS d FROM " & KUL.tper & "stkcmas WHERE a_tur = 10"))
-        Assert.Equal(1.0, Deger("SELECT COUNT(*) AS d FROM " & KUL.tper & "stkcmas WHERE a_tur = 12"))
+        ' Each return receipt is its own return invoice.
+        Assert.Equal(2.0, Deger("SELECT COUNT(DISTINCT a_id) AS d FROM " & KUL.tper & "stkcmas WHERE a_tur = 12"))
         Assert.Equal(1.0, Deger("SELECT COUNT(*) AS d FROM " & KUL.tper & "stkgmas WHERE a_tur = 88"))
         ' The card sale in 3 installments is one bank voucher row an installment.
         Assert.Equal(3.0, Deger("SELECT COUNT(*) AS d FROM " & KUL.tper & "nakitgc WHERE a_tur = 65"))
         Assert.Equal(-1.0, Deger("SELECT a_kalan AS d FROM " & KUL.tfrm & "stok WHERE a_id = 1"))
-        Assert.Equal(1.0, Deger("SELECT a_kalan AS d FROM " & KUL.tfrm & "stok WHERE a_id = 2"))
+        Assert.Equal(2.0, Deger("SELECT a_kalan AS d FROM " & KUL.tfrm & "stok WHERE a_id = 2"))
         Assert.Equal(0.0, Deger("SELECT COUNT(*) AS d FROM " & KUL.tfrm & "sys_hrmas WHERE a_entegre = 'H'"))
 
         Dim I As New Kasa_Ent_Ipt

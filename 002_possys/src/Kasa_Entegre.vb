@@ -689,7 +689,7 @@ Public Class Kasa_Entegre
             trh = CDate(recid)
 
             For i = 0 To DGV2.Rows.Count - 1
-
+                sql = ""
                 ' Both modes share Entegre_Et_Fis_Cari, Entegre_Et_Fat and Entegre_Et_GPS. Only
                 ' the slip and return routines differ between "G" and "T".
                 If ETipi = "G" Then

@@ -41,14 +41,14 @@ Public Class EntegreTests
     End Function
 
     ' Finds the device, puts it on the work list and posts the day ("G" bulk, "T" one to one).
-    Private Function Entegre_Et(birebir As Boolean) As Kasa_Entegre
+    Private Function Entegre_Et(birebir As Boolean, Optional bitis As String = TAR) As Kasa_Entegre
         Dim F As New Kasa_Entegre
         F.Show()
         F.Button4.PerformClick()
         F.DGV1.Rows(0).Selected = True
         F.Button5.PerformClick()
         F.TbTarih1.TextBox1.Text = TAR
-        F.TbTarih2.TextBox1.Text = TAR
+        F.TbTarih2.TextBox1.Text = bitis
         F.RB_1to1.Checked = birebir
         F.RB_1To2.Checked = Not birebir
         F.Button2.PerformClick()
@@ -67,8 +67,9 @@ Public Class EntegreTests
     Public Sub Bulk_posting_makes_one_invoice_with_cash_and_card_vouchers_and_cancelling_restores_every_balance()
         Fis("10:00", "FIS", "", {{"111", 3, 11.8, "SAT"}, {"222", 1, 5, "SAT"}, {"222", 1, 5, "IPT"}}, {{"NAK", "0", 20.4, 0}})
         Fis("11:00", "FIS", "K", {{"111", 1, 11.8, "SAT"}, {"999", 1, 2, "SAT"}}, {{"KRD", "1", 13.8, 0}})
-        Dim F = Entegre_Et(False)
-        Assert.Contains("999", F.TextBox1.Text)
+        ' Two days: the unknown barcode of the first is reported once, not again for the second.
+        Dim F = Entegre_Et(False, "16.12.2026")
+        Assert.Equal(1, Split(F.TextBox1.Text, "999").Length - 1)
         ' The summary (device row and totals row) and the drill-down of the device, by type.
         F.ComboBox5.SelectedIndex = 2
         F.Button1.PerformClick()

@@ -64,6 +64,8 @@ Public Module Baslangic
         Dim Metin As String = IO.File.ReadAllText(Dosya)
         Metin = Text.RegularExpressions.Regex.Replace(Metin, "^\s*--.*$", "", Text.RegularExpressions.RegexOptions.Multiline)
         Metin = Metin.Replace("{tfrm}", KUL.tfrm).Replace("{tper}", KUL.tper)
+        ' {exe}: the exe's folder (the report folder row is seeded under it; Mono maps backslashes in absolute paths only).
+        Metin = Metin.Replace("{exe}", AppDomain.CurrentDomain.BaseDirectory)
         For Each Komut As String In Text.RegularExpressions.Regex.Split(Metin, ";\s*(?:\r?\n|$)")
             If Trim(Komut) <> "" Then SQL_KOS(Komut, True)
         Next

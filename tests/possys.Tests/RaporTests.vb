@@ -30,6 +30,10 @@ Public Class RaporTests
             acik.Dispose()
         Next
         MesajKutusu.Sifirla()
+        Try
+            IO.Directory.Delete(RYOL, True)
+        Catch
+        End Try
     End Sub
 
     ''' <summary>Runs a form's private event handler as the click/load would.</summary>

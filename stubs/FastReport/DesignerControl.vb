@@ -6,6 +6,7 @@ Imports System.Xml
 Namespace FastReport.Design.StandardDesigner
     Public Class DesignerControl
         Inherits UserControl
+        Implements System.ComponentModel.ISupportInitialize
 
         Private ReadOnly Arac As New ToolStrip With {.Dock = DockStyle.Top}
         Private ReadOnly Bolme As New SplitContainer With {.Dock = DockStyle.Fill, .SplitterDistance = 250}
@@ -106,6 +107,12 @@ Namespace FastReport.Design.StandardDesigner
             Ozellikler.EndEdit()
             _report.Save(_report.FileName)
             RaiseEvent ReportSaved()
+        End Sub
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
         Protected Overrides Sub OnLoad(e As EventArgs)

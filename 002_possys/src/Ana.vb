@@ -26,6 +26,7 @@ Public Class Ana
         Ekle(MnSistem, "Bağlantı Ayarları", Function() New A_BAGLANTI)
         ' --- cihaz
         ' --- fliste
+        Ekle(MnTanim, "Fiyat Listeleri", Function() New FListe)
         ' --- pick
         ' --- rep
         Ekle(MnRapor, "Kayıtlı Raporlar", Function() New Fr_Rapor)
@@ -42,8 +43,13 @@ Public Class Ana
                                                                  If TBL <> "" Then genel.INFO_GORSER(TBL, If(TUR = "", "K", "H"), Val(TUR), Val(InputBox("Kayıt No (a_id)", "Kayıt Bilgisi", "1")))
                                                              End Sub)
         ' --- imp
+        Ekle(MnIslem, "Kasa Hareketlerini Al", Function() New Hareket_Al)
+        Ekle(MnIslem, "Kasa Satış / Tahsilat Hareketleri", Function() New Kasa_Hareket)
         ' --- veri
+        Ekle(MnIslem, "Cihazlara Veri Gönder", Function() New Veri_Yolla)
         ' --- ent
+        Ekle(MnIslem, "Kasa Hareketleri Entegrasyonu", Function() New Kasa_Entegre)
+        Ekle(MnIslem, "Entegrasyon İptali", Function() New Kasa_Ent_Ipt)
         ' --- lic
     End Sub
 

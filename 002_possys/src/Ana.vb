@@ -10,15 +10,6 @@ Public Class Ana
     Public Sub New()
         InitializeComponent()
         Menuleri_Kur()
-        AddHandler Application.Idle, AddressOf Modal_Sonrasi
-    End Sub
-
-    ''' <summary>
-    ''' Mono leaves this window disabled when a modal dialog is disposed while shown instead of closed
-    ''' (A_INFO's and Fr_rapor_Sec's Kapat do that); it is enabled again once no modal dialog is up.
-    ''' </summary>
-    Private Sub Modal_Sonrasi(sender As Object, e As EventArgs)
-        If Not Enabled AndAlso Not IsDisposed AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal AndAlso f.Visible) Then Enabled = True
     End Sub
 
     Private Sub Menuleri_Kur()

@@ -7,7 +7,8 @@
 ' form would stay disabled for good (and code that tests a control's Enabled, like FListe's grid with
 ' Button7.Enabled, would ignore the pick).
 ' ModalUyum.Kur(), called once on the UI thread at start, watches the open forms on Application.Idle;
-' when a modal dialog is hidden, the forms its ShowDialog disabled are enabled again. On .NET the private
+' when a modal dialog is hidden, or disposed while shown (A_INFO's and Fr_rapor_Sec's Kapat), the forms
+' its ShowDialog disabled are enabled again. On .NET the private
 ' list does not exist and Kur does nothing.
 Imports System.Reflection
 
@@ -27,14 +28,17 @@ Namespace eyaz
             For Each F As Form In Application.OpenForms
                 If F.Modal AndAlso Izlenen.Add(F) Then
                     AddHandler F.VisibleChanged, AddressOf Gorunurluk
-                    AddHandler F.Disposed, Sub() Izlenen.Remove(F)
+                    AddHandler F.Disposed, Sub()
+                                               Izlenen.Remove(F)
+                                               Gorunurluk(F, EventArgs.Empty)
+                                           End Sub
                 End If
             Next
         End Sub
 
         Private Sub Gorunurluk(sender As Object, e As EventArgs)
             Dim F = DirectCast(sender, Form)
-            If F.Visible Then Exit Sub
+            If F.Visible AndAlso Not F.IsDisposed Then Exit Sub
             Dim Kapali = TryCast(Liste.GetValue(F), ArrayList)
             If Kapali Is Nothing Then Exit Sub
             For Each D As Form In Kapali

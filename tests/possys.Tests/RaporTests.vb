@@ -20,9 +20,8 @@ Public Class RaporTests
         MesajKutusu.TestModu = True
         ' Reports open as MDI children of the main window, which must be up for them to load.
         If Not genel.F_ANA.Visible Then genel.F_ANA.Show()
-        ' A dialog disposed while shown leaves Ana disabled under Mono; Ana enables itself again when its
-        ' message loop goes idle, and no loop runs between tests.
-        genel.F_ANA.Enabled = True
+        ' The start's Mono glue: a dialog disposed while shown (A_INFO, Fr_rapor_Sec) leaves Ana enabled.
+        ModalUyum.Kur()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

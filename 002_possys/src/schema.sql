@@ -756,6 +756,10 @@ CREATE TABLE IF NOT EXISTS tbl_user (
   a_tur int
 );
 
+-- The session's user (eyaz.ini KOD=1) as the sign-in suite would have it: record info names it, and
+-- it may change form properties (a_frmdiz).
+INSERT INTO tbl_user (a_id, a_kod, a_adi, a_frmdiz, a_perid, a_tur) SELECT 1, 'ADMIN', 'Yönetici', 'Evet', 1, 0 WHERE NOT EXISTS (SELECT 1 FROM tbl_user WHERE a_id = 1);
+
 CREATE TABLE IF NOT EXISTS tbl_user_not (
   a_id int,
   a_not nvarchar(100) COLLATE Turkish_CI_AS,

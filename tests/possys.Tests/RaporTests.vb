@@ -377,11 +377,10 @@ Public Class RaporTests
         Assert.Equal({"S1", "S2"}, veri(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("a_kod"))).OrderBy(Function(k) k))
     End Sub
 
-    ' 1.16: a control changed in Ozellik is shown at once and saved for the user; Ana applies it when it
+    ' 1.16: a control changed in Ozellik (the session's user may, by the schema) is shown at once and saved for the user; Ana applies it when it
     ' opens the form again; "İlk Değerlere Dön" removes it.
     <Fact>
     Public Sub Form_properties_change_save_apply_on_open_and_reset()
-        SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi, a_frmdiz) VALUES (" & Val(KUL.KOD) & ", 'U1', 'Ali', 'Evet')", False)
         Dim hedef As New Fr_tur
         genel.F_ANA.Ac(hedef)
         Dim oz As New Ozellik With {.F = hedef}
@@ -407,7 +406,6 @@ Public Class RaporTests
     ' 1.2: record info (genel.INFO_GORSER) shows who created and who last changed a card.
     <Fact>
     Public Sub Record_info_shows_creator_and_last_changer()
-        SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi) VALUES (1, 'U1', 'Ali')", False)
         SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi) VALUES (2, 'U2', 'Veli')", False)
         SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_cuser, a_cdate, a_ctime, a_muser, a_mdate, a_mtime) VALUES (5, 'S5', 1, '2024-03-05', '2024-03-05 10:15:00', 2, '2024-03-06', '2024-03-06 11:20:00')", False)
         Dim gorulen As String = ""
@@ -417,6 +415,6 @@ Public Class RaporTests
                     Tikla(a, "Button2_Click")
                 End Sub)
         genel.INFO_GORSER(KUL.tfrm & "stok", "K", 0, 5)
-        Assert.Equal("U1|Ali|05.03.2024| 10:15:00|Veli|06.03.2024| 11:20:00", gorulen)
+        Assert.Equal("ADMIN|Yönetici|05.03.2024| 10:15:00|Veli|06.03.2024| 11:20:00", gorulen)
     End Sub
 End Class

@@ -10,7 +10,7 @@ Partial Public Class Cihaz
     ''' the same source on one form share a currency position, so a shared table would make picking
     ''' in one list move the other.
     ''' </summary>
-    Private Sub Cihaz_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cihaz_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim SQL As String = ""
 
         Dim TCIHTUR As New DataTable
@@ -420,14 +420,14 @@ Partial Public Class Cihaz
     ''' Enter moves on from ComboBox1 to ComboBox4 and then to Button1. Handled keeps the key from
     ''' being processed further.
     ''' </summary>
-    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Enter) Then
             e.Handled = True
             ComboBox4.Focus()
         End If
     End Sub
 
-    Private Sub ComboBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox4.KeyPress
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Enter) Then
             e.Handled = True
             Button1.Focus()

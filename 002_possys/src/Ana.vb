@@ -16,6 +16,7 @@ Public Class Ana
         ' --- core
         Ekle(MnSistem, "Bağlantı Ayarları", Function() New A_BAGLANTI)
         ' --- cihaz
+        Ekle(MnTanim, "Cihaz Tanımları", Function() My.Forms.Cihaz)
         ' --- fliste
         ' --- pick
         ' --- rep

@@ -158,7 +158,7 @@ Partial Class Cihaz
         '
         Me.TabPage1.Location = New System.Drawing.Point(4, 22)
         Me.TabPage1.Name = "TabPage1"
-        Me.TabPage1.Size = New System.Drawing.Size(1092, 674)
+        Me.TabPage1.Size = New System.Drawing.Size(982, 604)
         Me.TabPage1.TabIndex = 0
         Me.TabPage1.Text = "Cihaz Listesi"
         Me.TabPage1.Controls.Add(Me.Label1)
@@ -185,7 +185,7 @@ Partial Class Cihaz
         '
         Me.TabPage2.Location = New System.Drawing.Point(4, 22)
         Me.TabPage2.Name = "TabPage2"
-        Me.TabPage2.Size = New System.Drawing.Size(1092, 674)
+        Me.TabPage2.Size = New System.Drawing.Size(982, 604)
         Me.TabPage2.TabIndex = 1
         Me.TabPage2.Text = "Cihaz Tanımı"
         Me.TabPage2.Controls.Add(Me.L_KKON)
@@ -275,7 +275,7 @@ Partial Class Cihaz
         '
         Me.Label3.Location = New System.Drawing.Point(360, 8)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(170, 18)
+        Me.Label3.Size = New System.Drawing.Size(150, 18)
         Me.Label3.Text = "Şube"
         '
         'ComboBox3
@@ -283,27 +283,27 @@ Partial Class Cihaz
         Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox3.Location = New System.Drawing.Point(360, 28)
         Me.ComboBox3.Name = "ComboBox3"
-        Me.ComboBox3.Size = New System.Drawing.Size(170, 21)
+        Me.ComboBox3.Size = New System.Drawing.Size(150, 21)
         Me.ComboBox3.TabIndex = 3
         '
         'Label4
         '
-        Me.Label4.Location = New System.Drawing.Point(540, 8)
+        Me.Label4.Location = New System.Drawing.Point(520, 8)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(170, 18)
+        Me.Label4.Size = New System.Drawing.Size(150, 18)
         Me.Label4.Text = "Depo"
         '
         'ComboBox4
         '
         Me.ComboBox4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox4.Location = New System.Drawing.Point(540, 28)
+        Me.ComboBox4.Location = New System.Drawing.Point(520, 28)
         Me.ComboBox4.Name = "ComboBox4"
-        Me.ComboBox4.Size = New System.Drawing.Size(170, 21)
+        Me.ComboBox4.Size = New System.Drawing.Size(150, 21)
         Me.ComboBox4.TabIndex = 4
         '
         'Button1
         '
-        Me.Button1.Location = New System.Drawing.Point(720, 18)
+        Me.Button1.Location = New System.Drawing.Point(680, 18)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(110, 34)
         Me.Button1.TabIndex = 5
@@ -319,13 +319,13 @@ Partial Class Cihaz
         Me.DGV1.AutoGenerateColumns = False
         Me.DGV1.Location = New System.Drawing.Point(10, 62)
         Me.DGV1.Name = "DGV1"
-        Me.DGV1.Size = New System.Drawing.Size(1070, 540)
+        Me.DGV1.Size = New System.Drawing.Size(960, 480)
         Me.DGV1.TabIndex = 6
         '
         'Button2
         '
         Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Location = New System.Drawing.Point(10, 612)
+        Me.Button2.Location = New System.Drawing.Point(10, 552)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(110, 40)
         Me.Button2.TabIndex = 7
@@ -334,7 +334,7 @@ Partial Class Cihaz
         'Button3
         '
         Me.Button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button3.Location = New System.Drawing.Point(130, 612)
+        Me.Button3.Location = New System.Drawing.Point(130, 552)
         Me.Button3.Name = "Button3"
         Me.Button3.Size = New System.Drawing.Size(110, 40)
         Me.Button3.TabIndex = 8
@@ -343,7 +343,7 @@ Partial Class Cihaz
         'Button7
         '
         Me.Button7.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button7.Location = New System.Drawing.Point(250, 612)
+        Me.Button7.Location = New System.Drawing.Point(250, 552)
         Me.Button7.Name = "Button7"
         Me.Button7.Size = New System.Drawing.Size(110, 40)
         Me.Button7.TabIndex = 9
@@ -352,7 +352,7 @@ Partial Class Cihaz
         'Button4
         '
         Me.Button4.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button4.Location = New System.Drawing.Point(370, 612)
+        Me.Button4.Location = New System.Drawing.Point(370, 552)
         Me.Button4.Name = "Button4"
         Me.Button4.Size = New System.Drawing.Size(110, 40)
         Me.Button4.TabIndex = 10
@@ -361,7 +361,7 @@ Partial Class Cihaz
         'Button5
         '
         Me.Button5.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button5.Location = New System.Drawing.Point(490, 612)
+        Me.Button5.Location = New System.Drawing.Point(490, 552)
         Me.Button5.Name = "Button5"
         Me.Button5.Size = New System.Drawing.Size(110, 40)
         Me.Button5.TabIndex = 11
@@ -370,7 +370,7 @@ Partial Class Cihaz
         'Button6
         '
         Me.Button6.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button6.Location = New System.Drawing.Point(610, 612)
+        Me.Button6.Location = New System.Drawing.Point(610, 552)
         Me.Button6.Name = "Button6"
         Me.Button6.Size = New System.Drawing.Size(110, 40)
         Me.Button6.TabIndex = 12
@@ -379,7 +379,7 @@ Partial Class Cihaz
         'Label47
         '
         Me.Label47.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label47.Location = New System.Drawing.Point(880, 624)
+        Me.Label47.Location = New System.Drawing.Point(780, 564)
         Me.Label47.Name = "Label47"
         Me.Label47.Size = New System.Drawing.Size(100, 18)
         Me.Label47.Text = "Kayıt Sayısı :"
@@ -387,7 +387,7 @@ Partial Class Cihaz
         'Label48
         '
         Me.Label48.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label48.Location = New System.Drawing.Point(985, 624)
+        Me.Label48.Location = New System.Drawing.Point(885, 564)
         Me.Label48.Name = "Label48"
         Me.Label48.Size = New System.Drawing.Size(90, 18)
         Me.Label48.Text = "0"
@@ -395,7 +395,7 @@ Partial Class Cihaz
         'V_SQL
         '
         Me.V_SQL.Visible = False
-        Me.V_SQL.Location = New System.Drawing.Point(740, 620)
+        Me.V_SQL.Location = New System.Drawing.Point(740, 560)
         Me.V_SQL.Name = "V_SQL"
         Me.V_SQL.Size = New System.Drawing.Size(100, 20)
         '
@@ -411,35 +411,35 @@ Partial Class Cihaz
         '
         'Label5
         '
-        Me.Label5.Location = New System.Drawing.Point(10, 43)
+        Me.Label5.Location = New System.Drawing.Point(10, 39)
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(150, 18)
         Me.Label5.Text = "Cihaz Nosu"
         '
         'TextBox1
         '
-        Me.TextBox1.Location = New System.Drawing.Point(165, 40)
+        Me.TextBox1.Location = New System.Drawing.Point(165, 36)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(300, 21)
         Me.TextBox1.TabIndex = 13
         '
         'Label6
         '
-        Me.Label6.Location = New System.Drawing.Point(10, 71)
+        Me.Label6.Location = New System.Drawing.Point(10, 64)
         Me.Label6.Name = "Label6"
         Me.Label6.Size = New System.Drawing.Size(150, 18)
         Me.Label6.Text = "Cihaz Adı"
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(165, 68)
+        Me.TextBox2.Location = New System.Drawing.Point(165, 61)
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.Size = New System.Drawing.Size(300, 21)
         Me.TextBox2.TabIndex = 14
         '
         'Label7
         '
-        Me.Label7.Location = New System.Drawing.Point(10, 99)
+        Me.Label7.Location = New System.Drawing.Point(10, 89)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(150, 18)
         Me.Label7.Text = "Cihaz Modeli"
@@ -447,14 +447,14 @@ Partial Class Cihaz
         'ComboBox5
         '
         Me.ComboBox5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox5.Location = New System.Drawing.Point(165, 96)
+        Me.ComboBox5.Location = New System.Drawing.Point(165, 86)
         Me.ComboBox5.Name = "ComboBox5"
         Me.ComboBox5.Size = New System.Drawing.Size(300, 21)
         Me.ComboBox5.TabIndex = 15
         '
         'Label8
         '
-        Me.Label8.Location = New System.Drawing.Point(10, 127)
+        Me.Label8.Location = New System.Drawing.Point(10, 114)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(150, 18)
         Me.Label8.Text = "Şube"
@@ -462,14 +462,14 @@ Partial Class Cihaz
         'ComboBox6
         '
         Me.ComboBox6.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox6.Location = New System.Drawing.Point(165, 124)
+        Me.ComboBox6.Location = New System.Drawing.Point(165, 111)
         Me.ComboBox6.Name = "ComboBox6"
         Me.ComboBox6.Size = New System.Drawing.Size(300, 21)
         Me.ComboBox6.TabIndex = 16
         '
         'Label9
         '
-        Me.Label9.Location = New System.Drawing.Point(10, 155)
+        Me.Label9.Location = New System.Drawing.Point(10, 139)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(150, 18)
         Me.Label9.Text = "Depo"
@@ -477,14 +477,14 @@ Partial Class Cihaz
         'ComboBox7
         '
         Me.ComboBox7.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox7.Location = New System.Drawing.Point(165, 152)
+        Me.ComboBox7.Location = New System.Drawing.Point(165, 136)
         Me.ComboBox7.Name = "ComboBox7"
         Me.ComboBox7.Size = New System.Drawing.Size(300, 21)
         Me.ComboBox7.TabIndex = 17
         '
         'Label10
         '
-        Me.Label10.Location = New System.Drawing.Point(10, 183)
+        Me.Label10.Location = New System.Drawing.Point(10, 164)
         Me.Label10.Name = "Label10"
         Me.Label10.Size = New System.Drawing.Size(150, 18)
         Me.Label10.Text = "Kasa"
@@ -492,28 +492,28 @@ Partial Class Cihaz
         'ComboBox9
         '
         Me.ComboBox9.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox9.Location = New System.Drawing.Point(165, 180)
+        Me.ComboBox9.Location = New System.Drawing.Point(165, 161)
         Me.ComboBox9.Name = "ComboBox9"
         Me.ComboBox9.Size = New System.Drawing.Size(300, 21)
         Me.ComboBox9.TabIndex = 18
         '
         'Label11
         '
-        Me.Label11.Location = New System.Drawing.Point(10, 211)
+        Me.Label11.Location = New System.Drawing.Point(10, 189)
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(150, 18)
         Me.Label11.Text = "Perakende Carisi (F3)"
         '
         'TextBox6
         '
-        Me.TextBox6.Location = New System.Drawing.Point(165, 208)
+        Me.TextBox6.Location = New System.Drawing.Point(165, 186)
         Me.TextBox6.Name = "TextBox6"
         Me.TextBox6.Size = New System.Drawing.Size(100, 21)
         Me.TextBox6.TabIndex = 19
         '
         'Button10
         '
-        Me.Button10.Location = New System.Drawing.Point(269, 207)
+        Me.Button10.Location = New System.Drawing.Point(269, 185)
         Me.Button10.Name = "Button10"
         Me.Button10.Size = New System.Drawing.Size(30, 23)
         Me.Button10.TabIndex = 20
@@ -521,14 +521,14 @@ Partial Class Cihaz
         '
         'Label15
         '
-        Me.Label15.Location = New System.Drawing.Point(305, 211)
+        Me.Label15.Location = New System.Drawing.Point(305, 189)
         Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(215, 18)
+        Me.Label15.Size = New System.Drawing.Size(170, 18)
         Me.Label15.Text = ""
         '
         'Label12
         '
-        Me.Label12.Location = New System.Drawing.Point(10, 239)
+        Me.Label12.Location = New System.Drawing.Point(10, 214)
         Me.Label12.Name = "Label12"
         Me.Label12.Size = New System.Drawing.Size(150, 18)
         Me.Label12.Text = "Port Nosu"
@@ -536,56 +536,56 @@ Partial Class Cihaz
         'ComboBox8
         '
         Me.ComboBox8.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox8.Location = New System.Drawing.Point(165, 236)
+        Me.ComboBox8.Location = New System.Drawing.Point(165, 211)
         Me.ComboBox8.Name = "ComboBox8"
         Me.ComboBox8.Size = New System.Drawing.Size(300, 21)
         Me.ComboBox8.TabIndex = 21
         '
         'Label13
         '
-        Me.Label13.Location = New System.Drawing.Point(10, 267)
+        Me.Label13.Location = New System.Drawing.Point(10, 239)
         Me.Label13.Name = "Label13"
         Me.Label13.Size = New System.Drawing.Size(150, 18)
         Me.Label13.Text = "Port Hızı"
         '
         'TextBox3
         '
-        Me.TextBox3.Location = New System.Drawing.Point(165, 264)
+        Me.TextBox3.Location = New System.Drawing.Point(165, 236)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.Size = New System.Drawing.Size(300, 21)
         Me.TextBox3.TabIndex = 22
         '
         'Label14
         '
-        Me.Label14.Location = New System.Drawing.Point(10, 295)
+        Me.Label14.Location = New System.Drawing.Point(10, 264)
         Me.Label14.Name = "Label14"
         Me.Label14.Size = New System.Drawing.Size(150, 18)
         Me.Label14.Text = "Fiş/Fatura Limit Tutarı"
         '
         'TNsayi1
         '
-        Me.TNsayi1.Location = New System.Drawing.Point(165, 292)
+        Me.TNsayi1.Location = New System.Drawing.Point(165, 261)
         Me.TNsayi1.Name = "TNsayi1"
         Me.TNsayi1.Size = New System.Drawing.Size(300, 22)
         Me.TNsayi1.TabIndex = 23
         '
         'Label16
         '
-        Me.Label16.Location = New System.Drawing.Point(10, 323)
+        Me.Label16.Location = New System.Drawing.Point(10, 289)
         Me.Label16.Name = "Label16"
         Me.Label16.Size = New System.Drawing.Size(150, 18)
         Me.Label16.Text = "Komut Dosyası"
         '
         'TextBox4
         '
-        Me.TextBox4.Location = New System.Drawing.Point(165, 320)
+        Me.TextBox4.Location = New System.Drawing.Point(165, 286)
         Me.TextBox4.Name = "TextBox4"
         Me.TextBox4.Size = New System.Drawing.Size(266, 21)
         Me.TextBox4.TabIndex = 24
         '
         'Button11
         '
-        Me.Button11.Location = New System.Drawing.Point(435, 319)
+        Me.Button11.Location = New System.Drawing.Point(435, 285)
         Me.Button11.Name = "Button11"
         Me.Button11.Size = New System.Drawing.Size(30, 23)
         Me.Button11.TabIndex = 25
@@ -593,21 +593,21 @@ Partial Class Cihaz
         '
         'Label20
         '
-        Me.Label20.Location = New System.Drawing.Point(10, 351)
+        Me.Label20.Location = New System.Drawing.Point(10, 314)
         Me.Label20.Name = "Label20"
         Me.Label20.Size = New System.Drawing.Size(150, 18)
         Me.Label20.Text = "Veri Dosya Klasörü"
         '
         'TextBox5
         '
-        Me.TextBox5.Location = New System.Drawing.Point(165, 348)
+        Me.TextBox5.Location = New System.Drawing.Point(165, 311)
         Me.TextBox5.Name = "TextBox5"
         Me.TextBox5.Size = New System.Drawing.Size(266, 21)
         Me.TextBox5.TabIndex = 26
         '
         'Button12
         '
-        Me.Button12.Location = New System.Drawing.Point(435, 347)
+        Me.Button12.Location = New System.Drawing.Point(435, 310)
         Me.Button12.Name = "Button12"
         Me.Button12.Size = New System.Drawing.Size(30, 23)
         Me.Button12.TabIndex = 27
@@ -615,35 +615,35 @@ Partial Class Cihaz
         '
         'Label27
         '
-        Me.Label27.Location = New System.Drawing.Point(10, 379)
+        Me.Label27.Location = New System.Drawing.Point(10, 339)
         Me.Label27.Name = "Label27"
         Me.Label27.Size = New System.Drawing.Size(150, 18)
         Me.Label27.Text = "Barkod Ön Ek Gramaj"
         '
         'TextBox7
         '
-        Me.TextBox7.Location = New System.Drawing.Point(165, 376)
+        Me.TextBox7.Location = New System.Drawing.Point(165, 336)
         Me.TextBox7.Name = "TextBox7"
         Me.TextBox7.Size = New System.Drawing.Size(300, 21)
         Me.TextBox7.TabIndex = 28
         '
         'Label28
         '
-        Me.Label28.Location = New System.Drawing.Point(10, 407)
+        Me.Label28.Location = New System.Drawing.Point(10, 364)
         Me.Label28.Name = "Label28"
         Me.Label28.Size = New System.Drawing.Size(150, 18)
         Me.Label28.Text = "Barkod Ön Ek Miktar"
         '
         'TextBox8
         '
-        Me.TextBox8.Location = New System.Drawing.Point(165, 404)
+        Me.TextBox8.Location = New System.Drawing.Point(165, 361)
         Me.TextBox8.Name = "TextBox8"
         Me.TextBox8.Size = New System.Drawing.Size(300, 21)
         Me.TextBox8.TabIndex = 29
         '
         'Label29
         '
-        Me.Label29.Location = New System.Drawing.Point(10, 435)
+        Me.Label29.Location = New System.Drawing.Point(10, 389)
         Me.Label29.Name = "Label29"
         Me.Label29.Size = New System.Drawing.Size(150, 18)
         Me.Label29.Text = "Satış Fiyatı"
@@ -651,14 +651,14 @@ Partial Class Cihaz
         'ComboBox20
         '
         Me.ComboBox20.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox20.Location = New System.Drawing.Point(165, 432)
+        Me.ComboBox20.Location = New System.Drawing.Point(165, 386)
         Me.ComboBox20.Name = "ComboBox20"
         Me.ComboBox20.Size = New System.Drawing.Size(300, 21)
         Me.ComboBox20.TabIndex = 30
         '
         'Label30
         '
-        Me.Label30.Location = New System.Drawing.Point(10, 463)
+        Me.Label30.Location = New System.Drawing.Point(10, 414)
         Me.Label30.Name = "Label30"
         Me.Label30.Size = New System.Drawing.Size(150, 18)
         Me.Label30.Text = "Otomatik Entegrasyon"
@@ -666,72 +666,72 @@ Partial Class Cihaz
         'ComboBox21
         '
         Me.ComboBox21.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox21.Location = New System.Drawing.Point(165, 460)
+        Me.ComboBox21.Location = New System.Drawing.Point(165, 411)
         Me.ComboBox21.Name = "ComboBox21"
         Me.ComboBox21.Size = New System.Drawing.Size(300, 21)
         Me.ComboBox21.TabIndex = 31
         '
         'Label31
         '
-        Me.Label31.Location = New System.Drawing.Point(10, 491)
+        Me.Label31.Location = New System.Drawing.Point(10, 439)
         Me.Label31.Name = "Label31"
         Me.Label31.Size = New System.Drawing.Size(150, 18)
         Me.Label31.Text = "Entegrasyon Aralığı"
         '
         'TextBox9
         '
-        Me.TextBox9.Location = New System.Drawing.Point(165, 488)
+        Me.TextBox9.Location = New System.Drawing.Point(165, 436)
         Me.TextBox9.Name = "TextBox9"
         Me.TextBox9.Size = New System.Drawing.Size(300, 21)
         Me.TextBox9.TabIndex = 32
         '
         'Label32
         '
-        Me.Label32.Location = New System.Drawing.Point(10, 519)
+        Me.Label32.Location = New System.Drawing.Point(10, 464)
         Me.Label32.Name = "Label32"
         Me.Label32.Size = New System.Drawing.Size(150, 18)
         Me.Label32.Text = "IP Adresi"
         '
         'TextBox10
         '
-        Me.TextBox10.Location = New System.Drawing.Point(165, 516)
+        Me.TextBox10.Location = New System.Drawing.Point(165, 461)
         Me.TextBox10.Name = "TextBox10"
         Me.TextBox10.Size = New System.Drawing.Size(300, 21)
         Me.TextBox10.TabIndex = 33
         '
         'Label33
         '
-        Me.Label33.Location = New System.Drawing.Point(10, 547)
+        Me.Label33.Location = New System.Drawing.Point(10, 489)
         Me.Label33.Name = "Label33"
         Me.Label33.Size = New System.Drawing.Size(150, 18)
         Me.Label33.Text = "IP Port"
         '
         'TextBox11
         '
-        Me.TextBox11.Location = New System.Drawing.Point(165, 544)
+        Me.TextBox11.Location = New System.Drawing.Point(165, 486)
         Me.TextBox11.Name = "TextBox11"
         Me.TextBox11.Size = New System.Drawing.Size(300, 21)
         Me.TextBox11.TabIndex = 34
         '
         'Label34
         '
-        Me.Label34.Location = New System.Drawing.Point(10, 575)
+        Me.Label34.Location = New System.Drawing.Point(10, 514)
         Me.Label34.Name = "Label34"
         Me.Label34.Size = New System.Drawing.Size(150, 18)
         Me.Label34.Text = "Ek Not"
         '
         'TextBox12
         '
-        Me.TextBox12.Location = New System.Drawing.Point(165, 572)
+        Me.TextBox12.Location = New System.Drawing.Point(165, 511)
         Me.TextBox12.Name = "TextBox12"
         Me.TextBox12.Size = New System.Drawing.Size(300, 21)
         Me.TextBox12.TabIndex = 35
         '
         'TabControl2
         '
-        Me.TabControl2.Location = New System.Drawing.Point(530, 40)
+        Me.TabControl2.Location = New System.Drawing.Point(480, 36)
         Me.TabControl2.Name = "TabControl2"
-        Me.TabControl2.Size = New System.Drawing.Size(550, 330)
+        Me.TabControl2.Size = New System.Drawing.Size(495, 310)
         Me.TabControl2.TabIndex = 36
         Me.TabControl2.Controls.Add(Me.TabPage3)
         Me.TabControl2.Controls.Add(Me.TabPage4)
@@ -740,7 +740,7 @@ Partial Class Cihaz
         '
         Me.TabPage3.Location = New System.Drawing.Point(4, 22)
         Me.TabPage3.Name = "TabPage3"
-        Me.TabPage3.Size = New System.Drawing.Size(542, 304)
+        Me.TabPage3.Size = New System.Drawing.Size(487, 284)
         Me.TabPage3.TabIndex = 0
         Me.TabPage3.Text = "Bankalar 1-10"
         Me.TabPage3.Controls.Add(Me.Label21)
@@ -768,7 +768,7 @@ Partial Class Cihaz
         '
         Me.TabPage4.Location = New System.Drawing.Point(4, 22)
         Me.TabPage4.Name = "TabPage4"
-        Me.TabPage4.Size = New System.Drawing.Size(542, 304)
+        Me.TabPage4.Size = New System.Drawing.Size(487, 284)
         Me.TabPage4.TabIndex = 1
         Me.TabPage4.Text = "Bankalar 11-20"
         Me.TabPage4.Controls.Add(Me.Label35)
@@ -794,7 +794,7 @@ Partial Class Cihaz
         '
         'Label21
         '
-        Me.Label21.Location = New System.Drawing.Point(10, 13)
+        Me.Label21.Location = New System.Drawing.Point(10, 11)
         Me.Label21.Name = "Label21"
         Me.Label21.Size = New System.Drawing.Size(80, 18)
         Me.Label21.Text = "1. Banka"
@@ -802,14 +802,14 @@ Partial Class Cihaz
         'ComboBox10
         '
         Me.ComboBox10.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox10.Location = New System.Drawing.Point(95, 10)
+        Me.ComboBox10.Location = New System.Drawing.Point(90, 8)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox10.TabIndex = 0
         '
         'Label23
         '
-        Me.Label23.Location = New System.Drawing.Point(10, 41)
+        Me.Label23.Location = New System.Drawing.Point(10, 38)
         Me.Label23.Name = "Label23"
         Me.Label23.Size = New System.Drawing.Size(80, 18)
         Me.Label23.Text = "2. Banka"
@@ -817,14 +817,14 @@ Partial Class Cihaz
         'ComboBox11
         '
         Me.ComboBox11.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox11.Location = New System.Drawing.Point(95, 38)
+        Me.ComboBox11.Location = New System.Drawing.Point(90, 35)
         Me.ComboBox11.Name = "ComboBox11"
-        Me.ComboBox11.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox11.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox11.TabIndex = 1
         '
         'Label24
         '
-        Me.Label24.Location = New System.Drawing.Point(10, 69)
+        Me.Label24.Location = New System.Drawing.Point(10, 65)
         Me.Label24.Name = "Label24"
         Me.Label24.Size = New System.Drawing.Size(80, 18)
         Me.Label24.Text = "3. Banka"
@@ -832,14 +832,14 @@ Partial Class Cihaz
         'ComboBox12
         '
         Me.ComboBox12.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox12.Location = New System.Drawing.Point(95, 66)
+        Me.ComboBox12.Location = New System.Drawing.Point(90, 62)
         Me.ComboBox12.Name = "ComboBox12"
-        Me.ComboBox12.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox12.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox12.TabIndex = 2
         '
         'Label25
         '
-        Me.Label25.Location = New System.Drawing.Point(10, 97)
+        Me.Label25.Location = New System.Drawing.Point(10, 92)
         Me.Label25.Name = "Label25"
         Me.Label25.Size = New System.Drawing.Size(80, 18)
         Me.Label25.Text = "4. Banka"
@@ -847,14 +847,14 @@ Partial Class Cihaz
         'ComboBox13
         '
         Me.ComboBox13.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox13.Location = New System.Drawing.Point(95, 94)
+        Me.ComboBox13.Location = New System.Drawing.Point(90, 89)
         Me.ComboBox13.Name = "ComboBox13"
-        Me.ComboBox13.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox13.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox13.TabIndex = 3
         '
         'Label26
         '
-        Me.Label26.Location = New System.Drawing.Point(10, 125)
+        Me.Label26.Location = New System.Drawing.Point(10, 119)
         Me.Label26.Name = "Label26"
         Me.Label26.Size = New System.Drawing.Size(80, 18)
         Me.Label26.Text = "5. Banka"
@@ -862,14 +862,14 @@ Partial Class Cihaz
         'ComboBox14
         '
         Me.ComboBox14.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox14.Location = New System.Drawing.Point(95, 122)
+        Me.ComboBox14.Location = New System.Drawing.Point(90, 116)
         Me.ComboBox14.Name = "ComboBox14"
-        Me.ComboBox14.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox14.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox14.TabIndex = 4
         '
         'Label17
         '
-        Me.Label17.Location = New System.Drawing.Point(10, 153)
+        Me.Label17.Location = New System.Drawing.Point(10, 146)
         Me.Label17.Name = "Label17"
         Me.Label17.Size = New System.Drawing.Size(80, 18)
         Me.Label17.Text = "6. Banka"
@@ -877,14 +877,14 @@ Partial Class Cihaz
         'ComboBox15
         '
         Me.ComboBox15.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox15.Location = New System.Drawing.Point(95, 150)
+        Me.ComboBox15.Location = New System.Drawing.Point(90, 143)
         Me.ComboBox15.Name = "ComboBox15"
-        Me.ComboBox15.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox15.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox15.TabIndex = 5
         '
         'Label18
         '
-        Me.Label18.Location = New System.Drawing.Point(10, 181)
+        Me.Label18.Location = New System.Drawing.Point(10, 173)
         Me.Label18.Name = "Label18"
         Me.Label18.Size = New System.Drawing.Size(80, 18)
         Me.Label18.Text = "7. Banka"
@@ -892,14 +892,14 @@ Partial Class Cihaz
         'ComboBox16
         '
         Me.ComboBox16.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox16.Location = New System.Drawing.Point(95, 178)
+        Me.ComboBox16.Location = New System.Drawing.Point(90, 170)
         Me.ComboBox16.Name = "ComboBox16"
-        Me.ComboBox16.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox16.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox16.TabIndex = 6
         '
         'Label19
         '
-        Me.Label19.Location = New System.Drawing.Point(10, 209)
+        Me.Label19.Location = New System.Drawing.Point(10, 200)
         Me.Label19.Name = "Label19"
         Me.Label19.Size = New System.Drawing.Size(80, 18)
         Me.Label19.Text = "8. Banka"
@@ -907,14 +907,14 @@ Partial Class Cihaz
         'ComboBox17
         '
         Me.ComboBox17.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox17.Location = New System.Drawing.Point(95, 206)
+        Me.ComboBox17.Location = New System.Drawing.Point(90, 197)
         Me.ComboBox17.Name = "ComboBox17"
-        Me.ComboBox17.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox17.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox17.TabIndex = 7
         '
         'Label22
         '
-        Me.Label22.Location = New System.Drawing.Point(10, 237)
+        Me.Label22.Location = New System.Drawing.Point(10, 227)
         Me.Label22.Name = "Label22"
         Me.Label22.Size = New System.Drawing.Size(80, 18)
         Me.Label22.Text = "9. Banka"
@@ -922,14 +922,14 @@ Partial Class Cihaz
         'ComboBox18
         '
         Me.ComboBox18.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox18.Location = New System.Drawing.Point(95, 234)
+        Me.ComboBox18.Location = New System.Drawing.Point(90, 224)
         Me.ComboBox18.Name = "ComboBox18"
-        Me.ComboBox18.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox18.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox18.TabIndex = 8
         '
         'Label45
         '
-        Me.Label45.Location = New System.Drawing.Point(10, 265)
+        Me.Label45.Location = New System.Drawing.Point(10, 254)
         Me.Label45.Name = "Label45"
         Me.Label45.Size = New System.Drawing.Size(80, 18)
         Me.Label45.Text = "10. Banka"
@@ -937,14 +937,14 @@ Partial Class Cihaz
         'ComboBox19
         '
         Me.ComboBox19.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox19.Location = New System.Drawing.Point(95, 262)
+        Me.ComboBox19.Location = New System.Drawing.Point(90, 251)
         Me.ComboBox19.Name = "ComboBox19"
-        Me.ComboBox19.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox19.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox19.TabIndex = 9
         '
         'Label35
         '
-        Me.Label35.Location = New System.Drawing.Point(10, 13)
+        Me.Label35.Location = New System.Drawing.Point(10, 11)
         Me.Label35.Name = "Label35"
         Me.Label35.Size = New System.Drawing.Size(80, 18)
         Me.Label35.Text = "11. Banka"
@@ -952,14 +952,14 @@ Partial Class Cihaz
         'ComboBox22
         '
         Me.ComboBox22.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox22.Location = New System.Drawing.Point(95, 10)
+        Me.ComboBox22.Location = New System.Drawing.Point(90, 8)
         Me.ComboBox22.Name = "ComboBox22"
-        Me.ComboBox22.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox22.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox22.TabIndex = 0
         '
         'Label36
         '
-        Me.Label36.Location = New System.Drawing.Point(10, 41)
+        Me.Label36.Location = New System.Drawing.Point(10, 38)
         Me.Label36.Name = "Label36"
         Me.Label36.Size = New System.Drawing.Size(80, 18)
         Me.Label36.Text = "12. Banka"
@@ -967,14 +967,14 @@ Partial Class Cihaz
         'ComboBox23
         '
         Me.ComboBox23.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox23.Location = New System.Drawing.Point(95, 38)
+        Me.ComboBox23.Location = New System.Drawing.Point(90, 35)
         Me.ComboBox23.Name = "ComboBox23"
-        Me.ComboBox23.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox23.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox23.TabIndex = 1
         '
         'Label37
         '
-        Me.Label37.Location = New System.Drawing.Point(10, 69)
+        Me.Label37.Location = New System.Drawing.Point(10, 65)
         Me.Label37.Name = "Label37"
         Me.Label37.Size = New System.Drawing.Size(80, 18)
         Me.Label37.Text = "13. Banka"
@@ -982,14 +982,14 @@ Partial Class Cihaz
         'ComboBox24
         '
         Me.ComboBox24.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox24.Location = New System.Drawing.Point(95, 66)
+        Me.ComboBox24.Location = New System.Drawing.Point(90, 62)
         Me.ComboBox24.Name = "ComboBox24"
-        Me.ComboBox24.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox24.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox24.TabIndex = 2
         '
         'Label38
         '
-        Me.Label38.Location = New System.Drawing.Point(10, 97)
+        Me.Label38.Location = New System.Drawing.Point(10, 92)
         Me.Label38.Name = "Label38"
         Me.Label38.Size = New System.Drawing.Size(80, 18)
         Me.Label38.Text = "14. Banka"
@@ -997,14 +997,14 @@ Partial Class Cihaz
         'ComboBox25
         '
         Me.ComboBox25.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox25.Location = New System.Drawing.Point(95, 94)
+        Me.ComboBox25.Location = New System.Drawing.Point(90, 89)
         Me.ComboBox25.Name = "ComboBox25"
-        Me.ComboBox25.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox25.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox25.TabIndex = 3
         '
         'Label39
         '
-        Me.Label39.Location = New System.Drawing.Point(10, 125)
+        Me.Label39.Location = New System.Drawing.Point(10, 119)
         Me.Label39.Name = "Label39"
         Me.Label39.Size = New System.Drawing.Size(80, 18)
         Me.Label39.Text = "15. Banka"
@@ -1012,14 +1012,14 @@ Partial Class Cihaz
         'ComboBox26
         '
         Me.ComboBox26.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox26.Location = New System.Drawing.Point(95, 122)
+        Me.ComboBox26.Location = New System.Drawing.Point(90, 116)
         Me.ComboBox26.Name = "ComboBox26"
-        Me.ComboBox26.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox26.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox26.TabIndex = 4
         '
         'Label40
         '
-        Me.Label40.Location = New System.Drawing.Point(10, 153)
+        Me.Label40.Location = New System.Drawing.Point(10, 146)
         Me.Label40.Name = "Label40"
         Me.Label40.Size = New System.Drawing.Size(80, 18)
         Me.Label40.Text = "16. Banka"
@@ -1027,14 +1027,14 @@ Partial Class Cihaz
         'ComboBox27
         '
         Me.ComboBox27.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox27.Location = New System.Drawing.Point(95, 150)
+        Me.ComboBox27.Location = New System.Drawing.Point(90, 143)
         Me.ComboBox27.Name = "ComboBox27"
-        Me.ComboBox27.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox27.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox27.TabIndex = 5
         '
         'Label41
         '
-        Me.Label41.Location = New System.Drawing.Point(10, 181)
+        Me.Label41.Location = New System.Drawing.Point(10, 173)
         Me.Label41.Name = "Label41"
         Me.Label41.Size = New System.Drawing.Size(80, 18)
         Me.Label41.Text = "17. Banka"
@@ -1042,14 +1042,14 @@ Partial Class Cihaz
         'ComboBox28
         '
         Me.ComboBox28.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox28.Location = New System.Drawing.Point(95, 178)
+        Me.ComboBox28.Location = New System.Drawing.Point(90, 170)
         Me.ComboBox28.Name = "ComboBox28"
-        Me.ComboBox28.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox28.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox28.TabIndex = 6
         '
         'Label42
         '
-        Me.Label42.Location = New System.Drawing.Point(10, 209)
+        Me.Label42.Location = New System.Drawing.Point(10, 200)
         Me.Label42.Name = "Label42"
         Me.Label42.Size = New System.Drawing.Size(80, 18)
         Me.Label42.Text = "18. Banka"
@@ -1057,14 +1057,14 @@ Partial Class Cihaz
         'ComboBox29
         '
         Me.ComboBox29.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox29.Location = New System.Drawing.Point(95, 206)
+        Me.ComboBox29.Location = New System.Drawing.Point(90, 197)
         Me.ComboBox29.Name = "ComboBox29"
-        Me.ComboBox29.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox29.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox29.TabIndex = 7
         '
         'Label43
         '
-        Me.Label43.Location = New System.Drawing.Point(10, 237)
+        Me.Label43.Location = New System.Drawing.Point(10, 227)
         Me.Label43.Name = "Label43"
         Me.Label43.Size = New System.Drawing.Size(80, 18)
         Me.Label43.Text = "19. Banka"
@@ -1072,14 +1072,14 @@ Partial Class Cihaz
         'ComboBox30
         '
         Me.ComboBox30.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox30.Location = New System.Drawing.Point(95, 234)
+        Me.ComboBox30.Location = New System.Drawing.Point(90, 224)
         Me.ComboBox30.Name = "ComboBox30"
-        Me.ComboBox30.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox30.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox30.TabIndex = 8
         '
         'Label44
         '
-        Me.Label44.Location = New System.Drawing.Point(10, 265)
+        Me.Label44.Location = New System.Drawing.Point(10, 254)
         Me.Label44.Name = "Label44"
         Me.Label44.Size = New System.Drawing.Size(80, 18)
         Me.Label44.Text = "20. Banka"
@@ -1087,28 +1087,28 @@ Partial Class Cihaz
         'ComboBox31
         '
         Me.ComboBox31.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox31.Location = New System.Drawing.Point(95, 262)
+        Me.ComboBox31.Location = New System.Drawing.Point(90, 251)
         Me.ComboBox31.Name = "ComboBox31"
-        Me.ComboBox31.Size = New System.Drawing.Size(435, 21)
+        Me.ComboBox31.Size = New System.Drawing.Size(385, 21)
         Me.ComboBox31.TabIndex = 9
         '
         'Label46
         '
-        Me.Label46.Location = New System.Drawing.Point(530, 378)
+        Me.Label46.Location = New System.Drawing.Point(480, 352)
         Me.Label46.Name = "Label46"
-        Me.Label46.Size = New System.Drawing.Size(550, 18)
+        Me.Label46.Size = New System.Drawing.Size(495, 18)
         Me.Label46.Text = "KDV Oranı / Kısım Tanımları"
         '
         'TGrid1
         '
-        Me.TGrid1.Location = New System.Drawing.Point(530, 398)
+        Me.TGrid1.Location = New System.Drawing.Point(480, 372)
         Me.TGrid1.Name = "TGrid1"
-        Me.TGrid1.Size = New System.Drawing.Size(550, 204)
+        Me.TGrid1.Size = New System.Drawing.Size(495, 166)
         Me.TGrid1.TabIndex = 37
         '
         'Button9
         '
-        Me.Button9.Location = New System.Drawing.Point(10, 612)
+        Me.Button9.Location = New System.Drawing.Point(10, 552)
         Me.Button9.Name = "Button9"
         Me.Button9.Size = New System.Drawing.Size(110, 40)
         Me.Button9.TabIndex = 38
@@ -1116,7 +1116,7 @@ Partial Class Cihaz
         '
         'Button14
         '
-        Me.Button14.Location = New System.Drawing.Point(130, 612)
+        Me.Button14.Location = New System.Drawing.Point(130, 552)
         Me.Button14.Name = "Button14"
         Me.Button14.Size = New System.Drawing.Size(110, 40)
         Me.Button14.TabIndex = 39
@@ -1124,7 +1124,7 @@ Partial Class Cihaz
         '
         'Button8
         '
-        Me.Button8.Location = New System.Drawing.Point(250, 612)
+        Me.Button8.Location = New System.Drawing.Point(250, 552)
         Me.Button8.Name = "Button8"
         Me.Button8.Size = New System.Drawing.Size(110, 40)
         Me.Button8.TabIndex = 40
@@ -1133,7 +1133,7 @@ Partial Class Cihaz
         'Button13
         '
         Me.Button13.Visible = False
-        Me.Button13.Location = New System.Drawing.Point(370, 612)
+        Me.Button13.Location = New System.Drawing.Point(370, 552)
         Me.Button13.Name = "Button13"
         Me.Button13.Size = New System.Drawing.Size(110, 40)
         Me.Button13.Text = ""
@@ -1142,7 +1142,7 @@ Partial Class Cihaz
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1100, 700)
+        Me.ClientSize = New System.Drawing.Size(990, 630)
         Me.Controls.Add(Me.TabControl1)
         Me.KeyPreview = True
         Me.Name = "Cihaz"

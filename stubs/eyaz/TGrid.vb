@@ -1,7 +1,7 @@
 ' Stand-in for the eyaz library's TGrid control (an editing grid over an unbound DataGridView, DGV), which
 ' cannot be had here. After eyaz_Yukle(form, ...) the grid calls the form's public callbacks by name:
 ' EYAZ_GridEnter(cell) on Enter, EYAZ_GridTusBas(KeyEventArgs, cell) and EYAZ_GridTus(Keys, cell) on other
-' keys, EYAZ_GridHucreYeri(cell) when the current cell moves, EYAZ_GridKirilim(cell) when a cell's value
+' keys, EYAZ_GridHucreYeri(cell) when the current cell moves in the focused grid, EYAZ_GridKirilim(cell) when a cell's value
 ' is changed by the user.
 Namespace eyaz
     Public Class TGrid
@@ -81,7 +81,8 @@ Namespace eyaz
         End Sub
 
         Private Sub DGV_CurrentCellChanged(sender As Object, e As EventArgs) Handles DGV.CurrentCellChanged
-            If DGV.CurrentCell Is Nothing Then Exit Sub
+            ' Only moves made in the grid (it has the focus) are reported: a reload by the form is not one.
+            If DGV.CurrentCell Is Nothing OrElse Not DGV.ContainsFocus Then Exit Sub
             FormCagri.Cagir(Sahip, "EYAZ_GridHucreYeri", DGV.CurrentCell)
         End Sub
 

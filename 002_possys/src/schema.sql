@@ -756,6 +756,10 @@ CREATE TABLE IF NOT EXISTS tbl_user (
   a_tur int
 );
 
+-- The session's user (eyaz.ini KOD=1) as the sign-in suite would have it: record info names it, and
+-- it may change form properties (a_frmdiz).
+INSERT INTO tbl_user (a_id, a_kod, a_adi, a_frmdiz, a_perid, a_tur) SELECT 1, 'ADMIN', 'Yönetici', 'Evet', 1, 0 WHERE NOT EXISTS (SELECT 1 FROM tbl_user WHERE a_id = 1);
+
 CREATE TABLE IF NOT EXISTS tbl_user_not (
   a_id int,
   a_not nvarchar(100) COLLATE Turkish_CI_AS,
@@ -853,8 +857,8 @@ CREATE TABLE IF NOT EXISTS TBL_FR_SINIF (
 );
 
 -- Report set-up rows nothing in the program writes (rep). The report server row that FR_Goster, Fr_Rapor
--- and Fr_rapor_Sec read first: a_rapyol is the report folder Raporlar beside the exe (the start makes the
--- exe's folder current); the table is the one genel.db_create makes, created here first to hold the row.
+-- and Fr_rapor_Sec read first: a_rapyol is the report folder Raporlar beside the exe ({exe}, an absolute
+-- path: the code adds folder names with backslashes, which Mono maps in absolute paths only); the table is the one genel.db_create makes, created here first to hold the row.
 -- The report classes TBL_FR_SINIF that Fr_Rapor files reports under and Fr_rapor_Sec lists by.
 CREATE TABLE IF NOT EXISTS tbl_psraserver (
   a_ip char(20) NOT NULL,
@@ -865,7 +869,7 @@ CREATE TABLE IF NOT EXISTS tbl_psraserver (
 );
 
 INSERT INTO tbl_psraserver (a_ip, a_user, a_pas, a_dataname, a_rapyol)
-SELECT '127.0.0.1', 'sa', '', 'eyaz', 'Raporlar\' WHERE NOT EXISTS (SELECT * FROM tbl_psraserver);
+SELECT '127.0.0.1', 'sa', '', 'eyaz', '{exe}Raporlar/' WHERE NOT EXISTS (SELECT * FROM tbl_psraserver);
 
 INSERT INTO TBL_FR_SINIF (a_id, a_adi)
 SELECT 1, 'Genel' UNION ALL SELECT 2, 'Stok' UNION ALL SELECT 3, 'Cari' UNION ALL SELECT 4, 'Cihaz'

@@ -20,9 +20,8 @@ Public Class RaporTests
         MesajKutusu.TestModu = True
         ' Reports open as MDI children of the main window, which must be up for them to load.
         If Not genel.F_ANA.Visible Then genel.F_ANA.Show()
-        ' A dialog disposed while shown leaves Ana disabled under Mono; Ana enables itself again when its
-        ' message loop goes idle, and no loop runs between tests.
-        genel.F_ANA.Enabled = True
+        ' The start's Mono glue: a dialog disposed while shown (A_INFO, Fr_rapor_Sec) leaves Ana enabled.
+        ModalUyum.Kur()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -30,6 +29,10 @@ Public Class RaporTests
             acik.Dispose()
         Next
         MesajKutusu.Sifirla()
+        Try
+            IO.Directory.Delete(RYOL, True)
+        Catch
+        End Try
     End Sub
 
     ''' <summary>Runs a form's private event handler as the click/load would.</summary>
@@ -374,11 +377,10 @@ Public Class RaporTests
         Assert.Equal({"S1", "S2"}, veri(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("a_kod"))).OrderBy(Function(k) k))
     End Sub
 
-    ' 1.16: a control changed in Ozellik is shown at once and saved for the user; Ana applies it when it
+    ' 1.16: a control changed in Ozellik (the session's user may, by the schema) is shown at once and saved for the user; Ana applies it when it
     ' opens the form again; "İlk Değerlere Dön" removes it.
     <Fact>
     Public Sub Form_properties_change_save_apply_on_open_and_reset()
-        SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi, a_frmdiz) VALUES (" & Val(KUL.KOD) & ", 'U1', 'Ali', 'Evet')", False)
         Dim hedef As New Fr_tur
         genel.F_ANA.Ac(hedef)
         Dim oz As New Ozellik With {.F = hedef}
@@ -404,7 +406,6 @@ Public Class RaporTests
     ' 1.2: record info (genel.INFO_GORSER) shows who created and who last changed a card.
     <Fact>
     Public Sub Record_info_shows_creator_and_last_changer()
-        SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi) VALUES (1, 'U1', 'Ali')", False)
         SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi) VALUES (2, 'U2', 'Veli')", False)
         SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_cuser, a_cdate, a_ctime, a_muser, a_mdate, a_mtime) VALUES (5, 'S5', 1, '2024-03-05', '2024-03-05 10:15:00', 2, '2024-03-06', '2024-03-06 11:20:00')", False)
         Dim gorulen As String = ""
@@ -414,6 +415,6 @@ Public Class RaporTests
                     Tikla(a, "Button2_Click")
                 End Sub)
         genel.INFO_GORSER(KUL.tfrm & "stok", "K", 0, 5)
-        Assert.Equal("U1|Ali|05.03.2024| 10:15:00|Veli|06.03.2024| 11:20:00", gorulen)
+        Assert.Equal("ADMIN|Yönetici|05.03.2024| 10:15:00|Veli|06.03.2024| 11:20:00", gorulen)
     End Sub
 End Class

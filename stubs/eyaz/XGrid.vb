@@ -18,6 +18,7 @@ Namespace eyaz
         Private ReadOnly ButonKolonlari As New List(Of String)
         Private ReadOnly Varsayilanlar As New Dictionary(Of String, String)
         Private Kuruluyor As Boolean = True
+        Private Varsayilan_Yaziliyor As Boolean
         Private _Renk_Tayfi As Boolean
         Private _Secili_Satir As Integer
         Public Property X_RowCount As Integer
@@ -201,7 +202,7 @@ Namespace eyaz
         End Function
 
         Private Sub GridView1_CellValueChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs) Handles GridView1.CellValueChanged
-            If Kuruluyor AndAlso Izg.Rows.Count = 0 Then Exit Sub
+            If Varsayilan_Yaziliyor Then Exit Sub
             RaiseEvent XGrid_CellValueChanged(sender, e)
         End Sub
 
@@ -220,15 +221,14 @@ Namespace eyaz
         ''' <summary>New unbound rows take the columns' default values.</summary>
         Private Sub Izg_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles Izg.RowsAdded
             If Izg.DataSource IsNot Nothing OrElse Varsayilanlar.Count = 0 Then Exit Sub
-            Dim eski = Kuruluyor
-            Kuruluyor = True
+            Varsayilan_Yaziliyor = True
             For r = e.RowIndex To e.RowIndex + e.RowCount - 1
                 For Each kv In Varsayilanlar
                     Dim c = GridView1.ColumnIndex(kv.Key)
                     If c >= 0 AndAlso Izg.Rows(r).Cells(c).Value Is Nothing Then Izg.Rows(r).Cells(c).Value = kv.Value
                 Next
             Next
-            Kuruluyor = eski
+            Varsayilan_Yaziliyor = False
         End Sub
 
         Private Sub Izg_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles Izg.EditingControlShowing

@@ -805,6 +805,9 @@ CREATE TABLE IF NOT EXISTS tbl_arasira (
   a_sira int
 );
 
+-- The stock search's field captions (STOK_Y), in the order of its lists; the captions are the ones it compares.
+INSERT INTO tbl_arasira (a_modul, a_baslik, a_sira) SELECT 'STOK', x.b, x.s FROM (SELECT 'Kodu' AS b, 1 AS s UNION ALL SELECT 'Adı', 2 UNION ALL SELECT 'Alternatif Adı', 3 UNION ALL SELECT 'Türü', 4 UNION ALL SELECT 'Barkod', 5 UNION ALL SELECT 'Özel Kod', 6 UNION ALL SELECT 'Grup1', 7 UNION ALL SELECT 'Grup2', 8 UNION ALL SELECT 'Grup3', 9 UNION ALL SELECT 'Grup4', 10 UNION ALL SELECT 'Grup5', 11 UNION ALL SELECT 'Grup6', 12 UNION ALL SELECT 'Yayın Evi', 13 UNION ALL SELECT 'Yazar', 14 UNION ALL SELECT 'Raf Yeri', 15 UNION ALL SELECT 'YK Kısım Kodu', 16 UNION ALL SELECT 'Kombine', 17) AS x WHERE NOT EXISTS (SELECT 1 FROM tbl_arasira WHERE a_modul = 'STOK');
+
 CREATE TABLE IF NOT EXISTS tbl_fatklm (
   a_brmfiy float,
   a_gc nvarchar(100) COLLATE Turkish_CI_AS,

@@ -25,7 +25,6 @@ Public Class FListeTests
         Baslangic.Sema_Kur()
         Ekle("sube", "a_id, a_adi", 1, "Merkez")
         Ekle("sube", "a_id, a_adi", 2, "Şube 2")
-        Assert.True(SQL_KOS_P("INSERT INTO tbl_arasira (a_modul, a_baslik, a_sira) VALUES ('STOK', 'Kodu', 1)", False))
         Ekle("carihg", "a_adi", "Toptan")
         Ekle("carihg", "a_adi", "Perakende")
         For i = 1 To 4

@@ -31,10 +31,6 @@ Public Class PickerTests
         Stok(2, "S002", "Portakal Suyu", "8692", "Gıda", "İçecek", "", "Aktif", "", "", 5, 20, 1, 1)
         Stok(3, "S003", "Buzdolabı", "8693", "Beyaz Eşya", "", "", "Pasif", "Arçelik", "A100", -2, 400, 0, 0)
         Stok(4, "S004", "Çamaşır Makinesi", "8694", "Beyaz Eşya", "", "", "Aktif", "Arçelik", "A200", 3, 300, 0, 0)
-        Dim sira = 1
-        For Each b In {"Kodu", "Adı", "Alternatif Adı", "Türü", "Barkod", "Özel Kod", "Grup1", "Grup2", "Grup3", "Grup4", "Grup5", "Grup6", "Yayın Evi", "Yazar", "Raf Yeri", "YK Kısım Kodu", "Kombine"}
-            Ekle("!tbl_arasira", "a_modul, a_baslik, a_sira", "STOK", b, sira) : sira += 1
-        Next
     End Sub
 
     ''' <summary>A row of {tfrm}tablo ("!tablo": a table without the firm prefix).</summary>

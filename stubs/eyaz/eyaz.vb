@@ -1,4 +1,0 @@
-Namespace eyaz
-    Partial Public Module eyazdll4
-    End Module
-End Namespace

@@ -231,6 +231,23 @@ Public Class FListeTests
     End Function
 
     <Fact>
+    Public Sub Keys_on_the_lines_grid_add_a_line_and_open_the_stock_picker()
+        Isle(F, "Button2_Click")
+        KodYaz(0, "S001")
+        Dim g = F.XGrid1.GridView1.Grid
+        Dim tus = Sub(k As Keys) g.GetType().GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g, {New KeyEventArgs(k)})
+        tus(Keys.Insert)
+        Assert.Equal(2, F.XGrid1.RowCount)
+        Diyalogda(Of STOK_Y)(Sub(s)
+                                 s.ComboBox1.Text = "Kodu" : s.ComboBox4.Text = "Eşit" : s.TextBox1.Text = "S003"
+                                 Isle(s, "XBUL_Click")
+                                 s.sec()
+                             End Sub)
+        tus(Keys.F3)
+        Assert.Equal({"S001", "S003"}, Kolon(F.XGrid1, "a_kod"))
+    End Sub
+
+    <Fact>
     Public Sub Save_refuses_empty_code_and_name_a_second_active_list_and_a_repeated_stock()
         Ara("Tümü", "Tümü", 0) : Sec("L2")
         Isle(F, "Button3_Click")

@@ -131,11 +131,11 @@ Namespace eyaz
             End Function
 
             ''' <summary>Turkish-order date text ("dd.MM.yyyy", "dd.MM.yy", "dd/MM/yyyy", with an optional time)
-            ''' into the database's text "yyyy-MM-dd" ("yyyy-MM-dd HH:mm" with a time). Unreadable text is returned as given.</summary>
+            ''' into the database's text "yyyy-MM-dd" ("yyyy-MM-dd HH:mm:ss" with a time). Unreadable text is returned as given.</summary>
             Public Shared Function TR2UK(tarih As String) As String
                 Dim d As Date, saat As Boolean
                 If Not Coz(tarih, d, saat) Then Return If(tarih, "")
-                Return d.ToString(If(saat, "yyyy-MM-dd HH:mm", "yyyy-MM-dd"))
+                Return d.ToString(If(saat, "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd"))
             End Function
 
             ''' <summary>A date (Date or text in either order) for display: "dd.MM.yyyy".</summary>

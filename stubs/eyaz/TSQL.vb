@@ -11,6 +11,7 @@
 '   IF EXISTS (SELECT ...) BEGIN ... END -> the statements run only when the query returns a row
 '   sysobjects -> a view of sqlite_master (Name, TYPE 'v' for views, 'u' for tables)
 '   text + 'literal' / 'literal' + text -> ||  (string concatenation);  date + ' hh:mm[:ss]' -> that time added
+'   a date-time literal 'yyyy-MM-dd HH:mm' -> 'yyyy-MM-dd HH:mm:00' (stored date-times are text with seconds)
 '   several statements split by ';' run in order.
 ' String literals are masked first, so nothing inside quotes is changed.
 Imports System.Text.RegularExpressions
@@ -89,7 +90,8 @@ Namespace eyaz
                         End If
                         j += 1
                     End While
-                    yazilar.Add(sql.Substring(i, Math.Min(j, sql.Length - 1) - i + 1))
+                    ' 'yyyy-MM-dd HH:mm' takes seconds, as the database stores date-times (SQL Server compares them as dates)
+                    yazilar.Add(Regex.Replace(sql.Substring(i, Math.Min(j, sql.Length - 1) - i + 1), "^'(\d{4}-\d{2}-\d{2} \d{2}:\d{2})'$", "'$1:00'"))
                     sb.Append(M & (yazilar.Count - 1) & M)
                     i = j + 1
                 Else

@@ -53,6 +53,8 @@ Public Class VeriKatmaniTests
         Assert.Equal("Kopya Kasa", NULA(SQL_TABLO("SELECT 'Kopya ' + a_adi As a_adi FROM t3"), 0, "a_adi"))
         Assert.True(SQL_KOS("UPDATE t3 SET  a_starih = a_starih + ' 23:59:00'", False))
         Assert.Equal("2024-03-05 23:59:00", NULA(SQL_TABLO("SELECT a_starih FROM t3"), 0, "a_starih"))
+        ' FListe.vb's search: a list ending 23:59 of the last day is in (SQL Server compares the dates)
+        Assert.Equal(1, SQL_TABLO("SELECT a_kod FROM t3 WHERE a_starih Between '2024-03-01 00:00' and '2024-03-05 23:59'").Rows.Count)
     End Sub
 
     ' Rapor_Olustur.vb: USE <db> / IF EXISTS (... <db>.dbo.sysobjects ...) BEGIN DROP VIEW .. END, then CREATE VIEW dbo.VIEW1 AS SELECT TOP 100 PERCENT.

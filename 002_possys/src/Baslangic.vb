@@ -57,7 +57,7 @@ Public Module Baslangic
 
     ''' <summary>
     ''' Creates the tables the program uses but never creates (schema.sql beside the exe, with {tfrm}
-    ''' and {tper} replaced by the session's prefixes), then runs genel.db_create.
+    ''' and {tper} replaced by the session's prefixes), then runs genel.db_create on a database it has not yet run on.
     ''' </summary>
     Public Sub Sema_Kur()
         Dim Dosya As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql")
@@ -69,7 +69,9 @@ Public Module Baslangic
         For Each Komut As String In Text.RegularExpressions.Regex.Split(Metin, ";\s*(?:\r?\n|$)")
             If Trim(Komut) <> "" Then SQL_KOS(Komut, True)
         Next
-        genel.db_create()
+        ' db_create creates and upgrades the schema; its price-list migration adds ' 23:59:00' to every list's
+        ' end, so it runs once per database (while its first table, sys_onent, is missing), not at every start.
+        If SQL_TABLO_P("SELECT Name FROM sysobjects WHERE Name = @p0", KUL.tfrm & "sys_onent").Rows.Count = 0 Then genel.db_create()
     End Sub
 
     ''' <summary>Starts genel.SQL_Hatalarini_Yakala on a background thread (it never returns).</summary>

@@ -39,6 +39,10 @@ Public Class BaslangicTests
         Assert.Contains(KUL.tfrm & "sys_hrmas", t)       ' db_create
         Assert.Contains(KUL.tfrm & "flistem", t)
         Assert.Equal(16, NULN(SQL_TABLO("SELECT COUNT(*) AS N FROM tbl_sys_cihaztur"), 0, "N"))
+        ' a later start keeps the price lists' end times (db_create's migration adds ' 23:59:00' to them)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "flistem (a_id, a_starih) VALUES (1, '2024-03-05 23:59:00')", False)
+        Baslangic.Sema_Kur()
+        Assert.Equal("2024-03-05 23:59:00", NULA(SQL_TABLO("SELECT a_starih FROM " & KUL.tfrm & "flistem"), 0, "a_starih"))
 
         ' The SQL error collector (genel.SQL_Hatalarini_Yakala on its thread) picks up a failing statement.
         Baslangic.Hata_Toplayici_Baslat()

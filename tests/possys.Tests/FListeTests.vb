@@ -66,16 +66,17 @@ Public Class FListeTests
         frm.GetType().GetMethod(yontem, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(frm, {frm, If(e, EventArgs.Empty)})
     End Sub
 
-    ''' <summary>Runs islem on the first visible form of type T once a modal dialog shows it.</summary>
+    ''' <summary>Runs islem on the first visible form of type T once a modal dialog shows it, at an idle
+    ''' moment as a user's click comes (after ModalUyum has seen the dialog, so hiding it enables its caller).</summary>
     Private Shared Sub Diyalogda(Of T As Form)(islem As Action(Of T))
-        Dim zaman As New Timer With {.Interval = 50}
-        AddHandler zaman.Tick, Sub()
-                                   Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
-                                   If d Is Nothing Then Exit Sub
-                                   zaman.Stop()
-                                   islem(d)
-                               End Sub
-        zaman.Start()
+        Dim bak As EventHandler = Nothing
+        bak = Sub()
+                  Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                  If d Is Nothing Then Exit Sub
+                  RemoveHandler Application.Idle, bak
+                  islem(d)
+              End Sub
+        AddHandler Application.Idle, bak
     End Sub
 
     Private Function Tablo(sql As String) As DataTable

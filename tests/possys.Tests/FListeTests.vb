@@ -66,16 +66,17 @@ Public Class FListeTests
         frm.GetType().GetMethod(yontem, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(frm, {frm, If(e, EventArgs.Empty)})
     End Sub
 
-    ''' <summary>Runs islem on the first visible form of type T once a modal dialog shows it.</summary>
+    ''' <summary>Runs islem on the first visible form of type T once a modal dialog shows it, at an idle
+    ''' moment as a user's click comes (after ModalUyum has seen the dialog, so hiding it enables its caller).</summary>
     Private Shared Sub Diyalogda(Of T As Form)(islem As Action(Of T))
-        Dim zaman As New Timer With {.Interval = 50}
-        AddHandler zaman.Tick, Sub()
-                                   Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
-                                   If d Is Nothing Then Exit Sub
-                                   zaman.Stop()
-                                   islem(d)
-                               End Sub
-        zaman.Start()
+        Dim bak As EventHandler = Nothing
+        bak = Sub()
+                  Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                  If d Is Nothing Then Exit Sub
+                  RemoveHandler Application.Idle, bak
+                  islem(d)
+              End Sub
+        AddHandler Application.Idle, bak
     End Sub
 
     Private Function Tablo(sql As String) As DataTable
@@ -229,6 +230,23 @@ Public Class FListeTests
     Private Shared Function Metin(v As Object) As String
         Return If(TypeOf v Is Double, CDbl(v).ToString(Globalization.CultureInfo.InvariantCulture), CStr(v))
     End Function
+
+    <Fact>
+    Public Sub Keys_on_the_lines_grid_add_a_line_and_open_the_stock_picker()
+        Isle(F, "Button2_Click")
+        KodYaz(0, "S001")
+        Dim g = F.XGrid1.GridView1.Grid
+        Dim tus = Sub(k As Keys) g.GetType().GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g, {New KeyEventArgs(k)})
+        tus(Keys.Insert)
+        Assert.Equal(2, F.XGrid1.RowCount)
+        Diyalogda(Of STOK_Y)(Sub(s)
+                                 s.ComboBox1.Text = "Kodu" : s.ComboBox4.Text = "Eşit" : s.TextBox1.Text = "S003"
+                                 Isle(s, "XBUL_Click")
+                                 s.sec()
+                             End Sub)
+        tus(Keys.F3)
+        Assert.Equal({"S001", "S003"}, Kolon(F.XGrid1, "a_kod"))
+    End Sub
 
     <Fact>
     Public Sub Save_refuses_empty_code_and_name_a_second_active_list_and_a_repeated_stock()

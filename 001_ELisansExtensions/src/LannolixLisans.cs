@@ -1,3 +1,5 @@
+using System;
+using System.Threading;
 using ELisansController;
 using ELisansExtensions.Lisans;
 
@@ -12,12 +14,23 @@ namespace ELisansExtensions
     /// </summary>
     public class LannolixLisans
     {
+        // Mono's WCF client, called synchronously on a WinForms thread (Lisanslama), now and then posts its completion
+        // to that thread's SynchronizationContext, which is blocked in the call: the call then waits until its timeout
+        // and Lisanslama takes the offline path. The calls run without the context.
+        static T WithoutSyncContext<T>(Func<T> call)
+        {
+            var context = SynchronizationContext.Current;
+            SynchronizationContext.SetSynchronizationContext(null);
+            try { return call(); }
+            finally { SynchronizationContext.SetSynchronizationContext(context); }
+        }
+
         public LicenseStatus ActivateLicense(string licenseCode, string licensePass, HwInfo info, ProductName productName)
         {
             var client = new LisansClient();
             try
             {
-                var status = client.ActivateLicense(licenseCode, licensePass, info, productName);
+                var status = WithoutSyncContext(() => client.ActivateLicense(licenseCode, licensePass, info, productName));
                 client.Close();
                 return status;
             }
@@ -33,7 +46,9 @@ namespace ELisansExtensions
             var client = new LisansClient();
             try
             {
-                var status = client.GetLicenseInformation(licenseCode, licensePass, machineName, ref licenseInformation);
+                var answer = licenseInformation;
+                var status = WithoutSyncContext(() => client.GetLicenseInformation(licenseCode, licensePass, machineName, ref answer));
+                licenseInformation = answer;
                 client.Close();
                 return status;
             }
@@ -49,7 +64,7 @@ namespace ELisansExtensions
             var client = new LisansClient();
             try
             {
-                var revoked = client.LicenseRevocation(licenseCode, licensePass, volInfo);
+                var revoked = WithoutSyncContext(() => client.LicenseRevocation(licenseCode, licensePass, volInfo));
                 client.Close();
                 return revoked;
             }

@@ -220,11 +220,6 @@ Partial Public Class Veri_Yolla
         Return Mid(Metin, 1, Uzunluk)
     End Function
 
-    Private Function Bosluk(ByVal Metin As String, ByVal Uzunluk As Integer) As String
-        If Len(Metin) < Uzunluk Then Return Metin & Space(Uzunluk - Len(Metin))
-        Return Mid(Metin, 1, Uzunluk)
-    End Function
-
     ''' <summary>
     ''' Avery Berkel terazi: a_cklas ya da AVBPLU.TXT, noktalı virgüllü satır; yalnız PLU'su olan,
     ''' öneki ile 7 hane tutan ve 2 ile başlayan TERAZİ/ADETLİ ürünler (CasLp1 kuralı):
@@ -266,7 +261,7 @@ Partial Public Class Veri_Yolla
                     YAZ = AVB_Prc_Id & ";"
                     YAZ &= Sifirla(NULA(D_Stok, K, "a_tplu"), 6) & ";"
                     YAZ &= Mid(BRK, 3, 5) & ";"
-                    YAZ &= Bosluk(TURK(NULA(D_Stok, K, "a_adi"), 0), 24) & ";"
+                    YAZ &= Yasla(TURK(NULA(D_Stok, K, "a_adi"), 0), 24, "SOL") & ";"
                     YAZ &= LNG_FYT & ";"
                     YAZ &= TIP & ";"
                     YAZ &= Sifirla(Cihaz_Kdv_Kisim(K, CID), 2)
@@ -318,7 +313,7 @@ Partial Public Class Veri_Yolla
                     YAZ = Sifirla(NULA(D_Stok, K, "a_tplu"), 6)
                     YAZ &= TIP
                     YAZ &= Sifirla(NULA(D_Stok, K, "a_barkod"), 7)
-                    YAZ &= Bosluk(NULA(D_Stok, K, "a_adi"), 24)
+                    YAZ &= Yasla(NULA(D_Stok, K, "a_adi"), 24, "SOL")
                     YAZ &= Sifirla(LNG_FYT, 8)
                     YAZ &= Sifirla(Cihaz_Kdv_Kisim(K, CID), 2)
                     PrintLine(1, TURK(YAZ, 0))
@@ -342,13 +337,13 @@ Partial Public Class Veri_Yolla
         ISLEM_X.Visible = True
         FileOpen(1, Veri_Yolu + "musteri.txt", OpenMode.Output, OpenAccess.Write)
         For i As Integer = 0 To D_Cari.Rows.Count - 1
-            Kayit = Bosluk(NULA(D_Cari, i, "a_kod"), 30)
-            Kayit &= Bosluk(NULA(D_Cari, i, "a_adi"), 40)
-            Kayit &= Bosluk(NULA(D_Cari, i, "a_fadres1"), 40)
-            Kayit &= Bosluk(NULA(D_Cari, i, "a_fadres2"), 40)
-            Kayit &= Bosluk(NULA(D_Cari, i, "a_fadres3"), 40)
-            Kayit &= Bosluk(NULA(D_Cari, i, "a_vd"), 30)
-            Kayit &= Bosluk(NULA(D_Cari, i, "a_vn"), 20)
+            Kayit = Yasla(NULA(D_Cari, i, "a_kod"), 30, "SOL")
+            Kayit &= Yasla(NULA(D_Cari, i, "a_adi"), 40, "SOL")
+            Kayit &= Yasla(NULA(D_Cari, i, "a_fadres1"), 40, "SOL")
+            Kayit &= Yasla(NULA(D_Cari, i, "a_fadres2"), 40, "SOL")
+            Kayit &= Yasla(NULA(D_Cari, i, "a_fadres3"), 40, "SOL")
+            Kayit &= Yasla(NULA(D_Cari, i, "a_vd"), 30, "SOL")
+            Kayit &= Yasla(NULA(D_Cari, i, "a_vn"), 20, "SOL")
             Kayit &= Space(3) & Format(NULD(D_Cari, i, "a_iskoran"), "0.00000")
             PrintLine(1, Kayit)
         Next
@@ -368,14 +363,14 @@ Partial Public Class Veri_Yolla
         ISLEM_X.Visible = True
         FileOpen(1, Veri_Yolu & "POOLCUST.DAT", OpenMode.Output, OpenAccess.Write)
         For SAYAC As Integer = 0 To D_Cari.Rows.Count - 1
-            DOS_Satir = Bosluk(NULA(D_Cari, SAYAC, "a_kod"), 20)
-            DOS_Satir &= Bosluk(NULA(D_Cari, SAYAC, "a_barkod"), 20)
-            DOS_Satir &= Bosluk(NULA(D_Cari, SAYAC, "a_adi"), 30)
-            DOS_Satir &= Bosluk(NULA(D_Cari, SAYAC, "a_fadres1"), 30)
-            DOS_Satir &= Bosluk(NULA(D_Cari, SAYAC, "a_fadres2"), 30)
-            DOS_Satir &= Bosluk(NULA(D_Cari, SAYAC, "a_fadres3"), 30)
-            DOS_Satir &= Bosluk(NULA(D_Cari, SAYAC, "a_vd"), 20)
-            DOS_Satir &= Bosluk(NULA(D_Cari, SAYAC, "a_vn"), 20)
+            DOS_Satir = Yasla(NULA(D_Cari, SAYAC, "a_kod"), 20, "SOL")
+            DOS_Satir &= Yasla(NULA(D_Cari, SAYAC, "a_barkod"), 20, "SOL")
+            DOS_Satir &= Yasla(NULA(D_Cari, SAYAC, "a_adi"), 30, "SOL")
+            DOS_Satir &= Yasla(NULA(D_Cari, SAYAC, "a_fadres1"), 30, "SOL")
+            DOS_Satir &= Yasla(NULA(D_Cari, SAYAC, "a_fadres2"), 30, "SOL")
+            DOS_Satir &= Yasla(NULA(D_Cari, SAYAC, "a_fadres3"), 30, "SOL")
+            DOS_Satir &= Yasla(NULA(D_Cari, SAYAC, "a_vd"), 20, "SOL")
+            DOS_Satir &= Yasla(NULA(D_Cari, SAYAC, "a_vn"), 20, "SOL")
             YENI = Format(NULD(D_Cari, SAYAC, "a_iskoran"), "##0.#0")
             DOS_Satir &= Space(5 - Len(Mid(YENI, 1, 5))) & Mid(YENI, 1, 5)
             DOS_Satir &= "00" & Space(6)

@@ -79,11 +79,15 @@ Namespace eyaz
             Return id
         End Function
 
-        ' The direction of a voucher type, from {tper}maxid.
-        Friend Function Yon(tur As Integer) As String
+        ' Moves the customer and the cash box or bank (kart) by a voucher of type tur, in the direction
+        ' {tper}maxid gives the type; a type with none moves no balance.
+        Friend Sub Dekont_Bakiye(tur As Integer, cariId As Long, kart As String, kartId As Long, tutar As Double)
             Dim dt = SQL_TABLO_P("SELECT a_gc FROM " & KUL.tper & "maxid WHERE a_id = @p0", tur)
-            Return If(dt.Rows.Count = 0, "", Trim(dt.Rows(0)(0).ToString))
-        End Function
+            Dim gc As String = If(dt.Rows.Count = 0, "", Trim(dt.Rows(0)(0).ToString))
+            If gc <> "G" AndAlso gc <> "C" Then Exit Sub
+            BG.cari_guncelle(cariId, tutar, If(gc = "G", "A+", "B+"))
+            Bakiye(KUL.tfrm & kart, kartId, tutar, If(gc = "G", "B+", "A+"))
+        End Sub
 
         ' A customer entry for a document (an invoice: T10_YER, T11_YER_ID, T12_YER_TUR); the
         ' callers move the customer balance themselves when EKLE returns True.
@@ -140,10 +144,7 @@ Namespace eyaz
         Public X_Mesaj As Boolean
         Public Function Dekont_Ekle(tur As Integer) As Long
             V00_id = Nakit_Ekle(tur, V01_Kasa_Id, V01_Cari_Id, 0, V04_RefId, V05_Tarihi, V05_VadeTarihi, V07_Tutar, V08_IslemYeri, V09_YerTur, V10_YerId, V06_Aciklama, V02_IslemNosu, V03_BelgeNosu, V15_SubeId)
-            Select Case Yon(tur)
-                Case "G" : BG.cari_guncelle(V04_RefId, V07_Tutar, "A+") : BG.kasa_guncelle(V01_Kasa_Id, V07_Tutar, "B+")
-                Case "C" : BG.cari_guncelle(V04_RefId, V07_Tutar, "B+") : BG.kasa_guncelle(V01_Kasa_Id, V07_Tutar, "A+")
-            End Select
+            Dekont_Bakiye(tur, V04_RefId, "kasa", V01_Kasa_Id, V07_Tutar)
             If X_Mesaj Then MKUTU(V00_TurAdi & " kaydedildi.", "T", "Bilgi")
             Return V00_id
         End Function
@@ -190,10 +191,7 @@ Namespace eyaz
                 If ana = -1 Then ana = id
             Next
             V00_id = ana
-            Select Case Yon(tur)
-                Case "G" : BG.cari_guncelle(V04_RefId, V07_Tutar, "A+") : BG.banka_guncelle(V01_Banka_Id, V07_Tutar, "B+")
-                Case "C" : BG.cari_guncelle(V04_RefId, V07_Tutar, "B+") : BG.banka_guncelle(V01_Banka_Id, V07_Tutar, "A+")
-            End Select
+            Dekont_Bakiye(tur, V04_RefId, "banka", V01_Banka_Id, V07_Tutar)
             If X_Mesaj Then MKUTU(V00_TurAdi & " kaydedildi.", "T", "Bilgi")
             Return V00_id
         End Function

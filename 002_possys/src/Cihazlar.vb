@@ -2160,7 +2160,8 @@ Module Cihazlar
             A_V = Mid(S_V, 1, VV - 1)
             Str_Parcala(D_Y, A_V, ",")
             ' As in EsPos4000_Hareket_Kayit, a "BIP" mark deletes the receipt and anything
-            ' else may set a_carikod; a_nettut is not recalculated here.
+            ' else may set a_carikod. The lines carry no discount: SAT and IPT write a_nettut
+            ' equal to a_tutar.
             If D_Y(5) = "SON" Then
                 If Mid(Trim(D_Y(7)), 1, 3) = "BIP" Then
                     KOMUT = "DELETE "
@@ -2272,7 +2273,7 @@ Module Cihazlar
                     If AA_M <> "" Then If Mid(S_V_KOD, 1, Len(AA_M)) = AA_M Then S_V_KOD = Mid(S_V_KOD, Len(AA_M) + 1, Len(S_V_KOD))
                 End If
 
-                KOMUT = "INSERT INTO " & eyaz.eyazdll4.KUL.tfrm & "sys_hrsdet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_skod, a_sbar, a_sid, a_miktar, a_fiyat, a_tutar)"
+                KOMUT = "INSERT INTO " & eyaz.eyazdll4.KUL.tfrm & "sys_hrsdet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_skod, a_sbar, a_sid, a_miktar, a_fiyat, a_tutar, a_nettut)"
                 KOMUT = KOMUT & " VALUES "
                 KOMUT = KOMUT & " ( "
                 KOMUT = KOMUT & " " & Cihaz & ", "
@@ -2285,7 +2286,7 @@ Module Cihazlar
                 KOMUT = KOMUT & " " & Val(S_B_KOD) & ", "
                 KOMUT = KOMUT & " " & S_MIK & ", "
                 KOMUT = KOMUT & " " & S_TUT & ", "
-                KOMUT = KOMUT & " " & S_FIY & " "
+                KOMUT = KOMUT & " " & S_FIY & ", " & S_FIY & " "
                 KOMUT = KOMUT & " ) "
                 eyaz.eyazdll4.SQL_KOS(KOMUT, False)
             End If
@@ -2304,7 +2305,7 @@ Module Cihazlar
                 ' instead uses a_oe_klo first and a_oe_mik only when a_oe_klo is empty.
                 If AA_K <> "" Or AA_M <> "" Then If Mid(S_V_KOD, 1, 2) = AA_K Or Mid(S_V_KOD, 1, 2) = AA_M Then S_V_KOD = Mid(S_V_KOD, 3, Len(S_V_KOD))
 
-                KOMUT = "INSERT INTO " & eyaz.eyazdll4.KUL.tfrm & "sys_hrsdet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_skod, a_sbar, a_sid, a_miktar, a_fiyat, a_tutar)"
+                KOMUT = "INSERT INTO " & eyaz.eyazdll4.KUL.tfrm & "sys_hrsdet (a_cihaz, a_tarih, a_saat, a_sira, a_tur, a_skod, a_sbar, a_sid, a_miktar, a_fiyat, a_tutar, a_nettut)"
                 KOMUT = KOMUT & " VALUES "
                 KOMUT = KOMUT & " ( "
                 KOMUT = KOMUT & " " & Cihaz & ", "
@@ -2317,7 +2318,7 @@ Module Cihazlar
                 KOMUT = KOMUT & " " & Val(S_B_KOD) & ", "
                 KOMUT = KOMUT & " " & S_MIK & ", "
                 KOMUT = KOMUT & " " & S_TUT & ", "
-                KOMUT = KOMUT & " " & S_FIY & " "
+                KOMUT = KOMUT & " " & S_FIY & ", " & S_FIY & " "
                 KOMUT = KOMUT & " ) "
                 eyaz.eyazdll4.SQL_KOS(KOMUT, False)
             End If

@@ -101,9 +101,27 @@ Public Class HareketTests
     End Sub
 
     <Fact>
-    Public Sub NCR_log_of_the_day()
+    Public Sub NCR_log_of_the_day_posts_at_its_totals()
         Al(Nothing, 4)
         Assert.Equal("FIS2=90 | IPT=20 SAT=110 | KRD4=40 NAK0=50 |", Ozet(4))
+        ' Posted in bulk (Kasa_Entegre): the invoice is worth the day's sales, and the retail
+        ' customer is debited what the payments credit.
+        For Each S In {"INSERT INTO " & KUL.tfrm & "cari (a_id, a_kod, a_adi) VALUES (1, 'PER', 'Perakende')", "INSERT INTO " & KUL.tfrm & "kasa (a_id, a_adi) VALUES (1, 'Kasa')",
+                       "INSERT INTO " & KUL.tfrm & "banka (a_id, a_adi) VALUES (1, 'Banka')", "UPDATE " & KUL.tfrm & "sys_cihaz SET a_carid = 1, a_kasid = 1, a_bank4 = 1 WHERE a_id = 4"}
+            SQL_KOS_P(S, True)
+        Next
+        Dim E As New Kasa_Entegre
+        E.Show()
+        E.Button4.PerformClick()
+        E.DGV1.Rows(3).Selected = True
+        E.Button5.PerformClick()
+        E.TbTarih1.TextBox1.Text = "05.03.2024"
+        E.TbTarih2.TextBox1.Text = "05.03.2024"
+        E.RB_1To2.Checked = True
+        E.Button2.PerformClick()
+        Assert.Equal(90.0, NULD(SQL_TABLO_P("SELECT a_tuttop FROM " & KUL.tper & "stkcmas WHERE a_tur = 10"), 0, "a_tuttop"), 2)
+        Dim C = SQL_TABLO_P("SELECT a_borc, a_alacak FROM " & KUL.tfrm & "cari WHERE a_id = 1")
+        Assert.Equal({90.0, 90.0}, {Math.Round(NULD(C, 0, "a_borc"), 2), Math.Round(NULD(C, 0, "a_alacak"), 2)})
     End Sub
 
     <Fact>

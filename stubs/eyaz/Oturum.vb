@@ -265,16 +265,20 @@ Namespace eyaz
             Return Color.FromName(s)
         End Function
 
+        ''' <summary>A font as Ozellik saves it: "Name=..;Size=..;Italic=..;Bold=..;Underline=..;Strikeout=..",
+        ''' the size with either decimal separator.</summary>
         Public Function FontFromString(s As String) As Font
-            s = Trim(If(s, ""))
-            If s = "" Then Return Nothing
-            Dim m = Text.RegularExpressions.Regex.Match(s, "Name=([^,\]]+),\s*Size=([\d\.,]+)")
-            If m.Success Then Return New Font(m.Groups(1).Value, CSng(Val(m.Groups(2).Value)))
-            Try
-                Return CType(New FontConverter().ConvertFromInvariantString(s), Font)
-            Catch
-                Return Nothing
-            End Try
+            Dim d As New Dictionary(Of String, String)
+            For Each p In If(s, "").Split(";"c)
+                Dim i = p.IndexOf("="c)
+                If i > 0 Then d(p.Substring(0, i).Trim()) = p.Substring(i + 1).Trim()
+            Next
+            If Not d.ContainsKey("Name") OrElse Not d.ContainsKey("Size") Then Return Nothing
+            Dim st = FontStyle.Regular
+            For Each k In {FontStyle.Italic, FontStyle.Bold, FontStyle.Underline, FontStyle.Strikeout}
+                If d.ContainsKey(k.ToString()) AndAlso d(k.ToString()) = "True" Then st = st Or k
+            Next
+            Return New Font(d("Name"), CSng(Val(d("Size").Replace(",", "."))), st)
         End Function
 
         Private Function Iki(s As String) As Integer()

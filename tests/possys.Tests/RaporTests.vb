@@ -387,6 +387,7 @@ Public Class RaporTests
         oz.Show()
         oz.ComboBox1.SelectedItem = "B_Bul"
         CType(oz.PropertyGrid1.SelectedObject, oz1).Yazi = "Ara"
+        CType(oz.PropertyGrid1.SelectedObject, oz1).YaziFontu = New Drawing.Font(hedef.B_Bul.Font.FontFamily, 11.25F, Drawing.FontStyle.Bold Or Drawing.FontStyle.Underline)
         oz.GetType().GetMethod("PropertyGrid1_PropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oz, {oz, Nothing})
         Assert.Equal("Ara", hedef.B_Bul.Text)
         Tikla(oz, "Button1_Click")
@@ -395,6 +396,7 @@ Public Class RaporTests
         Dim ikinci As New Fr_tur
         genel.F_ANA.Ac(ikinci)
         Assert.Equal("Ara", ikinci.B_Bul.Text)
+        Assert.Equal({11.25F, Drawing.FontStyle.Bold Or Drawing.FontStyle.Underline}, {ikinci.B_Bul.Font.Size, ikinci.B_Bul.Font.Style})
         MesajKutusu.Cevaplar.Enqueue(XL_Evet)
         Tikla(oz, "Button3_Click")
         Assert.Equal("Formu ilk haline alındı. Kapatıp Tekrar Açınız.", MesajKutusu.SonMetin)

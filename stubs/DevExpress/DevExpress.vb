@@ -277,7 +277,7 @@ End Namespace
 Namespace DevExpress.XtraGrid.Views.Grid
     ''' <summary>
     ''' The grid view: rows and columns live in a DataGridView (Grid), bound to a DataTable or unbound.
-    ''' Row handles are row indexes. SetRowCellValue and edits raise CellValueChanged; each painted cell
+    ''' Row handles are row indexes. SetRowCellValue and edits that change a value raise CellValueChanged; each painted cell
     ''' raises RowCellStyle with this view as sender.
     ''' </summary>
     Public Class GridView
@@ -528,8 +528,24 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Get
         End Property
 
+        ''' <summary>The cell being left and its value before its editor commits: an edit that leaves the value
+        ''' as it was raises no CellValueChanged.</summary>
+        Private Birakilan As System.Drawing.Point = New System.Drawing.Point(-1, -1)
+        Private Oncesi As String
+
+        Private Sub Grid_CellValidating(sender As Object, e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles Grid.CellValidating
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
+            Birakilan = New System.Drawing.Point(e.ColumnIndex, e.RowIndex)
+            Oncesi = Convert.ToString(Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+        End Sub
+
+        Private Sub Grid_CellEnter(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid.CellEnter
+            Birakilan = New System.Drawing.Point(-1, -1)
+        End Sub
+
         Private Sub Grid_CellValueChanged(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid.CellValueChanged
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
+            If Birakilan = New System.Drawing.Point(e.ColumnIndex, e.RowIndex) AndAlso Convert.ToString(Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) = Oncesi Then Exit Sub
             RaiseEvent CellValueChanged(Me, New DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs(e.RowIndex,
                 New DevExpress.XtraGrid.Columns.GridColumn(Grid.Columns(e.ColumnIndex)), Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value))
         End Sub

@@ -246,6 +246,21 @@ Public Class FListeTests
                              End Sub)
         tus(Keys.F3)
         Assert.Equal({"S001", "S003"}, Kolon(F.XGrid1, "a_kod"))
+        ' The code cell's "..." with its editor open (typed in and erased): two stocks picked at once
+        ' append two whole lines.
+        tus(Keys.Insert)
+        g.CurrentCell = g.Rows(2).Cells("a_kod")
+        g.BeginEdit(True)
+        g.EditingControl.Text = "S" : g.EditingControl.Text = ""
+        Diyalogda(Of STOK_Y)(Sub(s)
+                                 s.TextBox1.Text = "" : s.STOK_ARA()
+                                 s.DGV1.GridView1.ClearSelection()
+                                 s.DGV1.GridView1.SelectRow(1) : s.DGV1.GridView1.SelectRow(3)
+                                 Isle(s, "XSEC_Click")
+                             End Sub)
+        Isle(F, "XGrid1_XGrid_But_Click", New DevExpress.XtraEditors.Controls.ButtonPressedEventArgs())
+        Assert.Equal({"S001", "S003", "", "S002", "S004"}, Kolon(F.XGrid1, "a_kod"))
+        Assert.Equal({"Elma", "Çay", "", "Armut", "Şeker"}, Kolon(F.XGrid1, "a_adi"))
     End Sub
 
     <Fact>

@@ -1,6 +1,7 @@
 ' Stand-in for FastReport .NET (WinForms edition): FastReport.Design.StandardDesigner.DesignerControl.
 ' Not the visual designer: it shows the report's objects (the elements of the .frx) as a tree and
-' lets the user change or add their properties (the attributes) in a grid; Kaydet writes the .frx back.
+' lets the user change or add their properties (the attributes) in a grid; Aç opens a .frx (from the
+' report folder Raporlar beside the exe), Kaydet writes it back.
 Imports System.Xml
 
 Namespace FastReport.Design.StandardDesigner
@@ -13,6 +14,7 @@ Namespace FastReport.Design.StandardDesigner
         Public ReadOnly Agac As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
         Public ReadOnly Ozellikler As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = True,
             .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+        Public ReadOnly AcDugmesi As New ToolStripButton("Aç")
         Public ReadOnly KaydetDugmesi As New ToolStripButton("Kaydet")
         Public ReadOnly KapatDugmesi As New ToolStripButton("Kapat")
         Private _report As FastReport.Report
@@ -29,10 +31,12 @@ Namespace FastReport.Design.StandardDesigner
             Ozellikler.Columns.Add("Deger", "Değer")
             Bolme.Panel1.Controls.Add(Agac)
             Bolme.Panel2.Controls.Add(Ozellikler)
+            Arac.Items.Add(AcDugmesi)
             Arac.Items.Add(KaydetDugmesi)
             Arac.Items.Add(KapatDugmesi)
             Controls.Add(Bolme)
             Controls.Add(Arac)
+            AddHandler AcDugmesi.Click, Sub() Ac()
             AddHandler KaydetDugmesi.Click, Sub() Kaydet()
             AddHandler KapatDugmesi.Click, Sub() If FindForm() IsNot Nothing Then FindForm().Close()
             AddHandler Agac.AfterSelect, Sub() OzellikleriGoster()
@@ -99,6 +103,16 @@ Namespace FastReport.Design.StandardDesigner
 
         Private Sub BeginInvokeOrNow(islem As MethodInvoker)
             If IsHandleCreated Then BeginInvoke(islem) Else islem()
+        End Sub
+
+        ''' <summary>Opens a report file picked in a file dialog that starts in the report folder.</summary>
+        Public Sub Ac()
+            Using d As New OpenFileDialog With {.Filter = "Rapor (*.frx)|*.frx", .InitialDirectory = IO.Path.Combine(Application.StartupPath, "Raporlar")}
+                If d.ShowDialog(Me) <> DialogResult.OK Then Return
+                Dim r As New FastReport.Report
+                r.Load(d.FileName)
+                Report = r
+            End Using
         End Sub
 
         ''' <summary>Writes the report to its file.</summary>

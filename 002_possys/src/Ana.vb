@@ -2,8 +2,7 @@ Imports eyaz.eyazdll4
 
 ''' <summary>
 ''' The MDI main window. Its menu opens the program's forms: one line per form in Menuleri_Kur,
-''' Ekle(top menu, text, Function() New TheForm) — add yours under your own comment line there. A form
-''' opens as an MDI child of this window; pass Diyalog:=True for a form that is shown as a dialog.
+''' Ekle(top menu, text, Function() New TheForm). A form opens as an MDI child of this window.
 ''' </summary>
 Public Class Ana
 
@@ -13,18 +12,13 @@ Public Class Ana
     End Sub
 
     Private Sub Menuleri_Kur()
-        ' --- core
         Ekle(MnSistem, "Bağlantı Ayarları", Function() New A_BAGLANTI)
-        ' --- cihaz
         Ekle(MnTanim, "Cihaz Tanımları", Function() My.Forms.Cihaz)
-        ' --- fliste
         Ekle(MnTanim, "Fiyat Listeleri", Function() New FListe)
-        ' --- pick
-        ' --- rep
         Ekle(MnRapor, "Kayıtlı Raporlar", Function() New Fr_Rapor)
         Ekle(MnRapor, "Rapor Ana Türleri", Function() New Fr_tur)
         Ekle(MnRapor, "Rapor Alt Türleri", Function() New Fr_Tur2)
-        Ekle(MnRapor, "Kayda Göre Rapor Seçimi", Function() New Fr_rapor_Sec With {.X_SINIF = Val(InputBox("Rapor Sınıfı (TBL_FR_SINIF a_id)", "Rapor Seçimi", "1")), .X_Id = Val(InputBox("Kayıt No (a_id)", "Rapor Seçimi", "0"))}, True)
+        Ekle(MnRapor, "Kayda Göre Rapor Seçimi", Function() New Fr_rapor_Sec With {.X_SINIF = Val(InputBox("Rapor Sınıfı (TBL_FR_SINIF a_id)", "Rapor Seçimi", "1")), .X_Id = Val(InputBox("Kayıt No (a_id)", "Rapor Seçimi", "0"))})
         Ekle(MnRapor, "Rapor Göstericisi (Stok Listesi)", Function() New FR_Goster With {.R_DOSYA = "stok.frx"})
         Ekle(MnRapor, "Rapor Tasarım Penceresi", Function() New FR_Tasarla)
         Ekle(MnRapor, "Pos Sys Satış Raporu", Function() New Rapor_Satis)
@@ -34,40 +28,35 @@ Public Class Ana
                                                                  Dim TUR As String = InputBox("Hareket Türü (a_tur; kart bilgisi için boş)", "Kayıt Bilgisi")
                                                                  If TBL <> "" Then genel.INFO_GORSER(TBL, If(TUR = "", "K", "H"), Val(TUR), Val(InputBox("Kayıt No (a_id)", "Kayıt Bilgisi", "1")))
                                                              End Sub)
-        ' --- imp
         Ekle(MnIslem, "Kasa Hareketlerini Al", Function() New Hareket_Al)
         Ekle(MnIslem, "Kasa Satış / Tahsilat Hareketleri", Function() New Kasa_Hareket)
-        ' --- veri
         Ekle(MnIslem, "Cihazlara Veri Gönder", Function() New Veri_Yolla)
-        ' --- ent
         Ekle(MnIslem, "Kasa Hareketleri Entegrasyonu", Function() New Kasa_Entegre)
         Ekle(MnIslem, "Entegrasyon İptali", Function() New Kasa_Ent_Ipt)
-        ' --- lic
     End Sub
 
     ''' <summary>Adds a menu item that opens a new form made by Yeni.</summary>
-    Public Function Ekle(Ust As ToolStripMenuItem, Metin As String, Yeni As Func(Of Form), Optional Diyalog As Boolean = False) As ToolStripMenuItem
+    Public Function Ekle(Ust As ToolStripMenuItem, Metin As String, Yeni As Func(Of Form)) As ToolStripMenuItem
         Dim M As New ToolStripMenuItem(Metin)
-        AddHandler M.Click, Sub() Ac(Yeni(), Diyalog)
+        AddHandler M.Click, Sub() Ac(Yeni())
         Ust.DropDownItems.Add(M)
         Return M
     End Function
 
-    ''' <summary>Shows a form: as a dialog, or as an MDI child of this window, with the saved form properties.</summary>
-    Public Sub Ac(F As Form, Optional Diyalog As Boolean = False)
+    ''' <summary>Shows a form as an MDI child of this window, with the saved form properties.</summary>
+    Public Sub Ac(F As Form)
         ' The user's saved form properties (Ozellik) are applied once the form's own Load has run.
         AddHandler F.Load, Sub() genel.Ozellik_Yukle("T-SET", F)
-        If Diyalog Then
-            F.ShowDialog(Me)
-        Else
-            F.MdiParent = Me
-            F.Show()
-            F.Activate()
-        End If
+        F.MdiParent = Me
+        F.Show()
+        F.Activate()
     End Sub
 
     Private Sub Ana_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = "POS-SYS - " & KUL.FIRAD & If(genel.demo_mod, " (DEMO)", "")
+        ' The window fills the screen's working area, as Maximized (its WindowState) does where a
+        ' window manager applies it.
+        Me.Bounds = Screen.FromControl(Me).WorkingArea
     End Sub
 
     Private Sub MnCikis_Click(sender As Object, e As EventArgs) Handles MnCikis.Click

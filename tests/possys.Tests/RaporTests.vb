@@ -297,8 +297,22 @@ Public Class RaporTests
         Rapor_Kaydet(frm, "Başka Sınıf", "SELECT 1")
         SQL_KOS("UPDATE TBL_FR_RAPOR SET a_sinif = 2 WHERE a_id = " & id, False)
         SQL_KOS("INSERT INTO TBL_FR_RAPKR (a_id, a_sira, a_tur, a_sanal, a_adi, a_kos) VALUES (" & id & ", 1, 1, 1, 'a_id', '=')", False)
-        Dim sec As New Fr_rapor_Sec With {.X_SINIF = 2, .X_Id = 2}
-        sec.Show()
+        ' Raporlar → Kayda Göre Rapor Seçimi asks for the class and the record in two input boxes, then
+        ' opens the list as a child of the main window.
+        Dim cevap As EventHandler = Nothing
+        cevap = Sub()
+                    Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Tag Is Nothing)
+                    If f Is Nothing Then Return
+                    f.Tag = "cevaplandı"
+                    Dim kutu = f.Controls.OfType(Of TextBox).SingleOrDefault()
+                    If kutu Is Nothing Then f.Close() : Return
+                    kutu.Text = "2"
+                    f.AcceptButton.PerformClick()
+                End Sub
+        AddHandler Application.Idle, cevap
+        genel.F_ANA.MnRapor.DropDownItems.Cast(Of ToolStripItem).Single(Function(m) m.Text = "Kayda Göre Rapor Seçimi").PerformClick()
+        RemoveHandler Application.Idle, cevap
+        Dim sec = genel.F_ANA.MdiChildren.OfType(Of Fr_rapor_Sec).Single()
         Assert.Equal({"Stok Kartı"}, Enumerable.Range(0, sec.DGV1.Rows.Count).Select(Function(i) NULA(sec.DGV1, i, "a_adi")))
         Tikla(sec, "Button23_Click")
         Assert.True(sec.IsDisposed)

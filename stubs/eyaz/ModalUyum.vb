@@ -7,7 +7,7 @@
 ' form would stay disabled for good (and code that tests a control's Enabled, like FListe's grid with
 ' Button7.Enabled, would ignore the pick).
 ' ModalUyum.Kur(), called once on the UI thread at start, watches the open forms on Application.Idle;
-' when a modal dialog is hidden, or disposed while shown (A_INFO's and Fr_rapor_Sec's Kapat), the forms
+' when a modal dialog is hidden, or disposed while shown (A_INFO's Kapat), the forms
 ' its ShowDialog disabled are enabled again. On .NET the private
 ' list does not exist and Kur does nothing.
 Imports System.Reflection

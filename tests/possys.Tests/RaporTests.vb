@@ -20,7 +20,7 @@ Public Class RaporTests
         MesajKutusu.TestModu = True
         ' Reports open as MDI children of the main window, which must be up for them to load.
         If Not genel.F_ANA.Visible Then genel.F_ANA.Show()
-        ' The start's Mono glue: a dialog disposed while shown (A_INFO, Fr_rapor_Sec) leaves Ana enabled.
+        ' The start's Mono glue: a dialog disposed while shown (A_INFO) leaves Ana enabled.
         ModalUyum.Kur()
     End Sub
 
@@ -298,7 +298,7 @@ Public Class RaporTests
         SQL_KOS("UPDATE TBL_FR_RAPOR SET a_sinif = 2 WHERE a_id = " & id, False)
         SQL_KOS("INSERT INTO TBL_FR_RAPKR (a_id, a_sira, a_tur, a_sanal, a_adi, a_kos) VALUES (" & id & ", 1, 1, 1, 'a_id', '=')", False)
         ' Raporlar → Kayda Göre Rapor Seçimi asks for the class and the record in two input boxes, then
-        ' opens the list as a child of the main window.
+        ' opens the list as a child of the main window (a modal window that is not an input box is closed).
         Dim cevap As EventHandler = Nothing
         cevap = Sub()
                     Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Tag Is Nothing)

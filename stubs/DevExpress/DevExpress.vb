@@ -277,8 +277,8 @@ End Namespace
 Namespace DevExpress.XtraGrid.Views.Grid
     ''' <summary>
     ''' The grid view: rows and columns live in a DataGridView (Grid), bound to a DataTable or unbound.
-    ''' Row handles are row indexes. SetRowCellValue and edits that change a value raise CellValueChanged; each painted cell
-    ''' raises RowCellStyle with this view as sender.
+    ''' Row handles are row indexes. SetRowCellValue and edits that change a value raise CellValueChanged;
+    ''' each painted cell raises RowCellStyle with this view as sender.
     ''' </summary>
     Public Class GridView
         Public WithEvents Grid As New GridIzgara
@@ -545,9 +545,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Private Sub Grid_CellValueChanged(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid.CellValueChanged
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
-            If Birakilan = New System.Drawing.Point(e.ColumnIndex, e.RowIndex) AndAlso Convert.ToString(Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) = Oncesi Then Exit Sub
+            Dim deger = Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+            If Birakilan = New System.Drawing.Point(e.ColumnIndex, e.RowIndex) AndAlso Convert.ToString(deger) = Oncesi Then Exit Sub
             RaiseEvent CellValueChanged(Me, New DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs(e.RowIndex,
-                New DevExpress.XtraGrid.Columns.GridColumn(Grid.Columns(e.ColumnIndex)), Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value))
+                New DevExpress.XtraGrid.Columns.GridColumn(Grid.Columns(e.ColumnIndex)), deger))
         End Sub
 
         Private Sub Grid_CellFormatting(sender As Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles Grid.CellFormatting

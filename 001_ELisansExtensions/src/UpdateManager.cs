@@ -24,6 +24,8 @@ namespace ELisansExtensions
         /// </summary>
         public static List<UpdateDownloadInfo> UpdateProgress = null;
 
+        private static readonly object ProgressLock = new object();
+
         /// <summary>
         /// Update Downloadİnfo struct
         /// </summary>
@@ -76,13 +78,25 @@ namespace ELisansExtensions
                 var filePath = GetPathInFolder(path, update1.FileName);
 
                 var update_dl = new UpdateDownloadInfo() { FileName = update1.FileName, Status = UpdateDownloadStatus.Processing };
-                UpdateProgress.Add(update_dl);
+                lock (ProgressLock)
+                    UpdateProgress.Add(update_dl);
                 var wClient = new WebClient();
                 var url = new Uri(update1.UpdatePath);
                 wClient.DownloadDataAsync(url);
 
                 wClient.DownloadDataCompleted += (o, e) =>
                 {
+                    if (e.Error != null || e.Cancelled)
+                    {
+                        lock (ProgressLock)
+                        {
+                            UpdateProgress.RemoveAll(sr => sr.FileName == update1.FileName && sr.Status == UpdateDownloadStatus.Processing);
+                            UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update1.FileName, Status = UpdateDownloadStatus.Aborted });
+                        }
+                        wClient.Dispose();
+                        return;
+                    }
+
                     byte[] file = e.Result;
 
                     if (File.Exists(filePath))
@@ -94,6 +108,7 @@ namespace ELisansExtensions
                     fileStrm.Close();
                     fileStrm.Dispose();
 
+                    lock (ProgressLock)
                     for (int i = 0; i < UpdateProgress.Count; i++)
                     {
                         if (UpdateProgress[i].FileName == update1.FileName && UpdateProgress[i].Status != UpdateDownloadStatus.Completed)
@@ -122,6 +137,10 @@ namespace ELisansExtensions
 
             while (RemainUpdateCount() > 0) Thread.Sleep(TimeSpan.FromSeconds(5));
 
+            lock (ProgressLock)
+                if (UpdateProgress.Any(sr => sr.Status == UpdateDownloadStatus.Aborted))
+                    throw new WebException("Update download was not completed.");
+
             foreach (var update1 in updates)
             {
                 var tempFolderPath = Path.GetTempPath();
@@ -147,6 +166,8 @@ namespace ELisansExtensions
 
                 if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad"))
                 {
+                    if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad" + ".eskisurum"))
+                        File.Delete(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad" + ".eskisurum");
                     FileSystem.RenameFile(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad",
                         "key.xad" + ".eskisurum");
                 }
@@ -187,7 +208,8 @@ namespace ELisansExtensions
         /// <returns></returns>
         public static int RemainUpdateCount()
         {
-            return UpdateProgress.Count(sr => sr.Status != UpdateDownloadStatus.Completed);
+            lock (ProgressLock)
+                return UpdateProgress.Count(sr => sr.Status == UpdateDownloadStatus.Processing);
         }
 
         /// <summary>

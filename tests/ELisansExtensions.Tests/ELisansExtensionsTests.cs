@@ -72,15 +72,17 @@ public class ELisansExtensionsTests : IClassFixture<LisansSunucusu>
         http.Start();
         var servis = new Thread(() =>
         {
-            var ctx = http.GetContext();
-            var arsiv = Arsiv(("possys.txt", "v2"), ("yeni.txt", "yeni"));
-            ctx.Response.OutputStream.Write(arsiv, 0, arsiv.Length);
-            ctx.Response.Close();
+            foreach (var arsiv in new[] { Arsiv(("possys.txt", "v2"), ("yeni.txt", "yeni")), Arsiv(("possys.txt", "v3")) })
+            {
+                var ctx = http.GetContext();
+                ctx.Response.OutputStream.Write(arsiv, 0, arsiv.Length);
+                ctx.Response.Close();
+            }
         });
         servis.Start();
+        var guncelleme = new List<UpdateFile> { new UpdateFile { FileName = "g.zip", UpdatePath = "http://127.0.0.1:" + port + "/g.zip", ExtractPath = hedef } };
 
-        UpdateManager.Install(new List<UpdateFile> { new UpdateFile { FileName = "g.zip", UpdatePath = "http://127.0.0.1:" + port + "/g.zip", ExtractPath = hedef } }, kayit);
-        http.Stop();
+        UpdateManager.Install(guncelleme, kayit);
 
         Assert.Equal("v2", File.ReadAllText(Path.Combine(hedef, "possys.txt")));
         Assert.Equal("v1", File.ReadAllText(Path.Combine(hedef, "possys.txt.eskisurum")));
@@ -89,6 +91,27 @@ public class ELisansExtensionsTests : IClassFixture<LisansSunucusu>
         Assert.False(File.Exists(Path.Combine(hedef, "key.xad")));
         Assert.True(File.Exists(Path.Combine(kayit, "g.zip")));
         Assert.Equal(0, UpdateManager.RemainUpdateCount());
+
+        // The next update, once a key.xad stands again beside the last one's key.xad.eskisurum
+        File.WriteAllText(Path.Combine(hedef, "key.xad"), "ikinci anahtar");
+        UpdateManager.Install(guncelleme, kayit);
+        http.Stop();
+        Assert.Equal("ikinci anahtar", File.ReadAllText(Path.Combine(hedef, "key.xad.eskisurum")));
+        Assert.Equal("v3", File.ReadAllText(Path.Combine(hedef, "possys.txt")));
+    }
+
+    [Fact]
+    public void Install_ends_with_an_error_when_the_download_fails()
+    {
+        var kayit = Path.Combine(klasor, "dl");
+        Directory.CreateDirectory(kayit);
+        var guncelleme = new List<UpdateFile> { new UpdateFile { FileName = "g.zip", UpdatePath = "http://127.0.0.1:" + LisansSunucusu.BosPort() + "/g.zip", ExtractPath = klasor } };
+        Exception hata = null;
+        var kurulum = new Thread(() => { try { UpdateManager.Install(guncelleme, kayit); } catch (Exception e) { hata = e; } }) { IsBackground = true };
+        kurulum.Start();
+        Assert.True(kurulum.Join(TimeSpan.FromSeconds(30)), "Install still waits for the failed download");
+        Assert.IsType<WebException>(hata);
+        Assert.False(File.Exists(Path.Combine(kayit, "g.zip")));
     }
 
     [Fact]

@@ -73,16 +73,14 @@ namespace ELisansExtensions
 
             UpdateProgress = new List<UpdateDownloadInfo>();
 
-            foreach (var update1 in updates)
+            foreach (var update in updates)
             {
-                var filePath = GetPathInFolder(path, update1.FileName);
+                var filePath = GetPathInFolder(path, update.FileName);
 
-                var update_dl = new UpdateDownloadInfo() { FileName = update1.FileName, Status = UpdateDownloadStatus.Processing };
                 lock (ProgressLock)
-                    UpdateProgress.Add(update_dl);
+                    UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update.FileName, Status = UpdateDownloadStatus.Processing });
                 var wClient = new WebClient();
-                var url = new Uri(update1.UpdatePath);
-                wClient.DownloadDataAsync(url);
+                wClient.DownloadDataAsync(new Uri(update.UpdatePath));
 
                 wClient.DownloadDataCompleted += (o, e) =>
                 {
@@ -90,8 +88,8 @@ namespace ELisansExtensions
                     {
                         lock (ProgressLock)
                         {
-                            UpdateProgress.RemoveAll(sr => sr.FileName == update1.FileName && sr.Status == UpdateDownloadStatus.Processing);
-                            UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update1.FileName, Status = UpdateDownloadStatus.Aborted });
+                            UpdateProgress.RemoveAll(sr => sr.FileName == update.FileName && sr.Status == UpdateDownloadStatus.Processing);
+                            UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update.FileName, Status = UpdateDownloadStatus.Aborted });
                         }
                         wClient.Dispose();
                         return;
@@ -109,14 +107,16 @@ namespace ELisansExtensions
                     fileStrm.Dispose();
 
                     lock (ProgressLock)
-                    for (int i = 0; i < UpdateProgress.Count; i++)
                     {
-                        if (UpdateProgress[i].FileName == update1.FileName && UpdateProgress[i].Status != UpdateDownloadStatus.Completed)
+                        for (int i = 0; i < UpdateProgress.Count; i++)
                         {
-                            UpdateProgress.Remove(UpdateProgress[i]);
-                            UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update1.FileName, Status = UpdateDownloadStatus.Completed });
-                        }
+                            if (UpdateProgress[i].FileName == update.FileName && UpdateProgress[i].Status != UpdateDownloadStatus.Completed)
+                            {
+                                UpdateProgress.Remove(UpdateProgress[i]);
+                                UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update.FileName, Status = UpdateDownloadStatus.Completed });
+                            }
 
+                        }
                     }
 
 
@@ -141,15 +141,12 @@ namespace ELisansExtensions
                 if (UpdateProgress.Any(sr => sr.Status == UpdateDownloadStatus.Aborted))
                     throw new WebException("Update download was not completed.");
 
-            foreach (var update1 in updates)
+            foreach (var update in updates)
             {
-                var tempFolderPath = Path.GetTempPath();
-                var folderName = Guid.NewGuid().ToString();
-
-                string tempPath = tempFolderPath + folderName;
+                string tempPath = Path.GetTempPath() + Guid.NewGuid().ToString();
                 Directory.CreateDirectory(tempPath);
-                var localFile = GetPathInFolder(savePath, update1.FileName);
-                var tempSaveFile = GetPathInFolder(tempPath, update1.FileName);
+                var localFile = GetPathInFolder(savePath, update.FileName);
+                var tempSaveFile = GetPathInFolder(tempPath, update.FileName);
                 File.Copy(localFile, tempSaveFile, true);
 
                 IArchive zip = ArchiveFactory.Open(tempSaveFile, new SharpCompress.Readers.ReaderOptions { LookForHeader = true });
@@ -164,35 +161,33 @@ namespace ELisansExtensions
 
                 File.Delete(tempSaveFile);
 
-                if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad"))
+                if (File.Exists(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad"))
                 {
-                    if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad" + ".eskisurum"))
-                        File.Delete(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad" + ".eskisurum");
-                    FileSystem.RenameFile(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad",
+                    if (File.Exists(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad" + ".eskisurum"))
+                        File.Delete(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad" + ".eskisurum");
+                    FileSystem.RenameFile(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + "key.xad",
                         "key.xad" + ".eskisurum");
                 }
 
-                var nameFiles = Directory.GetFiles(tempPath).ToList();
-
-                foreach (var file in nameFiles)
+                foreach (var file in Directory.GetFiles(tempPath))
                 {
                     var fileName = Path.GetFileName(file);
                     fileName = fileName.Trim('"');
-                    Char lastChr = update1.ExtractPath.Last();
+                    Char lastChr = update.ExtractPath.Last();
                     if (lastChr != '\\' && !Char.IsLetterOrDigit(lastChr))
-                        update1.ExtractPath = update1.ExtractPath.Substring(0, update1.ExtractPath.Length - 1);
+                        update.ExtractPath = update.ExtractPath.Substring(0, update.ExtractPath.Length - 1);
 
-                    if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName + ".eskisurum"))
+                    if (File.Exists(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName + ".eskisurum"))
                     {
-                        File.Delete(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName + ".eskisurum");
+                        File.Delete(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName + ".eskisurum");
                     }
-                    if (File.Exists(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName))
+                    if (File.Exists(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName))
                     {
-                        FileSystem.RenameFile(update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName,
+                        FileSystem.RenameFile(update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName,
                             fileName + ".eskisurum");
                     }
 
-                    File.Copy(file, update1.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName, true);
+                    File.Copy(file, update.ExtractPath.TrimEnd(new[] { '\\' }) + "\\" + fileName, true);
                     File.Delete(file);
                 }
 
@@ -218,11 +213,11 @@ namespace ELisansExtensions
         /// <param name="arguments">All information needed by remote service</param>
         public static void Launch(UpdateArguments arguments)
         {
-            var strmWriter1 = new StreamWriter("updateTetik.txt", false);
-            strmWriter1.Write(Application.StartupPath + "\\UpdateTool.exe" + string.Format(" \"{0}\" \"{1}\" \"{2}\" {3} \"{4}\" \"{5}\"", arguments.UpdateTitle, arguments.LicenceCode, arguments.LicencePass, arguments.ProductName, arguments.AppExecutePath, arguments.ReportFolderPath));
-            strmWriter1.Flush();
-            strmWriter1.Close();
-            strmWriter1.Dispose();
+            var writer = new StreamWriter("updateTetik.txt", false);
+            writer.Write(Application.StartupPath + "\\UpdateTool.exe" + string.Format(" \"{0}\" \"{1}\" \"{2}\" {3} \"{4}\" \"{5}\"", arguments.UpdateTitle, arguments.LicenceCode, arguments.LicencePass, arguments.ProductName, arguments.AppExecutePath, arguments.ReportFolderPath));
+            writer.Flush();
+            writer.Close();
+            writer.Dispose();
 
             Process.Start(Application.StartupPath + "\\UpdateTool.exe", string.Format("\"{0}\" \"{1}\" \"{2}\" {3} \"{4}\" \"{5}\"", EscapeArgument(arguments.UpdateTitle), EscapeArgument(arguments.LicenceCode), EscapeArgument(arguments.LicencePass), arguments.ProductName, EscapeArgument(arguments.AppExecutePath), EscapeArgument(arguments.ReportFolderPath)));
 

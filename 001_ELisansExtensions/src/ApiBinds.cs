@@ -12,7 +12,7 @@ namespace ELisansExtensions
             StringBuilder VolumeName,
             UInt32 VolumeNameSize,
             out UInt32 SerialNumber,
-            out UInt32 SerialNumberLength,
+            out UInt32 MaximumComponentLength,
             out UInt32 flags,
             StringBuilder fs,
             UInt32 fs_size);

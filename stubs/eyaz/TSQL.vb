@@ -1,6 +1,5 @@
 ' Part of the stand-in for the eyaz library's data layer: the small T-SQL -> SQLite translation done before
-' a statement runs (the program's SQL stays as written). Exactly the T-SQL features the program uses
-' (inventory/schema.md section 3):
+' a statement runs (the program's SQL stays as written). Exactly the T-SQL features the program uses:
 '   SELECT TOP n ... -> SELECT ... LIMIT n;  TOP n PERCENT / TOP n inside CREATE VIEW -> dropped
 '   N'..' -> '..';  COLLATE Turkish_CI_AS -> a registered SQLite collation of that name (Turkish, case-insensitive);
 '   LIKE is replaced by one that ignores case as Turkish_CI_AS does (SQLite's folds ASCII only)

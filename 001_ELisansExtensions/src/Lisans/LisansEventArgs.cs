@@ -1,5 +1,5 @@
-// The *CompletedEventArgs classes that WCF's client generator writes beside LisansClient (missing from
-// the provided source): each carries the operation's results as the generated ones do.
+// The *CompletedEventArgs classes that WCF's client generator writes beside LisansClient: each
+// carries the operation's results as the generated ones do.
 using System;
 using System.ComponentModel;
 using ELisansController;

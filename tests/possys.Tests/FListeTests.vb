@@ -1,4 +1,4 @@
-' Jobs of the price-list screen FListe (jobs.md 1.5) and its customer-group picker CARIHG, run through
+' Jobs of the price-list screen FListe and its customer-group picker CARIHG, run through
 ' the forms' own handlers on a fresh SQLite database: two branches, four stocks and two lists of two
 ' lines each (list 1 "L1" active for Merkez, list 2 "L2" passive for Şube 2).
 Imports System.IO

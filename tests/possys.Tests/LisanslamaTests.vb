@@ -71,7 +71,7 @@ Public Class LisanslamaTests
         MesajKutusu.Sifirla()
     End Sub
 
-    ' Job 1: the check on opening asks the service, is refused, and the dialog stays open, unlicensed.
+    ' The check on opening asks the service, is refused, and the dialog stays open, unlicensed.
     <Fact>
     Public Sub Acilista_kontrol_reddedilir_ve_pencere_acik_kalir()
         Assert.False(L.IsDisposed)
@@ -82,7 +82,7 @@ Public Class LisanslamaTests
         End SyncLock
     End Sub
 
-    ' Job 2: "Lisansı Aktive Et" with a code and password: the service refuses, the code's message shows.
+    ' "Lisansı Aktive Et" with a code and password: the service refuses, the code's message shows.
     <Fact>
     Public Sub Aktive_Et_reddedilir_ve_hata_mesaji_gorunur()
         L.Show()
@@ -95,7 +95,7 @@ Public Class LisanslamaTests
         Assert.True(L.Visible)
     End Sub
 
-    ' Job 3: "Demo olarak çalış" closes the dialog in demo mode, so the start goes on to Ana.
+    ' "Demo olarak çalış" closes the dialog in demo mode, so the start goes on to Ana.
     <Fact>
     Public Sub Demo_olarak_calis_demo_modunda_devam_eder()
         L.Show()
@@ -105,7 +105,7 @@ Public Class LisanslamaTests
         Assert.False(L.Visible)
     End Sub
 
-    ' Job 4: "Çıkış" ends the program (Environment.Exit): run in a child process that reports if it outlived the click.
+    ' "Çıkış" ends the program (Environment.Exit): run in a child process that reports if it outlived the click.
     <Fact>
     Public Sub Cikis_programi_sonlandirir()
         Dim Bin As String = AppDomain.CurrentDomain.BaseDirectory

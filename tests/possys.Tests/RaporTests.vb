@@ -1,4 +1,4 @@
-' Report jobs (jobs.md 1.2, 1.6-1.11, 1.16-1.18): stored reports and their types, criteria, the viewer,
+' Report jobs: stored reports and their types, criteria, the viewer,
 ' the sales report, form properties and record info, run through the forms' own handlers on a fresh
 ' SQLite database with a report folder of its own.
 Imports System.IO
@@ -60,7 +60,7 @@ Public Class RaporTests
         Return SQL_TABLO(sql).Rows.Count
     End Function
 
-    ' 1.6 job 2 / 1.18: the stock list report makes VIEW1 (RAPOR_YARAT) and stok.frx reads it through its connection.
+    ' The stock list report makes VIEW1 (RAPOR_YARAT) and stok.frx reads it through its connection.
     <Fact>
     Public Sub Stock_list_report_shows_the_stock_through_VIEW1()
         SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_adi, a_birim, a_kalan) VALUES (1, 'S1', 'ELMA', 'KG', 5)", False)
@@ -76,7 +76,7 @@ Public Class RaporTests
         Assert.StartsWith("Data Source=127.0.0.1;", CType(frm.FReport.FindObject("Connection"), Object).ConnectionString)
     End Sub
 
-    ' 1.9: report types: add (empty name, duplicate), search, edit, view, delete (refused, then confirmed).
+    ' Report types: add (empty name, duplicate), search, edit, view, delete (refused, then confirmed).
     <Fact>
     Public Sub Report_types_add_search_edit_view_delete()
         Dim frm As New Fr_tur
@@ -111,7 +111,7 @@ Public Class RaporTests
         Assert.Equal(0, Sayi("SELECT * FROM TBL_FR_GRUP1"))
     End Sub
 
-    ' 1.10: report subtypes belong to a type; the same name is refused under the same type only.
+    ' Report subtypes belong to a type; the same name is refused under the same type only.
     <Fact>
     Public Sub Report_subtypes_add_search_edit_view_delete()
         SQL_KOS("INSERT INTO TBL_FR_GRUP1 (a_id, a_adi) VALUES (1, 'Satış')", False)
@@ -174,7 +174,7 @@ Public Class RaporTests
         End Using
     End Function
 
-    ' 1.8 jobs 1-4, 6, 10: add (checks), SQL placeholders both ways, search, edit, copy with its criteria, delete.
+    ' Stored reports (Fr_Rapor): add (checks), SQL placeholders both ways, search, edit, copy with its criteria, delete.
     <Fact>
     Public Sub Stored_reports_add_convert_search_edit_copy_delete()
         Turler()
@@ -223,7 +223,7 @@ Public Class RaporTests
         Assert.Equal(1, Sayi("SELECT * FROM TBL_FR_RAPKR WHERE a_id = 1"))
     End Sub
 
-    ' 1.8 job 7: the criteria of a saved report (Fr_Kriter) are kept in TBL_FR_RAPKR and put into its SQL:
+    ' The criteria of a saved report (Fr_Kriter) are kept in TBL_FR_RAPKR and put into its SQL:
     ' one through its @2@ place, one (with no place in the SQL) on the rows.
     <Fact>
     Public Sub Stored_report_criteria_filter_its_rows()
@@ -256,7 +256,7 @@ Public Class RaporTests
         Assert.Equal({"S2"}, satirlar.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("a_kod"))))
     End Sub
 
-    ' 1.8 job 5 / 1.6 jobs 1, 3, 4: the stored layout is written out as .frx and shown with the report's
+    ' The stored layout is written out as .frx and shown with the report's
     ' rows; its design is saved back into TBL_FR_RAPOR; closing removes the written file.
     <Fact>
     Public Sub Stored_report_is_shown_designed_and_saved_back()
@@ -286,7 +286,7 @@ Public Class RaporTests
         Assert.False(IO.File.Exists(dosya))
     End Sub
 
-    ' 1.11: the reports of class X_SINIF are listed; the one picked is shown for record X_Id, which goes
+    ' The reports of class X_SINIF are listed; the one picked is shown for record X_Id, which goes
     ' into its first criterion; the viewer cannot design, save or filter it.
     <Fact>
     Public Sub Report_of_a_class_is_printed_for_a_record()
@@ -322,7 +322,7 @@ Public Class RaporTests
         Assert.Equal(1, Onizleme(gos)(0).Rows.Count)
     End Sub
 
-    ' 1.6 jobs 1, 3: the viewer shows the tables it is given and refreshes them; with "Orjinal Raporu
+    ' The viewer shows the tables it is given and refreshes them; with "Orjinal Raporu
     ' Koru" on, the design edits a copy under kultanrap, which later refreshes load.
     <Fact>
     Public Sub Viewer_shows_refreshes_and_designs_a_protected_copy()
@@ -352,7 +352,7 @@ Public Class RaporTests
         Assert.Equal("Kullanıcı Kopyası", gos.PreviewControl1.Report.ReportName)
     End Sub
 
-    ' 1.17: sales and their payments per product for a device and dates, shared out by line; with stock
+    ' Sales and their payments per product for a device and dates, shared out by line; with stock
     ' group 6 picked (STOK_GRUP6) only that group's products.
     <Fact>
     Public Sub Sales_report_for_a_device_and_dates_with_and_without_group_6()
@@ -391,7 +391,7 @@ Public Class RaporTests
         Assert.Equal({"S1", "S2"}, veri(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("a_kod"))).OrderBy(Function(k) k))
     End Sub
 
-    ' 1.16: a control changed in Ozellik (the session's user may, by the schema) is shown at once and saved for the user; Ana applies it when it
+    ' A control changed in Ozellik (the session's user may, by the schema) is shown at once and saved for the user; Ana applies it when it
     ' opens the form again; "İlk Değerlere Dön" removes it.
     <Fact>
     Public Sub Form_properties_change_save_apply_on_open_and_reset()
@@ -419,7 +419,7 @@ Public Class RaporTests
         Assert.Equal("&Bul", ucuncu.B_Bul.Text)
     End Sub
 
-    ' 1.2: record info (genel.INFO_GORSER) shows who created and who last changed a card.
+    ' Record info (genel.INFO_GORSER) shows who created and who last changed a card.
     <Fact>
     Public Sub Record_info_shows_creator_and_last_changer()
         SQL_KOS("INSERT INTO tbl_user (a_id, a_kod, a_adi) VALUES (2, 'U2', 'Veli')", False)

@@ -7,13 +7,13 @@
 Namespace eyaz
     Partial Public Module eyazdll4
         Public Class IZGARA2
-            ''' <summary>Column: default p7, format p8, alignment p9 (DataGridViewContentAlignment), read-only p10, visible p11.</summary>
-            Public Sub Kolon_Ekle(dgv As DataGridView, tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, p7 As String, p8 As String, p9 As Integer, p10 As Boolean, p11 As Boolean, backColor As Color, foreColor As Color, sortMode As DataGridViewColumnSortMode, font As Font)
-                Ekle(dgv, sira, Izgara.KolonYap(tip, baslik, alan, genislik, 0, p7, p8, p9, p10, p11, backColor, foreColor, sortMode, font))
+            ''' <summary>Column: default value, format, alignment (DataGridViewContentAlignment), read-only, visible.</summary>
+            Public Sub Kolon_Ekle(dgv As DataGridView, tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, varsayilan As String, bicim As String, hiza As Integer, saltOkunur As Boolean, gorunur As Boolean, backColor As Color, foreColor As Color, sortMode As DataGridViewColumnSortMode, font As Font)
+                Ekle(dgv, sira, Izgara.KolonYap(tip, baslik, alan, genislik, 0, varsayilan, bicim, hiza, saltOkunur, gorunur, backColor, foreColor, sortMode, font))
             End Sub
-            ''' <summary>Column: max length p7, default p8, format p9, alignment p10, read-only p11, visible p12.</summary>
-            Public Sub Kolon_Ekle(dgv As DataGridView, tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, p7 As Integer, p8 As String, p9 As String, p10 As Integer, p11 As Boolean, p12 As Boolean, backColor As Color, foreColor As Color, sortMode As DataGridViewColumnSortMode, font As Font)
-                Ekle(dgv, sira, Izgara.KolonYap(tip, baslik, alan, genislik, p7, p8, p9, p10, p11, p12, backColor, foreColor, sortMode, font))
+            ''' <summary>Column: max length, default value, format, alignment, read-only, visible.</summary>
+            Public Sub Kolon_Ekle(dgv As DataGridView, tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, uzunluk As Integer, varsayilan As String, bicim As String, hiza As Integer, saltOkunur As Boolean, gorunur As Boolean, backColor As Color, foreColor As Color, sortMode As DataGridViewColumnSortMode, font As Font)
+                Ekle(dgv, sira, Izgara.KolonYap(tip, baslik, alan, genislik, uzunluk, varsayilan, bicim, hiza, saltOkunur, gorunur, backColor, foreColor, sortMode, font))
             End Sub
             Private Sub Ekle(dgv As DataGridView, sira As Integer, k As DataGridViewColumn)
                 dgv.AutoGenerateColumns = False

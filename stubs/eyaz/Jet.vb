@@ -10,7 +10,7 @@ Imports System.Text.RegularExpressions
 Namespace eyaz
     Partial Public Module eyazdll4
 
-        Public Function SQL_KOS(baglanti As String, sql As String, p3 As Boolean) As Boolean
+        Public Function SQL_KOS(baglanti As String, sql As String, mesaj As Boolean) As Boolean
             Try
                 Dim B As New System.Data.Common.DbConnectionStringBuilder()
                 B.ConnectionString = baglanti
@@ -23,13 +23,13 @@ Namespace eyaz
                 End If
                 Return True
             Catch ex As Exception
-                If p3 Then MKUTU("Hata (" & SQL_TUR & ") : " & ex.Message, "T", "Uyarı")
+                If mesaj Then MKUTU("Hata (" & SQL_TUR & ") : " & ex.Message, "T", "Uyarı")
                 Return False
             End Try
         End Function
 
-        Public Sub SQL_Kos_mdb(sql As String, dosya As String, p3 As Boolean)
-            SQL_KOS("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dosya & ";", sql, p3)
+        Public Sub SQL_Kos_mdb(sql As String, dosya As String, mesaj As Boolean)
+            SQL_KOS("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dosya & ";", sql, mesaj)
         End Sub
 
         ' An Access database starts with the Jet signature; anything else is refused as Jet does.

@@ -41,10 +41,10 @@ Namespace eyaz
             Height = Kutu.PreferredHeight
         End Sub
 
-        ''' <summary>Names the control, sets focus colours (c1/c2) and normal colours (c3/c4), length, text and the form to call back.</summary>
-        Protected Sub Hazirla(ad As String, c1 As Color, c2 As Color, c3 As Color, c4 As Color, uzunluk As Integer, metin As String, frm As Form)
+        ''' <summary>Names the control, sets focus colours and normal colours, length, text and the form to call back.</summary>
+        Protected Sub Hazirla(ad As String, odakYaziRengi As Color, odakZeminRengi As Color, normalYaziRengi As Color, normalZeminRengi As Color, uzunluk As Integer, metin As String, frm As Form)
             If ad <> "" Then Name = ad
-            OdakYazi = c1 : OdakZemin = c2 : NormalYazi = c3 : NormalZemin = c4
+            OdakYazi = odakYaziRengi : OdakZemin = odakZeminRengi : NormalYazi = normalYaziRengi : NormalZemin = normalZeminRengi
             If uzunluk > 0 Then Kutu.MaxLength = uzunluk
             Kutu.Text = metin
             Sahip = frm
@@ -127,8 +127,8 @@ Namespace eyaz
         Public Function TarihUk() As String
             Return eyazdll4.TTAR.TR2UK(TextBox1.Text)
         End Function
-        Public Sub Yukle(ad As String, c1 As Color, c2 As Color, c3 As Color, c4 As Color, p6 As Integer, tarih As String, frm As Form)
-            Hazirla(ad, c1, c2, c3, c4, p6, tarih, frm)
+        Public Sub Yukle(ad As String, odakYaziRengi As Color, odakZeminRengi As Color, normalYaziRengi As Color, normalZeminRengi As Color, uzunluk As Integer, tarih As String, frm As Form)
+            Hazirla(ad, odakYaziRengi, odakZeminRengi, normalYaziRengi, normalZeminRengi, uzunluk, tarih, frm)
         End Sub
         Protected Overrides Function KarakterUygun(c As Char) As Boolean
             Return Char.IsControl(c) OrElse Char.IsDigit(c) OrElse c = "."c OrElse c = "/"c
@@ -155,8 +155,8 @@ Namespace eyaz
         Public Sub New()
             Metin = Kutu
         End Sub
-        Public Sub Yukle(ad As String, c1 As Color, c2 As Color, c3 As Color, c4 As Color, p6 As Integer, p7 As String, frm As Form)
-            Hazirla(ad, c1, c2, c3, c4, p6, p7, frm)
+        Public Sub Yukle(ad As String, odakYaziRengi As Color, odakZeminRengi As Color, normalYaziRengi As Color, normalZeminRengi As Color, uzunluk As Integer, yazi As String, frm As Form)
+            Hazirla(ad, odakYaziRengi, odakZeminRengi, normalYaziRengi, normalZeminRengi, uzunluk, yazi, frm)
         End Sub
     End Class
 

@@ -17,10 +17,10 @@ Imports System.Globalization
 Namespace eyaz
     Partial Public Module eyazdll4
         ''' <summary>
-        ''' The SQL of report raporId with its criteria put in. p2 = 0 puts in the values; any other
-        ''' p2 leaves every criterion out (1=1, empty values).
+        ''' The SQL of report raporId with its criteria put in. kosulsuz = 0 puts in the values; any other
+        ''' kosulsuz leaves every criterion out (1=1, empty values).
         ''' </summary>
-        Public Function Kosul_Uret(raporId As Long, p2 As Integer) As String
+        Public Function Kosul_Uret(raporId As Long, kosulsuz As Integer) As String
             Dim rapor As DataTable = SQL_TABLO_P("SELECT a_sql FROM TBL_FR_RAPOR WHERE a_id = @p0", raporId)
             If rapor Is Nothing OrElse rapor.Rows.Count = 0 Then Return ""
             Dim sql As String = NULA(rapor, 0, "a_sql")
@@ -29,8 +29,8 @@ Namespace eyaz
             If kr IsNot Nothing Then
                 For i As Integer = 0 To kr.Rows.Count - 1
                     Dim n As String = CStr(NULN(kr, i, "a_sira"))
-                    Dim d1 As String = If(p2 = 0, NULA(kr, i, "a_deg1"), "")
-                    Dim d2 As String = If(p2 = 0, NULA(kr, i, "a_deg2"), "")
+                    Dim d1 As String = If(kosulsuz = 0, NULA(kr, i, "a_deg1"), "")
+                    Dim d2 As String = If(kosulsuz = 0, NULA(kr, i, "a_deg2"), "")
                     Dim kosul As String = Kosul_Yaz(NULA(kr, i, "a_adi"), NULA(kr, i, "a_kos"), CInt(NULN(kr, i, "a_tur")), d1, d2)
                     Dim yer As Boolean = sql.Contains("@" & n & "@")
                     sql = sql.Replace("@" & n & "@", If(kosul = "", "1=1", "(" & kosul & ")"))

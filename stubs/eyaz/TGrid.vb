@@ -39,20 +39,20 @@ Namespace eyaz
         End Sub
 
         ''' <summary>Ties the grid to its form (for the callbacks) and names it; the flags are kept as given.</summary>
-        Public Sub eyaz_Yukle(frm As Form, p2 As Boolean, p3 As Boolean, p4 As Boolean, p5 As Boolean, p6 As Boolean, ad As String)
+        Public Sub eyaz_Yukle(frm As Form, cokluSecim As Boolean, kolonSirala As Boolean, satirSil As Boolean, kolonBoyutla As Boolean, p6 As Boolean, ad As String)
             Sahip = frm
             If ad <> "" Then Name = ad
-            DGV.AllowUserToDeleteRows = p4
-            DGV.AllowUserToResizeColumns = p5
-            DGV.AllowUserToOrderColumns = p3
-            DGV.MultiSelect = p2
+            DGV.AllowUserToDeleteRows = satirSil
+            DGV.AllowUserToResizeColumns = kolonBoyutla
+            DGV.AllowUserToOrderColumns = kolonSirala
+            DGV.MultiSelect = cokluSecim
         End Sub
 
-        ''' <summary>Adds a column: field alan, caption baslik, width, max length, default p7, format p8,
-        ''' alignment p9 (DataGridViewContentAlignment), read-only p10, visible p11, frozen p12, colours.</summary>
-        Public Sub eyaz_Kolon_Ekle2(tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, p6 As Integer, p7 As String, p8 As String, p9 As Integer, p10 As Boolean, p11 As Boolean, p12 As Boolean, backColor As Color, foreColor As Color)
-            Dim k = eyazdll4.Izgara.KolonYap(tip, baslik, alan, genislik, p6, p7, p8, p9, p10, p11, backColor, foreColor, DataGridViewColumnSortMode.NotSortable, Nothing)
-            k.Frozen = p12
+        ''' <summary>Adds a column: field alan, caption baslik, width, max length, default value, format,
+        ''' alignment (DataGridViewContentAlignment), read-only, visible, frozen, colours.</summary>
+        Public Sub eyaz_Kolon_Ekle2(tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, uzunluk As Integer, varsayilan As String, bicim As String, hiza As Integer, saltOkunur As Boolean, gorunur As Boolean, sabit As Boolean, backColor As Color, foreColor As Color)
+            Dim k = eyazdll4.Izgara.KolonYap(tip, baslik, alan, genislik, uzunluk, varsayilan, bicim, hiza, saltOkunur, gorunur, backColor, foreColor, DataGridViewColumnSortMode.NotSortable, Nothing)
+            k.Frozen = sabit
             DGV.Columns.Add(k)
             If sira >= 0 AndAlso sira < DGV.Columns.Count Then k.DisplayIndex = sira
         End Sub

@@ -142,15 +142,15 @@ Namespace eyaz
         End Property
 
         ''' <summary>Adds a column. tip "BT" gets a button at the cell's right (XGrid_But_Click); "HM"/"R" hold
-        ''' numbers. p6 max length, p7 default value of new rows, p8 format, p9 alignment
-        ''' (DataGridViewContentAlignment), p10 read-only, p11 visible.</summary>
-        Public Sub X_Kolon_Ekle(tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, p6 As Integer, p7 As String, p8 As String, p9 As Integer, p10 As Boolean, p11 As Boolean, backColor As Color, foreColor As Color, sortMode As DataGridViewColumnSortMode, font As Font)
+        ''' numbers. Max length, default value of new rows, format, alignment
+        ''' (DataGridViewContentAlignment), read-only, visible.</summary>
+        Public Sub X_Kolon_Ekle(tip As String, sira As Integer, baslik As String, alan As String, genislik As Integer, uzunluk As Integer, varsayilan As String, bicim As String, hiza As Integer, saltOkunur As Boolean, gorunur As Boolean, backColor As Color, foreColor As Color, sortMode As DataGridViewColumnSortMode, font As Font)
             Kuruluyor = True
-            Dim k = eyazdll4.Izgara.KolonYap(tip, baslik, alan, genislik, p6, p7, p8, p9, p10, p11, backColor, foreColor, sortMode, font)
+            Dim k = eyazdll4.Izgara.KolonYap(tip, baslik, alan, genislik, uzunluk, varsayilan, bicim, hiza, saltOkunur, gorunur, backColor, foreColor, sortMode, font)
             Izg.Columns.Add(k)
             If sira >= 0 AndAlso sira < Izg.Columns.Count Then k.DisplayIndex = sira
             If UCase(tip) = "BT" Then ButonKolonlari.Add(alan)
-            If p7 <> "" Then Varsayilanlar(alan) = p7
+            If varsayilan <> "" Then Varsayilanlar(alan) = varsayilan
         End Sub
 
         ''' <summary>Applies the user's saved layout (order, widths, hidden columns) and starts keeping changes.</summary>

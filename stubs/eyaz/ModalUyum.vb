@@ -14,12 +14,12 @@ Imports System.Reflection
 
 Namespace eyaz
     Public Module ModalUyum
-        Private ReadOnly Liste As FieldInfo = GetType(Form).GetField("disabled_by_showdialog", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Private ReadOnly KapaliAlani As FieldInfo = GetType(Form).GetField("disabled_by_showdialog", BindingFlags.NonPublic Or BindingFlags.Instance)
         Private ReadOnly Izlenen As New HashSet(Of Form)
         Private Kurulu As Boolean
 
         Public Sub Kur()
-            If Kurulu OrElse Liste Is Nothing Then Exit Sub
+            If Kurulu OrElse KapaliAlani Is Nothing Then Exit Sub
             Kurulu = True
             AddHandler Application.Idle, AddressOf Izle
         End Sub
@@ -39,7 +39,7 @@ Namespace eyaz
         Private Sub Gorunurluk(sender As Object, e As EventArgs)
             Dim F = DirectCast(sender, Form)
             If F.Visible AndAlso Not F.IsDisposed Then Exit Sub
-            Dim Kapali = TryCast(Liste.GetValue(F), ArrayList)
+            Dim Kapali = TryCast(KapaliAlani.GetValue(F), ArrayList)
             If Kapali Is Nothing Then Exit Sub
             For Each D As Form In Kapali
                 If Not D.IsDisposed Then D.Enabled = True

@@ -84,7 +84,7 @@ Public Class BaslangicTests
         f.Show()
         Assert.Equal({"Merkez", "Şube"}, Enumerable.Range(0, f.DGV1.RowCount).Select(Function(i) CStr(f.DGV1("a_kod", i).Value)).ToArray())
         f.DGV1.CurrentCell = f.DGV1("a_kod", 0)
-        MesajKutusu.Cevaplar.Enqueue("E")
+        MesajKutusu.Cevaplar.Enqueue(XL_Evet)
         f.Button5.PerformClick()                       ' Sil
         Assert.Contains("Merkez kaydı silinsin mi ?", MesajKutusu.Metinler())
         Assert.Contains("Initial Catalog=magaza_Şube", Baslangic.Ilk_Baglanti())

@@ -83,12 +83,12 @@ Public Class HareketTests
     ' The stored offset: a second incremental read takes only the receipt appended since the first.
     <Fact>
     Public Sub Incremental_read_takes_only_what_was_appended()
-        Dim Klasor = IO.Path.Combine(IO.Path.GetTempPath(), "possys_hareket_" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(Klasor)
-        IO.File.Copy(VERI & "HR050324.002", Klasor & "HR050324.002")
-        SQL_KOS_P("UPDATE " & KUL.tfrm & "sys_cihaz SET a_vklas = @p0 WHERE a_id = 2", True, Klasor)
+        Dim GeciciKlasor = IO.Path.Combine(IO.Path.GetTempPath(), "possys_hareket_" & Guid.NewGuid().ToString("N")) & "/"
+        IO.Directory.CreateDirectory(GeciciKlasor)
+        IO.File.Copy(VERI & "HR050324.002", GeciciKlasor & "HR050324.002")
+        SQL_KOS_P("UPDATE " & KUL.tfrm & "sys_cihaz SET a_vklas = @p0 WHERE a_id = 2", True, GeciciKlasor)
         Dim F = Al(Nothing, 2, Butun:=False)
-        IO.File.AppendAllText(Klasor & "HR050324.002", String.Join(vbCrLf, {"16,002,00,FIS,K02,000203", "17,002,00,TAR,05/03/2024,09:45:00",
+        IO.File.AppendAllText(GeciciKlasor & "HR050324.002", String.Join(vbCrLf, {"16,002,00,FIS,K02,000203", "17,002,00,TAR,05/03/2024,09:45:00",
             "18,002,00,SAT,000001000001,00000000000000002500", "19,002,00,TOP,,2500", "20,002,00,NAK,,2500", "21,002,00,SON,,,"}) & vbCrLf)
         F.Button1.PerformClick()
         Assert.Equal("FIS3=115 | IPT=20 SAT=135 | KRD2=40 NAK0=75 |", Ozet(2))
@@ -227,10 +227,10 @@ Public Class HareketTests
         K.DGV2.ClearSelection()
         K.DGV2.Rows(2).Selected = True
         K.Button7.PerformClick()
-        MesajKutusu.Cevaplar.Enqueue("H")
+        MesajKutusu.Cevaplar.Enqueue(XL_Hayir)
         K.Button2.PerformClick()
         Assert.Equal("FIS2=90 | IPT=20 SAT=110 | KRD1=40 NAK0=50 |", Ozet(1))
-        MesajKutusu.Cevaplar.Enqueue("E")
+        MesajKutusu.Cevaplar.Enqueue(XL_Evet)
         K.Button2.PerformClick()
         Assert.Equal("Seçilen Cihazların verilen Tarih arasındaki tüm kayıtları silinecektir.", MesajKutusu.SonMetin)
         Assert.Equal("| | |", Ozet(1))

@@ -73,7 +73,7 @@ Public Class RaporTests
         Dim veri = Onizleme(frm).Single()
         Assert.Equal("S1", NULA(veri, 0, "a_kod"))
         Assert.Equal(1, veri.Rows.Count)
-        Assert.StartsWith("Data Source=127.0.0.1;", CType(frm.FReport.FindObject("Connection"), Object).ConnectionString)
+        Assert.StartsWith("Data Source=127.0.0.1;", frm.FReport.FindObject("Connection").ConnectionString)
     End Sub
 
     ' Report types: add (empty name, duplicate), search, edit, view, delete (refused, then confirmed).

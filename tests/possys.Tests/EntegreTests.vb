@@ -1,4 +1,4 @@
-' Posting register movements to accounting (Kasa_Entegre, genel.6-12) and cancelling postings
+' Posting register movements to accounting (Kasa_Entegre, genel.Entegre_Et_*) and cancelling postings
 ' (Kasa_Ent_Ipt), through the forms' own buttons, on a database made by the program's schema.
 Public Class EntegreTests
     Private Const TAR As String = "15.12.2026"

@@ -9,7 +9,7 @@ Public Class VeriKatmaniTests
         MesajKutusu.TestModu = True
     End Sub
 
-    ' genel.3.vb's DDL: brackets, COLLATE Turkish_CI_AS, PRIMARY KEY CLUSTERED, ON [PRIMARY], named DEFAULT.
+    ' genel.db_create.vb's DDL: brackets, COLLATE Turkish_CI_AS, PRIMARY KEY CLUSTERED, ON [PRIMARY], named DEFAULT.
     <Fact>
     Public Sub Create_table_in_TSQL_form_runs_and_compares_Turkish_case_insensitively()
         Assert.True(SQL_KOS("CREATE TABLE [x_flisted] ( [a_fid] [int] NOT NULL , [a_adi] [nvarchar] (100) COLLATE Turkish_CI_AS NULL , " &
@@ -21,7 +21,7 @@ Public Class VeriKatmaniTests
         Assert.Equal(1, SQL_TABLO("SELECT a_fid FROM x_flisted WHERE a_adi Like N'terazi%'").Rows.Count)
     End Sub
 
-    ' genel.3.vb: ALTER TABLE dbo.t ADD c1 .., c2 .. ; a column that exists makes the whole ADD fail.
+    ' genel.db_create.vb: ALTER TABLE dbo.t ADD c1 .., c2 .. ; a column that exists makes the whole ADD fail.
     <Fact>
     Public Sub Multi_column_alter_add_is_all_or_nothing()
         SQL_KOS("CREATE TABLE t1 (a_id int)", False)
@@ -32,7 +32,7 @@ Public Class VeriKatmaniTests
         Assert.True(SQL_KOS("ALTER TABLE dbo.t1 ALTER COLUMN  [a_not] [nvarchar] (100) COLLATE Turkish_CI_AS NULL", False))
     End Sub
 
-    ' genel.5.vb: SELECT TOP 1 ... ORDER BY ... DESC
+    ' genel.FIYAT_BUL.vb: SELECT TOP 1 ... ORDER BY ... DESC
     <Fact>
     Public Sub Select_top_1_returns_the_first_row_of_the_order()
         SQL_KOS("CREATE TABLE t2 (a_tarih smalldatetime, a_fiy float)", False)
@@ -44,7 +44,7 @@ Public Class VeriKatmaniTests
         Assert.Equal("05.03.2024", TTAR.KTAR(NULA(dt, 0, "TARIH")))
     End Sub
 
-    ' Cihaz.3.vb / Fr_Rapor.vb: text + ' - ' + text; genel.3.vb: a_starih = a_starih + ' 23:59:00'.
+    ' Cihaz.Load.vb / Fr_Rapor.vb: text + ' - ' + text; genel.db_create.vb: a_starih = a_starih + ' 23:59:00'.
     <Fact>
     Public Sub Plus_with_a_text_literal_concatenates_and_a_time_literal_adds_the_time()
         SQL_KOS("CREATE TABLE t3 (a_kod nvarchar(10), a_adi nvarchar(30), a_starih smalldatetime)", False)

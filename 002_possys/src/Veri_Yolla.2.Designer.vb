@@ -1,4 +1,0 @@
-Partial Class Veri_Yolla
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -6,7 +6,7 @@
 # Build first: dotnet build possys.slnx. Needs a display (xvfb-run -a ./start.sh where there is no screen).
 set -euo pipefail
 cd "$(dirname "$0")"
-bin=002_possys/src/bin/Debug/net48
+bin=possys/src/bin/Debug/net48
 server=stubs/LisansServer/bin/Debug/net48/LisansServer.exe
 export MONO_IOMAP=all
 log=$(mktemp)

@@ -1,4 +1,4 @@
-// Tests of the licence library's calls (001_ELisansExtensions) against the licence-service stand-in.
+// Tests of the licence library's calls (ELisansExtensions) against the licence-service stand-in.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;

@@ -80,7 +80,6 @@ namespace ELisansExtensions
                 lock (ProgressLock)
                     UpdateProgress.Add(new UpdateDownloadInfo() { FileName = update.FileName, Status = UpdateDownloadStatus.Processing });
                 var wClient = new WebClient();
-                wClient.DownloadDataAsync(new Uri(update.UpdatePath));
 
                 wClient.DownloadDataCompleted += (o, e) =>
                 {
@@ -122,6 +121,7 @@ namespace ELisansExtensions
 
                     wClient.Dispose();
                 };
+                wClient.DownloadDataAsync(new Uri(update.UpdatePath));
 
             }
         }

@@ -33,7 +33,6 @@ Partial Module genel
 
         Dim TK_CARI_ID As Int64 = 0
 
-        Dim STFIYAT As Double = 0
         Dim STUTAR As Double = 0
 
         SQL = ""
@@ -155,18 +154,18 @@ Partial Module genel
                 If eyaz.ST_KART.BUL(eyaz.NULA(tablo, j, "a_sbar")) = False Then
                     TextBox1 += vbNewLine & eyaz.NULA(tablo, j, "a_sbar")
                 Else
-                    ' STFIYAT is the receipt's gross line value. The multiplier turns the quantity
+                    ' STUTAR is the receipt's gross line value. The multiplier turns the quantity
                     ' into base units, the value is spread over them, then VAT is removed. Worked
                     ' example: 2 × 11.8 with multiplier 1 and 18% VAT gives 23.6 and unit 11.8, so
                     ' 10 net. MLUTAR is 20, a 10% a_inyuz makes it 18, and KDV is 3.24.
                     MIKTAR = eyaz.NULD(tablo, j, "a_miktar")
                     MLIFIY = eyaz.NULD(tablo, j, "a_fiyat")
-                    STFIYAT = MIKTAR * MLIFIY
+                    STUTAR = MIKTAR * MLIFIY
 
                     ' A zero quantity or multiplier makes the Double divisions below give Infinity
                     ' or NaN instead of raising an error.
                     MIKTAR *= eyaz.ST_KART.SKART.S98_Carpan
-                    MLIFIY = STFIYAT / MIKTAR
+                    MLIFIY = STUTAR / MIKTAR
                     KDVORAN = Val(eyaz.ST_KART.SKART.S08_sakdvor)
                     MLKDV = 1 + KDVORAN / 100
                     MLIFIY = MLIFIY / MLKDV
@@ -243,11 +242,11 @@ Partial Module genel
                 Else
                     MIKTAR = eyaz.NULD(tablo, j, "a_miktar")
                     MLIFIY = eyaz.NULD(tablo, j, "a_fiyat")
-                    STFIYAT = MIKTAR * MLIFIY
+                    STUTAR = MIKTAR * MLIFIY
                     ' This is the same base-unit conversion as for sale lines, but VAT is not
                     ' taken out, so MLIFIY stays a gross unit price for the match below.
                     MIKTAR *= eyaz.ST_KART.SKART.S98_Carpan
-                    MLIFIY = STFIYAT / MIKTAR
+                    MLIFIY = STUTAR / MIKTAR
 
                     MLUTAR = MLIFIY * MIKTAR
                     MLUTAR = MLUTAR - (MLUTAR / 100) * eyaz.NULD(tablo, j, "a_inyuz")
@@ -359,11 +358,11 @@ Partial Module genel
             End If
 
             '->stk hizala
-            Dim TRm As Int64
+            Dim Dekont_Id As Int64
 
             Dim G_DEPO As Double = 0
-            Dim G_STOK As Double = 0
             Dim G_MIK As Double = 0
+            Dim G_STOK_ID As Double = 0
             Dim tablo_han As New DataTable
 
             Dim gctf As String = ""
@@ -402,20 +401,18 @@ Partial Module genel
                     tablo_han = eyaz.SQL_TABLO(SQL, "T")
 
                     For t As Integer = 0 To tablo_han.Rows.Count - 1
-                        ' G_MIK receives the stock id and G_STOK the quantity; stok_miktar and
-                        ' depo_stok_miktar take them in that order.
-                        G_MIK = eyaz.NULD(tablo_han, t, "a_stok_id")
+                        G_STOK_ID = eyaz.NULD(tablo_han, t, "a_stok_id")
                         G_DEPO = eyaz.NULD(tablo_han, t, "a_ambar_id")
-                        G_STOK = eyaz.NULD(tablo_han, t, "a_mik")
+                        G_MIK = eyaz.NULD(tablo_han, t, "a_mik")
 
                         ' gctf is always "C" in this method, so only the "C+" branch runs.
                         If gctf = "G" Then
-                            eyaz.BG.stok_miktar(G_MIK, G_STOK, "G+")
-                            eyaz.BG.depo_stok_miktar(G_DEPO, G_MIK, G_STOK, "G+")
+                            eyaz.BG.stok_miktar(G_STOK_ID, G_MIK, "G+")
+                            eyaz.BG.depo_stok_miktar(G_DEPO, G_STOK_ID, G_MIK, "G+")
                         End If
                         If gctf = "C" Then
-                            eyaz.BG.stok_miktar(G_MIK, G_STOK, "C+")
-                            eyaz.BG.depo_stok_miktar(G_DEPO, G_MIK, G_STOK, "C+")
+                            eyaz.BG.stok_miktar(G_STOK_ID, G_MIK, "C+")
+                            eyaz.BG.depo_stok_miktar(G_DEPO, G_STOK_ID, G_MIK, "C+")
                         End If
 
                     Next
@@ -469,7 +466,7 @@ Partial Module genel
                             .V14_MasMer = 0
                             .V14_MasYer = 0
                             .V15_SubeId = eyaz.NULN(tablo4, 0, "a_magaza")
-                            TRm = .Dekont_Ekle(29)
+                            Dekont_Id = .Dekont_Ekle(29)
                         End With
 
                         ' a_sira is the next number after the highest one already recorded for
@@ -487,9 +484,9 @@ Partial Module genel
                         SQL += " " & eyaz.NULN(tablo, 0, "EBID") + 1 & ", "
                         SQL += " 'KASA' , "
                         SQL += " " & eyaz.NULN(tablo4, 0, "a_kasid") & ", "
-                        ' a_etur 29 and a_eid TRm point at the cash voucher that was just added.
+                        ' a_etur 29 and a_eid Dekont_Id point at the cash voucher that was just added.
                         SQL += " 29, "
-                        SQL += " " & TRm & ", "
+                        SQL += " " & Dekont_Id & ", "
                         SQL += " '' , "
                         SQL += "  0, "
                         SQL += "  " & Cihaz & ", "
@@ -573,10 +570,10 @@ Partial Module genel
                             End If
 
                             .V18_Bloke = 1
-                            TRm = .Dekont_Ekle(65)
+                            Dekont_Id = .Dekont_Ekle(65)
                         End With
 
-                        Dim tablo_ay_net As New DataTable
+                        Dim tablo_nakit As New DataTable
 
                         Dim k As Integer = 0
                         SQL = ""
@@ -585,10 +582,10 @@ Partial Module genel
                         ' is read again for each row.
                         SQL = "SELECT a_tur, a_id, a_mebla"
                         SQL += " FROM " & eyaz.KUL.tper & "nakitgc"
-                        SQL += " WHERE a_tur=65 AND a_kkt_mas=" & TRm & ""
-                        tablo_ay_net = eyaz.SQL_TABLO(SQL, "T")
+                        SQL += " WHERE a_tur=65 AND a_kkt_mas=" & Dekont_Id & ""
+                        tablo_nakit = eyaz.SQL_TABLO(SQL, "T")
 
-                        For k = 0 To tablo_ay_net.Rows.Count - 1
+                        For k = 0 To tablo_nakit.Rows.Count - 1
                             SQL = "SELECT MAX(a_sira) AS EBID"
                             SQL += " FROM " & eyaz.KUL.tper & "faturakapat"
                             SQL += " WHERE (a_ftur = " & STK_FTUR & ") AND (a_fid = " & STK_FID & ")"
@@ -603,13 +600,13 @@ Partial Module genel
                             SQL += " 'BANKA' , "
                             SQL += " " & Banka_SOZ_ID & ", "
                             SQL += " 65, "
-                            SQL += " " & eyaz.NULD(tablo_ay_net, k, "a_id") & ", "
+                            SQL += " " & eyaz.NULD(tablo_nakit, k, "a_id") & ", "
                             SQL += " '' , "
                             SQL += "  0, "
                             SQL += "  " & Cihaz & ", "
                             SQL += " '" & Replace(eyaz.TTAR.TR2UK(eyaz.NULA(tablo0, i, "a_tarih")), "'", "''") & "' , "
                             SQL += " '" & ACK.Replace("'", " ") & "' , "
-                            SQL += "  " & eyaz.NULD(tablo_ay_net, k, "a_mebla") & " ,"
+                            SQL += "  " & eyaz.NULD(tablo_nakit, k, "a_mebla") & " ,"
 
                             If eyaz.NULN(tablo_cari, j, "a_taksay") = 0 Then
                                 SQL += " 'Tek',"

@@ -36,7 +36,7 @@ Partial Module genel
         Dim Tot_Isk As Double = 0.0
         Dim Ind_Tut As Double = 0.0
         Dim Odm_Tut As Double = 0.0
-        Dim Bank_Id As Long = 0
+        Dim Dekont_Id As Long = 0
         Dim Ack_Str$ = ""
         Dim m_ID As Long = 0
         Sql = ""
@@ -400,8 +400,8 @@ Partial Module genel
                 End If
 
                 ' DEPO MİKTARLARINI GÜNCELLE
-                Dim ASTOK_ID As Double = 0
                 Dim AAMBAR_ID As Double = 0
+                Dim ASTOK_ID As Double = 0
                 Dim AMIK As Double = 0
                 Dim ROW_AMBAR As Integer = 0
                 Dim TAB_AMBAR As New DataTable
@@ -446,16 +446,16 @@ Partial Module genel
                         TAB_AMBAR = SQL_TABLO(Sql, "T", False, False, False)
 
                         For ROW_AMBAR = 0 To TAB_AMBAR.Rows.Count - 1
-                            AAMBAR_ID = NULD(TAB_AMBAR, ROW_AMBAR, "a_stok_id")
-                            ASTOK_ID = NULD(TAB_AMBAR, ROW_AMBAR, "a_ambar_id")
+                            ASTOK_ID = NULD(TAB_AMBAR, ROW_AMBAR, "a_stok_id")
+                            AAMBAR_ID = NULD(TAB_AMBAR, ROW_AMBAR, "a_ambar_id")
                             AMIK = NULD(TAB_AMBAR, ROW_AMBAR, "a_mik")
                             If ISLET_TIP$ = "G" Then
-                                BG.stok_miktar(CLng(AAMBAR_ID), AMIK, "G+")
-                                BG.depo_stok_miktar(CLng(ASTOK_ID), CLng(AAMBAR_ID), AMIK, "G+")
+                                BG.stok_miktar(CLng(ASTOK_ID), AMIK, "G+")
+                                BG.depo_stok_miktar(CLng(AAMBAR_ID), CLng(ASTOK_ID), AMIK, "G+")
                             End If
                             If ISLET_TIP$ = "C" Then
-                                BG.stok_miktar(CLng(AAMBAR_ID), AMIK, "C+")
-                                BG.depo_stok_miktar(CLng(ASTOK_ID), CLng(AAMBAR_ID), AMIK, "C+")
+                                BG.stok_miktar(CLng(ASTOK_ID), AMIK, "C+")
+                                BG.depo_stok_miktar(CLng(AAMBAR_ID), CLng(ASTOK_ID), AMIK, "C+")
                             End If
                         Next
                     End If
@@ -506,7 +506,7 @@ Partial Module genel
 
                             ' Dekont_Ekle returns the id of the new voucher, which becomes a_eid
                             ' on the closing row.
-                            Bank_Id = KAS_DEKONT.Dekont_Ekle(29)
+                            Dekont_Id = KAS_DEKONT.Dekont_Ekle(29)
 
                             ' Closing rows are numbered per invoice as the current highest a_sira
                             ' plus one. This is read again before every insert.
@@ -524,7 +524,7 @@ Partial Module genel
                             Sql += " 'KASA' , "
                             Sql += " " & NULN(KasTAB, 0, "a_kasid") & ", "
                             Sql += " 29, "
-                            Sql += " " & Bank_Id & ", "
+                            Sql += " " & Dekont_Id & ", "
                             Sql += " '' , "
                             Sql += "  " & 0 & ", "
                             Sql += "  " & Cihaz & ", "
@@ -601,7 +601,7 @@ Partial Module genel
                                 KAS_DEKONT.V17_Cekim_Taksit = NULN(DETTAB, IDAL, "a_taksay")
                             End If
                             KAS_DEKONT.V18_Bloke = 1
-                            Bank_Id = KAS_DEKONT.Dekont_Ekle(65)
+                            Dekont_Id = KAS_DEKONT.Dekont_Ekle(65)
 
                             Dim NAKTAB As New DataTable
                             Dim RNK As Integer = 0
@@ -611,7 +611,7 @@ Partial Module genel
                             ' row with its own a_mebla.
                             Sql = "SELECT a_tur, a_id, a_mebla"
                             Sql += " FROM " & KUL.tper & "nakitgc"
-                            Sql += " WHERE a_tur=65 AND a_kkt_mas=" & Bank_Id & ""
+                            Sql += " WHERE a_tur=65 AND a_kkt_mas=" & Dekont_Id & ""
 
                             NAKTAB = SQL_TABLO(Sql, "T", False, False, False)
                             RNK = 0

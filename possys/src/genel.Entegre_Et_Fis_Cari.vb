@@ -14,8 +14,8 @@ Partial Module genel
         Dim DTS As New DataTable
         Dim MASC As New DataTable
 
-        Dim STK_ID As Integer = 0
-        Dim YardimciId As Int64 = 0
+        Dim STK_FTUR As Integer = 0
+        Dim STK_FID As Int64 = 0
         Dim YID As Integer = 0
         Dim YID2 As Integer = 0
 
@@ -29,7 +29,7 @@ Partial Module genel
         Dim KDVO As Double = 0
         Dim KDVT As Double = 0
 
-        Dim Kullanici As String = ""
+        Dim ACK As String = ""
 
         Dim KasaTahDekId As Int64 = 0
         Dim Banka As Int64 = 0
@@ -60,10 +60,10 @@ Partial Module genel
         DT = SQL_TABLO(B, "T", False, False, False)
 
         For YID = 0 To DT.Rows.Count - 1
-            STK_ID = 10
+            STK_FTUR = 10
             ' This id ties together the invoice header, its lines, the stock movement and the
             ' faturakapat rows.
-            YardimciId = TSAY.MAX_FIS_SCFAT(STK_ID, 1)
+            STK_FID = TSAY.MAX_FIS_SCFAT(STK_FTUR, 1)
 
             B = ""
             B = "SELECT a_id, a_kod, a_adi"
@@ -83,11 +83,11 @@ Partial Module genel
             B = "INSERT INTO " & KUL.tper & "stkcmas"
             B &= " (a_tur, a_id, a_kod, a_bno, a_ack, a_tarih, a_cari_id, a_ambar_id, a_giskonto, a_isktop, a_kdvtop, a_tuttop, a_cuser, a_cdate, a_ctime, a_muser, a_mdate, a_mtime, a_bloke, a_kesin, a_fcari, a_fadres1, a_fadres2, a_fvno, a_fvda, a_ka, a_irsaliye, a_irsaliyetar, a_vadetarihi, a_fattur, a_katur, a_kayer, a_taksay, a_dkatur, a_dkayer, a_dtaksay, a_harpuan, a_kdvtevora, a_kdvtevtut, a_otvtop, a_kdvyuv, a_sube_id) "
             B &= " Select "
-            B &= " " & STK_ID & " as a_tur,"
-            B &= " " & YardimciId & " as a_id,"
+            B &= " " & STK_FTUR & " as a_tur,"
+            B &= " " & STK_FID & " as a_id,"
             ' Code is the device and invoice id joined by a hyphen, e.g. device 3 and id 120 give
             ' "3-120". The ledger entry uses the same string.
-            B &= " '" & Cihaz & "-" & YardimciId & "' as a_kod,"
+            B &= " '" & Cihaz & "-" & STK_FID & "' as a_kod,"
             B &= " '" & Replace(NULA(DT, YID, "a_fisno"), "'", "''") & "' as a_bno,"
             B &= " 'POS-SYS_Fis " & Cihaz & " " & Replace(NULA(DT, YID, "a_tarih"), "'", "''") & " Satışları' as a_ack,"
             B &= " '" & Replace(TTAR.TR2UK(NULA(DT, YID, "a_tarih")), "'", "''") & "' as a_tarih,"
@@ -179,8 +179,8 @@ Partial Module genel
                     B = "INSERT INTO " & KUL.tper & "stkcdet"
                     B &= " (a_tur, a_id, a_sira, a_tarih, a_cari_id, a_stok_id, a_ambar_id, a_did, a_dtut, a_dkur, a_mik, a_brmfiy, a_kdv, a_kdvtut, a_isk, a_isk1, a_isk2, a_isk3, a_isk4, a_isk5, a_isktut, a_tutar, a_ack, a_otv, a_otvtut, a_perid, a_bloke, a_kesin, a_fattur, a_fatid, a_sbrm, a_sbrmcrp, a_sbrmmik, a_sbrmfiy, a_sube_id, a_gsisko, a_gsiskt) "
                     B &= " Select "
-                    B &= " " & STK_ID & " as a_tur,"
-                    B &= " " & YardimciId & " as a_id,"
+                    B &= " " & STK_FTUR & " as a_tur,"
+                    B &= " " & STK_FID & " as a_id,"
                     B &= " " & FY2 & " as a_sira,"
                     B &= " '" & Replace(TTAR.TR2UK(NULA(DT, YID, "a_tarih")), "'", "''") & "' as a_tarih,"
                     B &= " " & CarId & " as a_cari_id,"
@@ -211,8 +211,8 @@ Partial Module genel
                     B &= " " & NULN(DTS, FY, "a_perid") & " as a_perid,"
                     B &= " 0 as a_bloke,"
                     B &= " 1 as a_kesin, "
-                    B &= " " & STK_ID & " as a_fattur,"
-                    B &= " " & YardimciId & " as a_fatid,"
+                    B &= " " & STK_FTUR & " as a_fattur,"
+                    B &= " " & STK_FID & " as a_fatid,"
                     B &= " '" & Replace(ST_KART.SKART.S03_birim, "'", "''") & "' as a_sbrm,"
                     ' Multiplier is 1 because MIK is already in the stock card's base unit.
                     B &= " " & 1 & " as a_sbrmcrp,"
@@ -257,7 +257,7 @@ Partial Module genel
                     ' A cancellation only finds sale lines of this invoice with the same stock and
                     ' a stored unit price exactly equal to the computed FIY. That happens only
                     ' when the sale row's a_tutar equals its quantity times its price.
-                    B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (a_brmfiy = " & FIY & ")"
+                    B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (a_brmfiy = " & FIY & ")"
                     MAS = SQL_TABLO(B, "T", False, False, False)
 
                     ' Walks the sale lines that match this cancellation. An equal quantity deletes
@@ -268,7 +268,7 @@ Partial Module genel
                         If NULD(MAS, FY2, "a_mik") = MIK Then
                             B = "DELETE "
                             B &= " FROM " & KUL.tper & "stkcdet "
-                            B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ") AND (a_sira = " & NULN(MAS, FY2, "a_sira") & ")"
+                            B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ") AND (a_sira = " & NULN(MAS, FY2, "a_sira") & ")"
                             SQL_KOS(B, False)
                             ' Only the first matching line with an equal quantity is removed.
                             Exit For
@@ -301,13 +301,13 @@ Partial Module genel
                             ' Here a_tutar is the computed net plus VAT, whereas the sale insert
                             ' stored the device's a_nettut.
                             B &= " a_tutar   = " & MTUT + KDVO & ""
-                            B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ") AND (a_sira = " & NULN(MAS, FY2, "a_sira") & ")"
+                            B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ") AND (a_sira = " & NULN(MAS, FY2, "a_sira") & ")"
                             SQL_KOS(B, False)
                             Exit For
                         ElseIf NULD(MAS, FY2, "a_mik") < MIK Then
                             B = "DELETE "
                             B &= " FROM " & KUL.tper & "stkcdet "
-                            B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ") AND (a_sira = " & NULN(MAS, FY2, "a_sira") & ")"
+                            B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ") AND (a_sira = " & NULN(MAS, FY2, "a_sira") & ")"
                             SQL_KOS(B, False)
                             ' If the matching lines run out before this reaches zero, the leftover
                             ' cancelled quantity is not applied to any line.
@@ -321,7 +321,7 @@ Partial Module genel
             ' Totals are summed after cancellations so the header matches the lines that remain.
             B = "SELECT SUM(a_kdvtut) AS KDV, SUM(a_tutar) AS TUT, SUM(a_isktut) AS ISK"
             B &= " FROM " & KUL.tper & "stkcdet"
-            B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ")"
+            B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ")"
             MAS = SQL_TABLO(B, "T", False, False, False)
 
             MTUT2 = NULD(MAS, 0, "TUT")
@@ -332,15 +332,15 @@ Partial Module genel
             B &= " a_kdvtop = " & NULD(MAS, 0, "KDV") & ", "
             B &= " a_tuttop = " & NULD(MAS, 0, "TUT") & ", "
             B &= " a_isktop = " & NULD(MAS, 0, "ISK") & " "
-            B &= " WHERE a_tur = " & STK_ID & " AND a_id = " & YardimciId & ""
+            B &= " WHERE a_tur = " & STK_FTUR & " AND a_id = " & STK_FID & ""
             If SQL_KOS(B) = True Then
 
             End If
 
             Dim TE As New TERS_ISLEM
             TE.T03_T_ID = CarId
-            TE.T04_ISLEM_NO = Cihaz & "-" & YardimciId
-            TE.T05_BELGE_NO = Cihaz & "-" & YardimciId
+            TE.T04_ISLEM_NO = Cihaz & "-" & STK_FID
+            TE.T05_BELGE_NO = Cihaz & "-" & STK_FID
             TE.T06_REF_ID = CarId
             TE.T07_TARIH = NULA(DT, YID, "a_tarih")
 
@@ -349,27 +349,27 @@ Partial Module genel
             ' and for the customer balance.
             TE.T09_MEBLA = MTUT2
             TE.T10_YER = "FATURA"
-            TE.T11_YER_ID = YardimciId
-            TE.T12_YER_TUR = STK_ID
+            TE.T11_YER_ID = STK_FID
+            TE.T12_YER_TUR = STK_FTUR
             TE.T13_TIP = "FATURA"
             TE.T14_VTARIH = NULA(DT, YID, "a_tarih")
             TE.T18_SUBE_ID = NULN(MASC, 0, "a_magaza")
 
             ' The customer balance is updated only when the ledger entry is added.
-            If TE.EKLE(STK_ID) = True Then
+            If TE.EKLE(STK_FTUR) = True Then
                 BG.cari_guncelle(CarId, MTUT2, "B+")
             End If
 
-            Dim MEB As Double = 0
-            Dim MEB2 As Double = 0
+            Dim DEPO_ID As Double = 0
+            Dim STOK_ID As Double = 0
             Dim Miktar As Double = 0
             Dim DTSTK As New DataTable
             Dim VAR As String = ""
-            If STK_ID = 10 Then
+            If STK_FTUR = 10 Then
                 VAR = "C"
             End If
 
-            ' With STK_ID fixed at 10, VAR is always "C". The Exit Sub here would leave the whole
+            ' With STK_FTUR fixed at 10, VAR is always "C". The Exit Sub here would leave the whole
             ' method, skipping the remaining receipts and their a_entegre update.
             If VAR = "" Then
                 Exit Sub
@@ -382,7 +382,7 @@ Partial Module genel
             B &= " SELECT '" & VAR & "' AS gc, a_tur, a_id, a_kod, a_bno, a_ack, a_tarih, a_cari_id, a_ambar_id, a_oplan_id, a_giskonto, a_isktop, a_kdvtop, a_tuttop, a_cuser, a_cdate, "
             B &= " a_ctime, a_muser, a_mdate, a_mtime, a_bloke, a_kesin, a_fcari, a_fadres1, a_fadres2, a_fvno, a_fvda, a_ka, a_irsaliye, a_irsaliyetar, a_personel, a_fattur, a_katur, a_kayer, a_taksay, a_dkatur, a_dkayer, a_dtaksay, a_harpuan, a_kdvtevora, a_kdvtevtut, a_otvtop, a_vadetarihi, a_kdvyuv, a_sube_id "
             B &= " FROM " & KUL.tper & "stkcmas"
-            B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ")"
+            B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ")"
 
             ' Detail lines are copied, and stock is updated, only when the preceding copy returned
             ' True.
@@ -396,29 +396,29 @@ Partial Module genel
                 B &= " a_kesin, a_did, a_dtut, a_dkur, a_durum, a_atar, a_perid, a_otv, a_otvtut, a_masmer, a_masyer, a_fatfiyat, a_fateh, a_fattur, a_fatid, "
                 B &= " a_sbrm, a_sbrmcrp, a_sbrmmik, a_sbrmfiy, a_sube_id, a_gsisko, a_gsiskt "
                 B &= " FROM " & KUL.tper & "stkcdet"
-                B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ")"
+                B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ")"
 
                 If SQL_KOS(B, False) = True Then
                     B = ""
                     B = "SELECT a_tur, a_id, a_sira, a_stok_id, a_ambar_id, a_mik"
                     B &= " FROM " & KUL.tper & "stkcdet"
-                    B &= " WHERE (a_tur = " & STK_ID & ") AND (a_id = " & YardimciId & ")"
+                    B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ")"
                     ' Stock quantities are read after cancellations, so stock moves use the net
                     ' quantities left on the invoice.
                     DTSTK = SQL_TABLO(B, "T", False, False, False)
                     For YID2 = 0 To DTSTK.Rows.Count - 1
 
-                        MEB2 = NULD(DTSTK, YID2, "a_stok_id")
-                        MEB = NULD(DTSTK, YID2, "a_ambar_id")
+                        STOK_ID = NULD(DTSTK, YID2, "a_stok_id")
+                        DEPO_ID = NULD(DTSTK, YID2, "a_ambar_id")
                         Miktar = NULD(DTSTK, YID2, "a_mik")
 
                         If VAR = "G" Then
-                            BG.stok_miktar(MEB2, Miktar, "G+")
-                            BG.depo_stok_miktar(MEB, MEB2, Miktar, "G+")
+                            BG.stok_miktar(STOK_ID, Miktar, "G+")
+                            BG.depo_stok_miktar(DEPO_ID, STOK_ID, Miktar, "G+")
                         End If
                         If VAR = "C" Then
-                            BG.stok_miktar(MEB2, Miktar, "C+")
-                            BG.depo_stok_miktar(MEB, MEB2, Miktar, "C+")
+                            BG.stok_miktar(STOK_ID, Miktar, "C+")
+                            BG.depo_stok_miktar(DEPO_ID, STOK_ID, Miktar, "C+")
                         End If
 
                     Next
@@ -447,7 +447,7 @@ Partial Module genel
                     ' Cash goes to the device's cash box as one voucher of type 29 per grouped
                     ' amount.
                     Case "NAK"
-                        Kullanici = "POS-SYS_Fis " & Cihaz & " " & NULA(DT, YID, "a_tarih") & " Nakit Tahsilatı"
+                        ACK = "POS-SYS_Fis " & Cihaz & " " & NULA(DT, YID, "a_tarih") & " Nakit Tahsilatı"
 
                         Dim NK As New XKasa_Dekontlari
                         NK.V00_id = 0
@@ -461,7 +461,7 @@ Partial Module genel
                         NK.V04_RefId = CarId
                         NK.V05_Tarihi = NULA(DT, YID, "a_tarih")
                         NK.V05_VadeTarihi = NULA(DT, YID, "a_tarih")
-                        NK.V06_Aciklama = Kullanici
+                        NK.V06_Aciklama = ACK
                         NK.V07_Tutar = NULD(MAS, YID2, "Tutar")
                         NK.V08_IslemYeri = "KASA"
                         NK.V09_YerTur = 0
@@ -478,14 +478,14 @@ Partial Module genel
 
                         B = "SELECT MAX(a_sira) AS EBID"
                         B &= " FROM " & KUL.tper & "faturakapat"
-                        B &= " WHERE (a_ftur = " & STK_ID & ") AND (a_fid = " & YardimciId & ")"
+                        B &= " WHERE (a_ftur = " & STK_FTUR & ") AND (a_fid = " & STK_FID & ")"
                         DTS = SQL_TABLO(B, "T", False, False, False)
 
                         B = "INSERT INTO " & KUL.tper & "faturakapat (a_ftur, a_fid, a_sira, a_evrak, a_refid, a_etur, a_eid, a_cstur, a_masterid, a_cihazid, a_tarih, a_ack, a_tutar)"
                         B &= " VALUES "
                         B &= " ("
-                        B &= " " & STK_ID & ", "
-                        B &= " " & YardimciId & ", "
+                        B &= " " & STK_FTUR & ", "
+                        B &= " " & STK_FID & ", "
                         ' The sequence is read just before each insert, so cash and card rows of
                         ' one invoice get consecutive a_sira values.
                         B &= " " & NULN(DTS, 0, "EBID") + 1 & ", "
@@ -498,7 +498,7 @@ Partial Module genel
                         B &= "  " & Cihaz & ", "
                         B &= " '" & Replace(TTAR.TR2UK(NULA(DT, YID, "a_tarih")), "'", "''") & "' , "
                         ' Apostrophes are replaced with spaces here rather than doubled.
-                        B &= " '" & Kullanici.Replace("'", " ") & "' , "
+                        B &= " '" & ACK.Replace("'", " ") & "' , "
                         B &= "  " & NULD(MAS, YID2, "Tutar") & " "
                         B &= " )"
 
@@ -529,7 +529,7 @@ Partial Module genel
                                 Banka = NULN(MASC, 0, "a_bank10")
                         End Select
 
-                        Kullanici = "POS-SYS_Fis " & Cihaz & " " & NULA(DT, YID, "a_tarih") & " Banka Tahsilatı"
+                        ACK = "POS-SYS_Fis " & Cihaz & " " & NULA(DT, YID, "a_tarih") & " Banka Tahsilatı"
                         Dim BK As New XBanka_Dekontlari
                         BK.V00_id = 0
                         BK.V00_tur = 65
@@ -544,7 +544,7 @@ Partial Module genel
                         BK.V05_TahsilTarihi = NULA(DT, YID, "a_tarih")
                         BK.V05_VadeTarihi = NULA(DT, YID, "a_tarih")
                         BK.V05_Tarihi = NULA(DT, YID, "a_tarih")
-                        BK.V06_Aciklama = Kullanici
+                        BK.V06_Aciklama = ACK
                         BK.V07_Tutar = NULD(MAS, YID2, "Tutar")
                         BK.V08_IslemYeri = "BANKA"
                         BK.V09_YerTur = 0
@@ -581,14 +581,14 @@ Partial Module genel
 
                             B = "SELECT MAX(a_sira) AS EBID"
                             B &= " FROM " & KUL.tper & "faturakapat"
-                            B &= " WHERE (a_ftur = " & STK_ID & ") AND (a_fid = " & YardimciId & ")"
+                            B &= " WHERE (a_ftur = " & STK_FTUR & ") AND (a_fid = " & STK_FID & ")"
                             DTS = SQL_TABLO(B, "T", False, False, False)
 
                             B = "INSERT INTO " & KUL.tper & "faturakapat (a_ftur, a_fid, a_sira, a_evrak, a_refid, a_etur, a_eid, a_cstur, a_masterid, a_cihazid, a_tarih, a_ack, a_tutar, a_cekimturu, a_cekimtaksit)"
                             B &= " VALUES "
                             B &= " ( "
-                            B &= " " & STK_ID & ", "
-                            B &= " " & YardimciId & ", "
+                            B &= " " & STK_FTUR & ", "
+                            B &= " " & STK_FID & ", "
                             B &= " " & NULN(DTS, 0, "EBID") + 1 & ", "
                             B &= " '" & "BANKA" & "' , "
                             B &= " " & Banka & ", "
@@ -598,7 +598,7 @@ Partial Module genel
                             B &= "  " & 0 & ", "
                             B &= "  " & Cihaz & ", "
                             B &= " '" & Replace(TTAR.TR2UK(NULA(DT, YID, "a_tarih")), "'", "''") & "' , "
-                            B &= " '" & Kullanici.Replace("'", " ") & "' , "
+                            B &= " '" & ACK.Replace("'", " ") & "' , "
                             B &= "  " & NULD(DTK, YIDK, "a_mebla") & " ,"
                             If NULN(MAS, YID2, "a_taksay") = 0 Then
                                 B &= " '" & "Tek" & "',"

@@ -40,8 +40,8 @@ Partial Module genel
         Dim bKdvTop As Double = 0
         Dim bTutTop As Double = 0
 
-        Dim BankHereId As Long = 0
-        Dim SirDekontID As Long = 0
+        Dim Banka_Id As Long = 0
+        Dim Dekont_Id As Long = 0
         Dim CariId As Long = 0
         Dim SirId As Long = 0
         Dim kdvsizbrmfiy As Double = 0
@@ -543,7 +543,7 @@ LineError2:
                         SK.V14_MasMer = 0
                         SK.V14_MasYer = 0
                         SK.V15_SubeId = NULN(Rx, 0, "a_magaza")
-                        SirDekontID = SK.Dekont_Ekle(30)
+                        Dekont_Id = SK.Dekont_Ekle(30)
 
                         ' MAX(a_sira) + 1 numbers the closing rows of this purchase voucher in
                         ' order, counting cash and bank rows together.
@@ -561,7 +561,7 @@ LineError2:
                         SS &= " " & "'KASA' , "
                         SS &= " " & NULN(Rx, 0, "a_kasid") & ", "
                         SS &= " " & "30" & ", "
-                        SS &= " " & SirDekontID & ", "
+                        SS &= " " & Dekont_Id & ", "
                         SS &= " " & "'' , "
                         SS &= " " & " 0, "
                         SS &= "  " & Cihaz & ", "
@@ -577,30 +577,30 @@ LineError2:
                     Case "KRD"
 
                         ' a_nkod "1" to "10" selects the bank slot configured on the device. Any
-                        ' other value leaves BankHereId as it was from an earlier payment or
+                        ' other value leaves Banka_Id as it was from an earlier payment or
                         ' receipt, starting at 0.
                         Select Case NULA(Rc, itemIndex1, "a_nkod")
 
                             Case "1"
-                                BankHereId = NULN(Rx, 0, "a_bank1")
+                                Banka_Id = NULN(Rx, 0, "a_bank1")
                             Case "2"
-                                BankHereId = NULN(Rx, 0, "a_bank2")
+                                Banka_Id = NULN(Rx, 0, "a_bank2")
                             Case "3"
-                                BankHereId = NULN(Rx, 0, "a_bank3")
+                                Banka_Id = NULN(Rx, 0, "a_bank3")
                             Case "4"
-                                BankHereId = NULN(Rx, 0, "a_bank4")
+                                Banka_Id = NULN(Rx, 0, "a_bank4")
                             Case "5"
-                                BankHereId = NULN(Rx, 0, "a_bank5")
+                                Banka_Id = NULN(Rx, 0, "a_bank5")
                             Case "6"
-                                BankHereId = NULN(Rx, 0, "a_bank6")
+                                Banka_Id = NULN(Rx, 0, "a_bank6")
                             Case "7"
-                                BankHereId = NULN(Rx, 0, "a_bank7")
+                                Banka_Id = NULN(Rx, 0, "a_bank7")
                             Case "8"
-                                BankHereId = NULN(Rx, 0, "a_bank8")
+                                Banka_Id = NULN(Rx, 0, "a_bank8")
                             Case "9"
-                                BankHereId = NULN(Rx, 0, "a_bank9")
+                                Banka_Id = NULN(Rx, 0, "a_bank9")
                             Case "10"
-                                BankHereId = NULN(Rx, 0, "a_bank10")
+                                Banka_Id = NULN(Rx, 0, "a_bank10")
                             Case Else
 
                         End Select
@@ -614,7 +614,7 @@ LineError2:
                         SK.V00_TurAdi = "Gönderilen Havale"
                         SK.V01_Cari_Id = CariId
 
-                        SK.V01_Banka_Id = BankHereId
+                        SK.V01_Banka_Id = Banka_Id
                         SK.V01_Kasa_Id = 0
 
                         SK.V01_VBanka_Id = 0
@@ -639,7 +639,7 @@ LineError2:
                         SK.V17_Cekim_Taksit = 1
                         SK.V18_Bloke = 1
 
-                        SirDekontID = SK.Dekont_Ekle(28)
+                        Dekont_Id = SK.Dekont_Ekle(28)
 
                         SS = "SELECT MAX(a_sira) AS EBID"
                         SS &= " FROM " & KUL.tper & "faturakapat"
@@ -653,9 +653,9 @@ LineError2:
                         SS &= " " & B_Id & ", "
                         SS &= " " & NULN(R, 0, "EBID") + 1 & ", "
                         SS &= " " & "'BANKA' , "
-                        SS &= " " & BankHereId & ", "
+                        SS &= " " & Banka_Id & ", "
                         SS &= " " & "28" & ", "
-                        SS &= " " & SirDekontID & ", "
+                        SS &= " " & Dekont_Id & ", "
                         SS &= " " & "'' , "
                         SS &= " " & " 0, "
                         SS &= "  " & Cihaz & ", "

@@ -19,10 +19,10 @@ Partial Module genel
         Dim TMIK As Double = 0
         Dim FIYAT As Double = 0
         Dim KDV As Double = 0
-        Dim TutAr As Double = 0
+        Dim KdvCarpan As Double = 0
         Dim KdvTut As Double = 0
         Dim NetTutar As Double = 0
-        Dim KdvTop As Double = 0
+        Dim FatTutar As Double = 0
         Dim TopTutar As Double = 0
         Dim IndTut As Double = 0
         Dim Dekont_id As Long = 0
@@ -169,8 +169,8 @@ Partial Module genel
 
             ' Takes VAT out of the unit price. Example: at KDV 18, 10 / 1.18 = 8.4746, and times
             ' 12 gives 101.69.
-            TutAr = (1 + KDV / 100)
-            FIYAT = (FIYAT / TutAr)
+            KdvCarpan = (1 + KDV / 100)
+            FIYAT = (FIYAT / KdvCarpan)
             TopTutar = FIYAT * TMIK
 
             ' Applies the receipt discount percent to the VAT-free total. Example: 10% of 101.69
@@ -246,9 +246,8 @@ Partial Module genel
         ZSQL = ZSQL & " FROM " & KUL.tper & "stkcdet"
         ZSQL = ZSQL & " WHERE (a_tur = " & F_TUR & ") AND (a_id = " & F_FID & ")"
         Dtb = SQL_TABLO(ZSQL, "T", False, False, False)
-        ' KdvTop holds the sum of a_tutar, not VAT. This is the amount posted to the customer
-        ' below.
-        KdvTop = NULD(Dtb, 0, "TUT")
+        ' FatTutar, the sum of a_tutar, is the amount posted to the customer below.
+        FatTutar = NULD(Dtb, 0, "TUT")
 
         ZSQL = ""
         ZSQL = "Update " & KUL.tper & "stkcmas"
@@ -270,7 +269,7 @@ Partial Module genel
         TKYT.T06_REF_ID = NULN(Dta, 0, "a_carid")
         TKYT.T07_TARIH = Tar
         TKYT.T08_ACK = "POS-SYS_IFiş " & Cihaz & " " & Tar & " " & "Satış İade"
-        TKYT.T09_MEBLA = KdvTop
+        TKYT.T09_MEBLA = FatTutar
         TKYT.T10_YER = "FATURA"
         TKYT.T11_YER_ID = F_FID
         TKYT.T12_YER_TUR = F_TUR
@@ -278,7 +277,7 @@ Partial Module genel
         TKYT.T14_VTARIH = Tar
         TKYT.T18_SUBE_ID = NULN(Dta, 0, "a_magaza")
         If TKYT.EKLE(F_TUR) = True Then
-            BG.cari_guncelle(NULN(Dta, 0, "a_carid"), KdvTop, "A+")
+            BG.cari_guncelle(NULN(Dta, 0, "a_carid"), FatTutar, "A+")
         End If
 
         Dim MIK As Double = 0

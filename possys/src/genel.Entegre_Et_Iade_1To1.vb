@@ -290,13 +290,9 @@ Partial Module genel
 
                 TS.T18_SUBE_ID = NULN(DT_CIHAZ, 0, "a_magaza")
 
-                Dim RX As Boolean
-
-                RX = TS.EKLE(TUR)
-
                 ' The customer balance is changed only when the account entry was added. A failed
                 ' entry leaves the balance as it was.
-                If RX = True Then
+                If TS.EKLE(TUR) = True Then
 
                     BG.cari_guncelle(NULN(DT_CIHAZ, 0, "a_carid"), STL, "A+")
 

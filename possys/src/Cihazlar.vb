@@ -1660,7 +1660,7 @@ Module Cihazlar
 
         Dim tarih As String = ""
         Dim saat As String = ""
-        Dim hpos As String = ""
+        Dim fistur As String = ""
         Dim fis As String = ""
         Dim carikod As String = ""
         Dim barkod As String = ""
@@ -1668,17 +1668,17 @@ Module Cihazlar
         Dim tutar As Double = 0
         Dim indirim As Double = 0
         Dim sira As Integer = 0
-        Dim lottr As String = ""
+        Dim sbar As String = ""
         Dim tur As String = ""
         Dim sid As String = ""
         Dim miktar As Double = 0
         Dim fiyat As Double = 0
-        Dim Taksay As Double = 0
+        Dim Ind_Tutar As Double = 0
         Dim tutar2 As Double = 0
         Dim odeme_sira As Integer = 0
         Dim odem_tutar As Double = 0
-        Dim taksaySS As String = ""
-        Dim nakit_say As Integer = 0
+        Dim kart_kodu As String = ""
+        Dim taksit_say As Integer = 0
         Dim krd_say As Integer = 0
         Dim satsiz As Integer = 0
 
@@ -1854,24 +1854,24 @@ Module Cihazlar
                     ' into one first: "12,50" becomes 12.5.
                     tutar = Val(IBM_Deger_Oku(A_Veri(i), FisSatir(13)).Replace(",", "."))
                     indirim = Val(IBM_Deger_Oku(A_Veri(i), FisSatir(15)).Replace(",", "."))
-                    hpos = IBM_Deger_Oku(A_Veri(i), FisSatir(7))
-                    Select Case hpos
+                    fistur = IBM_Deger_Oku(A_Veri(i), FisSatir(7))
+                    Select Case fistur
                         Case "0"
-                            hpos = "FIS"
+                            fistur = "FIS"
                         Case "1"
-                            hpos = "FAT"
+                            fistur = "FAT"
                         Case "2"
-                            hpos = "IADE"
+                            fistur = "IADE"
                         Case "3"
-                            hpos = "DIP"
+                            fistur = "DIP"
                         Case "4"
-                            hpos = "IRS"
+                            fistur = "IRS"
                     End Select
                     ' Any cancel flag other than "0" overrides the receipt type with IPT,
                     ' including an empty flag from a short line. Type codes 0–4 map to FIS,
                     ' FAT, IADE, DIP and IRS; any other code is stored as the digit.
                     If IBM_Deger_Oku(A_Veri(i), FisSatir(8)) <> "0" Then
-                        hpos = "IPT"
+                        fistur = "IPT"
                     End If
 
                     KOMUT = "INSERT INTO " & eyaz.eyazdll4.KUL.tfrm & "sys_hrmas (a_cihaz, a_tarih, a_saat, a_fistur, a_fisno, a_carikod, a_kasiyer, a_tutar, a_indirim, a_entegre)"
@@ -1880,7 +1880,7 @@ Module Cihazlar
                     KOMUT = KOMUT & " " & Cihaz & ", "
                     KOMUT = KOMUT & " '" & eyaz.eyazdll4.TTAR.TR2UK(tarih) & "', "
                     KOMUT = KOMUT & " '" & saat & "', "
-                    KOMUT = KOMUT & " '" & Sql_Metin(hpos) & "', "
+                    KOMUT = KOMUT & " '" & Sql_Metin(fistur) & "', "
                     KOMUT = KOMUT & " '" & fis & "', "
                     KOMUT = KOMUT & " '" & carikod & "', "
                     KOMUT = KOMUT & " '" & kasiyer & "', "
@@ -1894,7 +1894,7 @@ Module Cihazlar
                     ' tarih and saat from the last 01 line, and a_perkod takes that line's
                     ' cashier.
                     sira = Val(IBM_Deger_Oku(A_Veri(i), SatisSatir(1)))
-                    lottr = IBM_Deger_Oku(A_Veri(i), SatisSatir(2))
+                    sbar = IBM_Deger_Oku(A_Veri(i), SatisSatir(2))
                     tur = Sql_Metin(IBM_Deger_Oku(A_Veri(i), SatisSatir(3)))
 
                     miktar = Val(IBM_Deger_Oku(A_Veri(i), SatisSatir(7)).Replace(",", "."))
@@ -1903,24 +1903,24 @@ Module Cihazlar
                     ' The field at characters 107–121 is taken as the line's discount amount.
                     ' With tutar 90 and 10 there, a_inyuz is 10 * 100 / (90 + 10) = 10,
                     ' a_intut is 10 and a_nettut is 80.
-                    Taksay = Val(IBM_Deger_Oku(A_Veri(i), SatisSatir(12)).Replace(",", "."))
-                    tutar2 = tutar - Taksay
+                    Ind_Tutar = Val(IBM_Deger_Oku(A_Veri(i), SatisSatir(12)).Replace(",", "."))
+                    tutar2 = tutar - Ind_Tutar
                     If stok_H_K <> "" Then
-                        If Mid(lottr, 1, Len(stok_H_K)) = stok_H_K Then lottr = Mid(lottr, Len(stok_H_K) + 1, Len(lottr))
+                        If Mid(sbar, 1, Len(stok_H_K)) = stok_H_K Then sbar = Mid(sbar, Len(stok_H_K) + 1, Len(sbar))
                     Else
-                        If stok_M_K <> "" Then If Mid(lottr, 1, Len(stok_M_K)) = stok_M_K Then lottr = Mid(lottr, Len(stok_M_K) + 1, Len(lottr))
+                        If stok_M_K <> "" Then If Mid(sbar, 1, Len(stok_M_K)) = stok_M_K Then sbar = Mid(sbar, Len(stok_M_K) + 1, Len(sbar))
                     End If
 
                     KOMUT = "SELECT " & eyaz.eyazdll4.KUL.tfrm & "stoklot.a_lotadi, " & eyaz.eyazdll4.KUL.tfrm & "stoklot.a_sid, " & eyaz.eyazdll4.KUL.tfrm & "stok.a_barkod"
                     KOMUT = KOMUT & " FROM "
                     KOMUT = KOMUT & " " & eyaz.eyazdll4.KUL.tfrm & "stoklot INNER JOIN"
                     KOMUT = KOMUT & " " & eyaz.eyazdll4.KUL.tfrm & "stok ON " & eyaz.eyazdll4.KUL.tfrm & "stoklot.a_sid = " & eyaz.eyazdll4.KUL.tfrm & "stok.a_id"
-                    KOMUT = KOMUT & " WHERE (" & eyaz.eyazdll4.KUL.tfrm & "stoklot.a_lotadi = N'" & Sql_Metin(lottr) & "')"
+                    KOMUT = KOMUT & " WHERE (" & eyaz.eyazdll4.KUL.tfrm & "stoklot.a_lotadi = N'" & Sql_Metin(sbar) & "')"
                     HR_L = SQL_TABLO(eyaz.eyazdll4.B_SQL, KOMUT, "T", False)
                     If HR_L.Rows.Count <> 0 Then
-                        lottr = eyaz.eyazdll4.NULA(HR_L, 0, "a_barkod")
+                        sbar = eyaz.eyazdll4.NULA(HR_L, 0, "a_barkod")
                     End If
-                    lottr = Sql_Metin(lottr)
+                    sbar = Sql_Metin(sbar)
 
                     ' Type 0 is SAT and 1 is IPT; any other value is stored as read.
                     Select Case tur
@@ -1939,13 +1939,13 @@ Module Cihazlar
                     KOMUT = KOMUT & " " & sira & ", "
                     KOMUT = KOMUT & " '" & tur & "', "
                     KOMUT = KOMUT & " '" & "" & "', "
-                    KOMUT = KOMUT & " '" & lottr & "', "
+                    KOMUT = KOMUT & " '" & sbar & "', "
                     KOMUT = KOMUT & " " & Val(sid) & ", "
                     KOMUT = KOMUT & " " & Str(miktar).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " " & Str(fiyat).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " " & Str(tutar).Replace(",", ".") & ", "
-                    KOMUT = KOMUT & " " & Str(Taksay * 100 / (tutar + Taksay)).Replace(",", ".") & ", "
-                    KOMUT = KOMUT & " " & Str(Taksay).Replace(",", ".") & ", "
+                    KOMUT = KOMUT & " " & Str(Ind_Tutar * 100 / (tutar + Ind_Tutar)).Replace(",", ".") & ", "
+                    KOMUT = KOMUT & " " & Str(Ind_Tutar).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " " & Str(tutar2).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " '" & kasiyer & "', "
                     KOMUT = KOMUT & " " & 0 & " "
@@ -1955,14 +1955,14 @@ Module Cihazlar
                     'odeme
                     odeme_sira = Val(IBM_Deger_Oku(A_Veri(i), ODemeSatir(1)))
                     odem_tutar = Val(IBM_Deger_Oku(A_Veri(i), ODemeSatir(5)).Replace(",", "."))
-                    taksaySS = Sql_Metin(IBM_Deger_Oku(A_Veri(i), ODemeSatir(2)))
-                    nakit_say = Val(IBM_Deger_Oku(A_Veri(i), ODemeSatir(9)))
+                    kart_kodu = Sql_Metin(IBM_Deger_Oku(A_Veri(i), ODemeSatir(2)))
+                    taksit_say = Val(IBM_Deger_Oku(A_Veri(i), ODemeSatir(9)))
                     krd_say = Val(IBM_Deger_Oku(A_Veri(i), ODemeSatir(3)))
                     satsiz = Val(IBM_Deger_Oku(A_Veri(i), ODemeSatir(4)))
                     ' A card code of "0" means cash; anything else, including an empty field,
                     ' means card. The code goes into a_nkod as text and into a_nid as its
                     ' number.
-                    If taksaySS <> "0" Then
+                    If kart_kodu <> "0" Then
                         tur = "KRD"
                     Else
                         tur = "NAK"
@@ -1983,10 +1983,10 @@ Module Cihazlar
                     KOMUT = KOMUT & " '" & saat & "', "
                     KOMUT = KOMUT & " " & odeme_sira & ", "
                     KOMUT = KOMUT & " '" & tur & "', "
-                    KOMUT = KOMUT & " '" & taksaySS & "', "
-                    KOMUT = KOMUT & " " & Str(Val(taksaySS)) & ", "
+                    KOMUT = KOMUT & " '" & kart_kodu & "', "
+                    KOMUT = KOMUT & " " & Str(Val(kart_kodu)) & ", "
                     KOMUT = KOMUT & " " & Str(odem_tutar).Replace(",", ".") & ", "
-                    KOMUT = KOMUT & " " & Str(nakit_say) & " "
+                    KOMUT = KOMUT & " " & Str(taksit_say) & " "
                     KOMUT = KOMUT & " ) "
 
                     eyaz.eyazdll4.SQL_KOS(KOMUT, False)
@@ -2097,8 +2097,8 @@ Module Cihazlar
         Dim D_CK As String = ""
 
         Dim S_MIK As Double = 0
-        Dim S_TUT As Double = 0
         Dim S_FIY As Double = 0
+        Dim S_TUT As Double = 0
         Dim D_NAK_V As Double = 0
 
         Dim S_SIR As Integer = 0
@@ -2201,7 +2201,7 @@ Module Cihazlar
                 F_N = "" : S_T = "" : F_A = "" : F_F = "" : F_T = "" : F_S = ""
                 S_V_KOD = "" : S_B_KOD = "" : S_V_MIK = "" : D_CK_T = "" : D_CK = ""
                 S_SIR = 0 : N_SIR = 0
-                S_MIK = 0 : S_TUT = 0 : S_FIY = 0 : D_NAK_V = 0
+                S_MIK = 0 : S_FIY = 0 : S_TUT = 0 : D_NAK_V = 0
             End If
 
             ' FIS and FAT split field 7 into a receipt number (characters 1–10) and a cashier
@@ -2263,9 +2263,9 @@ Module Cihazlar
                 S_V_KOD = Sql_Metin(Trim(D_Y(6)))
                 S_V_MIK = Mid(D_Y(7), 1, 2)
                 S_MIK = Val(Trim(Mid(D_Y(7), 3, 7)))
-                S_TUT = Val(Trim(Mid(D_Y(7), 10, 11)))
-                S_TUT = S_TUT / 100
-                S_FIY = S_TUT * S_MIK
+                S_FIY = Val(Trim(Mid(D_Y(7), 10, 11)))
+                S_FIY = S_FIY / 100
+                S_TUT = S_FIY * S_MIK
 
                 If AA_K <> "" Then
                     If Mid(S_V_KOD, 1, Len(AA_K)) = AA_K Then S_V_KOD = Mid(S_V_KOD, Len(AA_K) + 1, Len(S_V_KOD))
@@ -2285,8 +2285,8 @@ Module Cihazlar
                 KOMUT = KOMUT & " '" & S_V_KOD & "', "
                 KOMUT = KOMUT & " " & Val(S_B_KOD) & ", "
                 KOMUT = KOMUT & " " & S_MIK & ", "
-                KOMUT = KOMUT & " " & S_TUT & ", "
-                KOMUT = KOMUT & " " & S_FIY & ", " & S_FIY & " "
+                KOMUT = KOMUT & " " & S_FIY & ", "
+                KOMUT = KOMUT & " " & S_TUT & ", " & S_TUT & " "
                 KOMUT = KOMUT & " ) "
                 eyaz.eyazdll4.SQL_KOS(KOMUT, False)
             End If
@@ -2296,9 +2296,9 @@ Module Cihazlar
                 S_V_KOD = Sql_Metin(Trim(D_Y(6)))
                 S_V_MIK = Mid(D_Y(7), 1, 2)
                 S_MIK = Val(Trim(Mid(D_Y(7), 3, 7)))
-                S_TUT = Val(Trim(Mid(D_Y(7), 10, 11)))
-                S_TUT = S_TUT / 100
-                S_FIY = S_TUT * S_MIK
+                S_FIY = Val(Trim(Mid(D_Y(7), 10, 11)))
+                S_FIY = S_FIY / 100
+                S_TUT = S_FIY * S_MIK
 
                 ' IPT compares only the first two characters, against both prefixes, so it
                 ' strips a prefix only when that prefix is exactly two characters long. SAT
@@ -2317,8 +2317,8 @@ Module Cihazlar
                 KOMUT = KOMUT & " '" & S_V_KOD & "', "
                 KOMUT = KOMUT & " " & Val(S_B_KOD) & ", "
                 KOMUT = KOMUT & " " & S_MIK & ", "
-                KOMUT = KOMUT & " " & S_TUT & ", "
-                KOMUT = KOMUT & " " & S_FIY & ", " & S_FIY & " "
+                KOMUT = KOMUT & " " & S_FIY & ", "
+                KOMUT = KOMUT & " " & S_TUT & ", " & S_TUT & " "
                 KOMUT = KOMUT & " ) "
                 eyaz.eyazdll4.SQL_KOS(KOMUT, False)
             End If
@@ -2375,12 +2375,12 @@ Module Cihazlar
     ''' current date and time, type FIS, a_fisno 001 and a_kasiyer 01; its total is set after
     ''' all lines are read.
     ''' </summary>
-    Public Sub Oli7000_Hareket_Kayit(Cihaz As Long, Dyol As String, C_Kod As String, ByRef Fxr As Form)
+    Public Sub Oli7000_Hareket_Kayit(Cihaz As Long, Dyol As String, C_Kod As String, ByRef FRM As Form)
         Dim S As String
         Dim KOMUT As String
         Dim SiraSayisi As Long
-        Dim ZCount As Long
-        Dim HanaSira As Long
+        Dim Poz As Long
+        Dim SekmeSay As Long
         Dim HR_M As New DataTable
         Dim HR_S As New DataTable
         Dim PLU As String
@@ -2390,10 +2390,10 @@ Module Cihazlar
         Dim Birim_Fiyat As Double
         Dim Satir_KDV As Double
         Dim Tutar As Double
-        Dim Hana(10) As Integer
-        Dim SatirTutar As String
+        Dim Sekme(10) As Integer
+        Dim SatirTur As String
 
-        FARE(Fxr, 1)
+        FARE(FRM, 1)
         Try
             ' If the file cannot be opened, the message is shown and nothing is written, not
             ' even the header.
@@ -2412,7 +2412,7 @@ Module Cihazlar
         TalepTip = "FIS"
         TerminalNo = "001"
         KasaNo = "01"
-        SatirTutar = "SAT"
+        SatirTur = "SAT"
         ToplamTutar = 0
 
 
@@ -2434,35 +2434,35 @@ Module Cihazlar
         eyaz.eyazdll4.SQL_KOS(KOMUT, False)
 
         While Not EOF(1)
-            S = LineInput(1).ToString
+            S = LineInput(1)
             ' Only S1, C1 and V1 lines are items; C1 and V1 lines are stored negative.
             If Mid(S, 1, 2) = "S1" Or Mid(S, 1, 2) = "C1" Or Mid(S, 1, 2) = "V1" Then
-                HanaSira = 1
-                ZCount = 1
-                ' Hana holds the tab positions and is cleared for each line. After the last
+                SekmeSay = 1
+                Poz = 1
+                ' Sekme holds the tab positions and is cleared for each line. After the last
                 ' tab it gets the length + 1, so the last field ends at the line end. A line
                 ' needs at least six tabs for the seven reads below, and at most nine to fit
-                ' in Hana.
+                ' in Sekme.
                 Do
-                    Hana(ZCount) = 0
-                    ZCount = ZCount + 1
-                Loop Until ZCount > 10
-                For ZCount = 1 To S.Length
-                    If Mid(S, ZCount, 1) = vbTab Then
-                        Hana(HanaSira) = ZCount
-                        HanaSira = HanaSira + 1
+                    Sekme(Poz) = 0
+                    Poz = Poz + 1
+                Loop Until Poz > 10
+                For Poz = 1 To S.Length
+                    If Mid(S, Poz, 1) = vbTab Then
+                        Sekme(SekmeSay) = Poz
+                        SekmeSay = SekmeSay + 1
                     End If
                 Next
-                Hana(HanaSira) = S.Length + 1
+                Sekme(SekmeSay) = S.Length + 1
                 ' Field k is the text between tab k and the next tab or the line end. After
                 ' the first tab come PLU, then Ara_Toplam, Miktar, Birim_Fiyat, CeteTutar and
                 ' Satir_KDV.
-                PLU = Sql_Metin(Mid(S, Hana(1) + 1, Hana(2) - Hana(1) - 1))
-                Ara_Toplam = Val(Mid(S, Hana(2) + 1, Hana(3) - Hana(2) - 1).Trim())
-                Miktar = Val(Mid(S, Hana(3) + 1, Hana(4) - Hana(3) - 1).Trim())
-                Birim_Fiyat = Val(Mid(S, Hana(4) + 1, Hana(5) - Hana(4) - 1).Trim())
-                CeteTutar = Mid(S, Hana(5) + 1, Hana(6) - Hana(5) - 1)
-                Satir_KDV = Val(Mid(S, Hana(6) + 1, Hana(7) - Hana(6) - 1).Trim())
+                PLU = Sql_Metin(Mid(S, Sekme(1) + 1, Sekme(2) - Sekme(1) - 1))
+                Ara_Toplam = Val(Mid(S, Sekme(2) + 1, Sekme(3) - Sekme(2) - 1).Trim())
+                Miktar = Val(Mid(S, Sekme(3) + 1, Sekme(4) - Sekme(3) - 1).Trim())
+                Birim_Fiyat = Val(Mid(S, Sekme(4) + 1, Sekme(5) - Sekme(4) - 1).Trim())
+                CeteTutar = Mid(S, Sekme(5) + 1, Sekme(6) - Sekme(5) - 1)
+                Satir_KDV = Val(Mid(S, Sekme(6) + 1, Sekme(7) - Sekme(6) - 1).Trim())
                 Tutar = Birim_Fiyat - (Birim_Fiyat / (1 + (Satir_KDV / 100)))
                 If Mid(S, 1, 2) = "C1" Or Mid(S, 1, 2) = "V1" Then
                     Miktar = Miktar * -1
@@ -2477,7 +2477,7 @@ Module Cihazlar
                 KOMUT = KOMUT & " '" & eyaz.eyazdll4.TTAR.TR2UK(FisTarih) & "', "
                 KOMUT = KOMUT & " '" & FisSaati & "', "
                 KOMUT = KOMUT & " " & SiraSayisi & ", "
-                KOMUT = KOMUT & " '" & SatirTutar & "', "
+                KOMUT = KOMUT & " '" & SatirTur & "', "
                 KOMUT = KOMUT & " '" & "" & "', "
                 KOMUT = KOMUT & " '" & PLU & "', "
                 KOMUT = KOMUT & " " & 0 & ", "
@@ -2500,7 +2500,7 @@ Module Cihazlar
         KOMUT = KOMUT & " a_saat = '" & FisSaati & "'"
         eyaz.eyazdll4.SQL_KOS(KOMUT, False)
         FileClose(1)
-        FARE(Fxr, 0)
+        FARE(FRM, 0)
     End Sub
     ''' <summary>
     ''' Splits S on Ayrac into D(1), D(2) and so on, trimming each part. D(0) is set only when S

@@ -27,13 +27,13 @@ Partial Public Class Veri_Yolla
         Dim bayraklama As String = "0"
         Dim bayraklama1 As String = "0"
         Dim bayraklama2 As String = "0"
-        Dim Klart_kilo As String = ""
-        Dim Milat_kilo As String = ""
+        Dim Bar_Tart_Ek As String = ""
+        Dim Bar_Adet_Ek As String = ""
         Dim X As String = ""
         Dim Bar As String = ""
         Dim a_id As Int64 = 0
         Dim a_sid As Int64 = 0
-        Dim a_lotadi As Int64 = 0
+        Dim Son_Sid As Int64 = 0
 
         Dim OLD_VER As New DataTable
 
@@ -45,8 +45,8 @@ Partial Public Class Veri_Yolla
         For i = 0 To Gonder_Tanim.Rows.Count - 1
             If (NULN(Gonder_Tanim, i, "a_chztur") = 300 Or NULN(Gonder_Tanim, i, "a_chztur") = 302) Then
                 PLUDEBUG = True
-                Klart_kilo = NULA(Gonder_Tanim, i, "a_oe_klo")
-                Milat_kilo = NULA(Gonder_Tanim, i, "a_oe_mik")
+                Bar_Tart_Ek = NULA(Gonder_Tanim, i, "a_oe_klo")
+                Bar_Adet_Ek = NULA(Gonder_Tanim, i, "a_oe_mik")
                 Exit For
             End If
         Next
@@ -183,7 +183,7 @@ Partial Public Class Veri_Yolla
 
             ' Extra barcodes are numbered from the highest product id plus 1000. For example, a
             ' largest a_id of 4520 gives 5520. The same variable goes to every db_STOKEKLE call.
-            a_lotadi = NULN(STOKTAB, STOKTAB.Rows.Count() - 1, "a_id") + 1000
+            Son_Sid = NULN(STOKTAB, STOKTAB.Rows.Count() - 1, "a_id") + 1000
 
             For i = 0 To STOKTAB.Rows.Count() - 1
 
@@ -191,8 +191,8 @@ Partial Public Class Veri_Yolla
                 ' lower-case text falls to the plain-barcode branch. For example, with prefix "27"
                 ' and barcode "00123", a TERAZİ item sends "2700123".
                 If NULA(STOKTAB, i, "a_bartip") = "TERAZİ" Or NULA(STOKTAB, i, "a_bartip") = "ADETLİ" Then
-                    If NULA(STOKTAB, i, "a_bartip") = "TERAZİ" Then Bar = Klart_kilo & NULA(STOKTAB, i, "a_barkod")
-                    If NULA(STOKTAB, i, "a_bartip") = "ADETLİ" Then Bar = Milat_kilo & NULA(STOKTAB, i, "a_barkod")
+                    If NULA(STOKTAB, i, "a_bartip") = "TERAZİ" Then Bar = Bar_Tart_Ek & NULA(STOKTAB, i, "a_barkod")
+                    If NULA(STOKTAB, i, "a_bartip") = "ADETLİ" Then Bar = Bar_Adet_Ek & NULA(STOKTAB, i, "a_barkod")
                 Else
                     Bar = NULA(STOKTAB, i, "a_barkod")
                 End If
@@ -200,34 +200,34 @@ Partial Public Class Veri_Yolla
                 ' The main unit is always queued with multiplier 1 under "ANA", even when its
                 ' barcode is empty.
                 db_STOKEKLE(a_sid, a_id, Bar, i, NULD(STOKTAB, i, "a_sfiyat"), NULA(STOKTAB, i, "a_bartip"),
-                            NULA(STOKTAB, i, "a_birim"), "ANA", 1, STOKTAB, a_lotadi)
+                            NULA(STOKTAB, i, "a_birim"), "ANA", 1, STOKTAB, Son_Sid)
 
 
                 ' A second unit is queued only when it has its own barcode. Its price and
                 ' multiplier come from the a_1brm columns, not the main price.
                 If NULA(STOKTAB, i, "a_1brmbar") <> "" Then
                     If NULA(STOKTAB, i, "a_1brmbartip") = "TERAZİ" Or NULA(STOKTAB, i, "a_1brmbartip") = "ADETLİ" Then
-                        If NULA(STOKTAB, i, "a_1brmbartip") = "TERAZİ" Then Bar = Klart_kilo & NULA(STOKTAB, i, "a_1brmbar")
-                        If NULA(STOKTAB, i, "a_1brmbartip") = "ADETLİ" Then Bar = Milat_kilo & NULA(STOKTAB, i, "a_1brmbar")
+                        If NULA(STOKTAB, i, "a_1brmbartip") = "TERAZİ" Then Bar = Bar_Tart_Ek & NULA(STOKTAB, i, "a_1brmbar")
+                        If NULA(STOKTAB, i, "a_1brmbartip") = "ADETLİ" Then Bar = Bar_Adet_Ek & NULA(STOKTAB, i, "a_1brmbar")
                     Else
                         Bar = NULA(STOKTAB, i, "a_1brmbar")
                     End If
 
                     db_STOKEKLE(a_sid, a_id, Bar, i, NULD(STOKTAB, i, "a_1brmfiy"), NULA(STOKTAB, i, "a_1brmbartip"),
-                                NULA(STOKTAB, i, "a_1birim"), "BR1", NULD(STOKTAB, i, "a_1brmcar"), STOKTAB, a_lotadi)
+                                NULA(STOKTAB, i, "a_1birim"), "BR1", NULD(STOKTAB, i, "a_1brmcar"), STOKTAB, Son_Sid)
                 End If
 
                 ' The third unit follows the same rule as the second, using the a_2brm columns.
                 If NULA(STOKTAB, i, "a_2brmbar") <> "" Then
                     If NULA(STOKTAB, i, "a_2brmbartip") = "TERAZİ" Or NULA(STOKTAB, i, "a_2brmbartip") = "ADETLİ" Then
-                        If NULA(STOKTAB, i, "a_2brmbartip") = "TERAZİ" Then Bar = Klart_kilo & NULA(STOKTAB, i, "a_2brmbar")
-                        If NULA(STOKTAB, i, "a_2brmbartip") = "ADETLİ" Then Bar = Milat_kilo & NULA(STOKTAB, i, "a_2brmbar")
+                        If NULA(STOKTAB, i, "a_2brmbartip") = "TERAZİ" Then Bar = Bar_Tart_Ek & NULA(STOKTAB, i, "a_2brmbar")
+                        If NULA(STOKTAB, i, "a_2brmbartip") = "ADETLİ" Then Bar = Bar_Adet_Ek & NULA(STOKTAB, i, "a_2brmbar")
                     Else
                         Bar = NULA(STOKTAB, i, "a_2brmbar")
                     End If
 
                     db_STOKEKLE(a_sid, a_id, Bar, i, NULD(STOKTAB, i, "a_2brmfiy"), NULA(STOKTAB, i, "a_2brmbartip"),
-                                NULA(STOKTAB, i, "a_2birim"), "BR2", NULD(STOKTAB, i, "a_2brmcar"), STOKTAB, a_lotadi)
+                                NULA(STOKTAB, i, "a_2birim"), "BR2", NULD(STOKTAB, i, "a_2brmcar"), STOKTAB, Son_Sid)
 
                 End If
 
@@ -235,14 +235,14 @@ Partial Public Class Veri_Yolla
                 ' as the barcode, with the same prefix rule, under "BRE".
                 For Each drw As DataRow In OLD_VER.Select("a_sid=" & NULN(STOKTAB, i, "a_id"))
                     If drw("a_bartip") = "TERAZİ" Or drw("a_bartip") = "ADETLİ" Then
-                        If drw("a_bartip") = "TERAZİ" Then Bar = Klart_kilo & drw("a_lotadi")
-                        If drw("a_bartip") = "ADETLİ" Then Bar = Milat_kilo & drw("a_lotadi")
+                        If drw("a_bartip") = "TERAZİ" Then Bar = Bar_Tart_Ek & drw("a_lotadi")
+                        If drw("a_bartip") = "ADETLİ" Then Bar = Bar_Adet_Ek & drw("a_lotadi")
                     Else
                         Bar = drw("a_lotadi")
                     End If
 
                     db_STOKEKLE(a_sid, a_id, Bar, i, drw("a_fiyat"), drw("a_bartip"),
-                                drw("a_birim"), "BRE", drw("a_bcarp"), STOKTAB, a_lotadi)
+                                drw("a_birim"), "BRE", drw("a_bcarp"), STOKTAB, Son_Sid)
                 Next
             Next
 

@@ -218,7 +218,7 @@ Partial Public Class Veri_Yolla
             YAZI = "" : SA_Sid = ""
             ' Each URUN.DAT record starts with "1" and a_sid padded with zeros to 6, or the first
             ' 6 characters of a_sid. For example, a_sid 42 gives "1000042".
-            SA_Sid = NULA(genel.D_Stok, CLng(I), "a_sid")
+            SA_Sid = NULA(genel.D_Stok, I, "a_sid")
             If Len(SA_Sid) < 6 Then
                 SA_Sid = New String("0"c, 6 - Len(SA_Sid)) & SA_Sid
                 YAZI = "1" & SA_Sid
@@ -230,17 +230,17 @@ Partial Public Class Veri_Yolla
             Barkod_Tur = ""
             ' Barcodes here get no length or prefix check, unlike in the scale file. Barkod_Tur
             ' only decides the flag written near the end.
-            If NULA(genel.D_Stok, CLng(I), "a_bartip") = "TERAZİ" Or NULA(genel.D_Stok, CLng(I), "a_bartip") = "ADETLİ" Then
-                If NULA(genel.D_Stok, CLng(I), "a_bartip") = "TERAZİ" Then
-                    SA_KDV = Bar_Tart_Ek & NULA(genel.D_Stok, CLng(I), "a_barkod")
+            If NULA(genel.D_Stok, I, "a_bartip") = "TERAZİ" Or NULA(genel.D_Stok, I, "a_bartip") = "ADETLİ" Then
+                If NULA(genel.D_Stok, I, "a_bartip") = "TERAZİ" Then
+                    SA_KDV = Bar_Tart_Ek & NULA(genel.D_Stok, I, "a_barkod")
                     Barkod_Tur = "T"
                 End If
-                If NULA(genel.D_Stok, CLng(I), "a_bartip") = "ADETLİ" Then
-                    SA_KDV = Bar_Adet_Ek & NULA(genel.D_Stok, CLng(I), "a_barkod")
+                If NULA(genel.D_Stok, I, "a_bartip") = "ADETLİ" Then
+                    SA_KDV = Bar_Adet_Ek & NULA(genel.D_Stok, I, "a_barkod")
                     Barkod_Tur = "A"
                 End If
             Else
-                SA_KDV = NULA(genel.D_Stok, CLng(I), "a_barkod")
+                SA_KDV = NULA(genel.D_Stok, I, "a_barkod")
                 Barkod_Tur = " "
             End If
 
@@ -254,7 +254,7 @@ Partial Public Class Veri_Yolla
             End If
 
             SA_KDV = ""
-            SA_KDV = NULA(genel.D_Stok, CLng(I), "a_adi")
+            SA_KDV = NULA(genel.D_Stok, I, "a_adi")
             If Len(SA_KDV) < 20 Then
                 SA_KDV = SA_KDV & New String(" "c, 20 - Len(SA_KDV))
                 YAZI = YAZI & SA_KDV
@@ -263,12 +263,12 @@ Partial Public Class Veri_Yolla
             End If
 
             ' fiyat 
-            If NULA(genel.D_Stok, CLng(I), "a_stokbirim") = "ANA" Then
+            If NULA(genel.D_Stok, I, "a_stokbirim") = "ANA" Then
                 Sql_Kom = "Select FDET.a_fiyat"
                 Sql_Kom = Sql_Kom & " FROM "
                 Sql_Kom = Sql_Kom & " " & KUL.tfrm & "flistem AS FMAS INNER JOIN"
                 Sql_Kom = Sql_Kom & " " & KUL.tfrm & "flisted AS FDET ON FMAS.a_id = FDET.a_fid"
-                Sql_Kom = Sql_Kom & " WHERE     (FMAS.a_subeid = " & MagID & ") AND (FMAS.a_durum = 'A') AND (FDET.a_sid = " & NULA(genel.D_Stok, CLng(I), "a_id") & ")"
+                Sql_Kom = Sql_Kom & " WHERE     (FMAS.a_subeid = " & MagID & ") AND (FMAS.a_durum = 'A') AND (FDET.a_sid = " & NULA(genel.D_Stok, I, "a_id") & ")"
                 Sql_Kom = Sql_Kom & " AND FMAS.a_hgrp ='' AND FMAS.a_c_id = 0  "
                 TBFIY = SQL_TABLO(Sql_Kom, "T", False, False, False)
 
@@ -278,22 +278,22 @@ Partial Public Class Veri_Yolla
                     ' then turn it into whole hundredths, dropping any remainder instead of
                     ' rounding: 7.5 gives "750" and 12.345 gives "1234". Trim removes the leading
                     ' space that Str adds to a positive number.
-                    SA_KDV = NULD(genel.D_Stok, CLng(I), "a_sfiyat") * 100
+                    SA_KDV = NULD(genel.D_Stok, I, "a_sfiyat") * 100
                     Select Case FiyatonID
                         Case 0
-                            SA_KDV = NULD(genel.D_Stok, CLng(I), "a_sfiyat") * 100
+                            SA_KDV = NULD(genel.D_Stok, I, "a_sfiyat") * 100
                         Case 16
-                            SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat1") * 100
+                            SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat1") * 100
                         Case 17
-                            SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat2") * 100
+                            SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat2") * 100
                         Case 18
-                            SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat3") * 100
+                            SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat3") * 100
                         Case 19
-                            SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat4") * 100
+                            SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat4") * 100
                         Case 20
-                            SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat5") * 100
+                            SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat5") * 100
                         Case 21
-                            SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat6") * 100
+                            SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat6") * 100
                     End Select
                     SA_KDV = Trim(Str(Int(Val(SA_KDV))))
                 Else
@@ -303,22 +303,22 @@ Partial Public Class Veri_Yolla
                 End If
             Else
                 SA_KDV = ""
-                SA_KDV = NULD(genel.D_Stok, CLng(I), "a_sfiyat") * 100
+                SA_KDV = NULD(genel.D_Stok, I, "a_sfiyat") * 100
                 Select Case FiyatonID
                     Case 0
-                        SA_KDV = NULD(genel.D_Stok, CLng(I), "a_sfiyat") * 100
+                        SA_KDV = NULD(genel.D_Stok, I, "a_sfiyat") * 100
                     Case 16
-                        SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat1") * 100
+                        SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat1") * 100
                     Case 17
-                        SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat2") * 100
+                        SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat2") * 100
                     Case 18
-                        SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat3") * 100
+                        SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat3") * 100
                     Case 19
-                        SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat4") * 100
+                        SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat4") * 100
                     Case 20
-                        SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat5") * 100
+                        SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat5") * 100
                     Case 21
-                        SA_KDV = NULD(genel.D_Stok, CLng(I), "a_ofiyat6") * 100
+                        SA_KDV = NULD(genel.D_Stok, I, "a_ofiyat6") * 100
                 End Select
                 SA_KDV = Trim(Str(Int(Val(SA_KDV))))
             End If
@@ -335,7 +335,7 @@ Partial Public Class Veri_Yolla
             ' kdv oran
             Sql_Kom = "SELECT a_oran, a_kisim, a_ack "
             Sql_Kom = Sql_Kom & " FROM " & KUL.tfrm & "sys_kdvkisim"
-            Sql_Kom = Sql_Kom & " Where a_cihaz = " & CID & " AND a_oran = " & NULD(genel.D_Stok, CLng(I), "a_sakdvor") & ""
+            Sql_Kom = Sql_Kom & " Where a_cihaz = " & CID & " AND a_oran = " & NULD(genel.D_Stok, I, "a_sakdvor") & ""
             Sql_Kom = Sql_Kom & " ORDER BY a_oran"
             ' TBCIHAZ is reused here, because the store and price-list IDs were already copied out
             ' of the device row.
@@ -351,7 +351,7 @@ Partial Public Class Veri_Yolla
             End If
 
             SA_KDV = ""
-            SA_KDV = NULA(genel.D_Stok, CLng(I), "a_birim")
+            SA_KDV = NULA(genel.D_Stok, I, "a_birim")
             If Len(SA_KDV) < 4 Then
                 SA_KDV = SA_KDV & New String(" "c, 4 - Len(SA_KDV))
                 YAZI = YAZI & SA_KDV
@@ -373,7 +373,7 @@ Partial Public Class Veri_Yolla
             YAZI = "" : SA_Sid = ""
             ' Each PLUNO.IDX line is a_id and a_sira, each zero-padded to 6. For example, id 15
             ' with a_sira 3 gives "000015000003". These lines are not passed through TURK.
-            SA_Sid = NULA(genel.D_Stok_Plu, CLng(I), "a_id")
+            SA_Sid = NULA(genel.D_Stok_Plu, I, "a_id")
             If Len(SA_Sid) < 6 Then
                 SA_Sid = New String("0"c, 6 - Len(SA_Sid)) & SA_Sid
                 YAZI = SA_Sid
@@ -382,7 +382,7 @@ Partial Public Class Veri_Yolla
             End If
 
             SA_Sid = ""
-            SA_Sid = NULA(genel.D_Stok_Plu, CLng(I), "a_sira")
+            SA_Sid = NULA(genel.D_Stok_Plu, I, "a_sira")
             If Len(SA_Sid) < 6 Then
                 SA_Sid = New String("0"c, 6 - Len(SA_Sid)) & SA_Sid
                 YAZI = YAZI & SA_Sid
@@ -396,17 +396,17 @@ Partial Public Class Veri_Yolla
         For I = 0 To genel.D_Stok_Barkod.Rows.Count - 1
             YAZI = "" : SA_Sid = ""
             Barkod_Tur = ""
-            If NULA(genel.D_Stok_Barkod, CLng(I), "a_bartip") = "TERAZİ" Or NULA(genel.D_Stok_Barkod, CLng(I), "a_bartip") = "ADETLİ" Then
-                If NULA(genel.D_Stok_Barkod, CLng(I), "a_bartip") = "TERAZİ" Then
-                    SA_Sid = NULA(genel.D_Stok_Barkod, CLng(I), "a_bar")
+            If NULA(genel.D_Stok_Barkod, I, "a_bartip") = "TERAZİ" Or NULA(genel.D_Stok_Barkod, I, "a_bartip") = "ADETLİ" Then
+                If NULA(genel.D_Stok_Barkod, I, "a_bartip") = "TERAZİ" Then
+                    SA_Sid = NULA(genel.D_Stok_Barkod, I, "a_bar")
                     Barkod_Tur = "T"
                 End If
-                If NULA(genel.D_Stok_Barkod, CLng(I), "a_bartip") = "ADETLİ" Then
-                    SA_Sid = NULA(genel.D_Stok_Barkod, CLng(I), "a_bar")
+                If NULA(genel.D_Stok_Barkod, I, "a_bartip") = "ADETLİ" Then
+                    SA_Sid = NULA(genel.D_Stok_Barkod, I, "a_bar")
                     Barkod_Tur = "A"
                 End If
             Else
-                SA_Sid = NULA(genel.D_Stok_Barkod, CLng(I), "a_bar")
+                SA_Sid = NULA(genel.D_Stok_Barkod, I, "a_bar")
                 Barkod_Tur = " "
             End If
 
@@ -420,7 +420,7 @@ Partial Public Class Veri_Yolla
             End If
 
             SA_Sid = ""
-            SA_Sid = NULA(genel.D_Stok_Barkod, CLng(I), "a_sira")
+            SA_Sid = NULA(genel.D_Stok_Barkod, I, "a_sira")
             If Len(SA_Sid) < 6 Then
                 SA_Sid = New String("0"c, 6 - Len(SA_Sid)) & SA_Sid
                 YAZI = YAZI & SA_Sid

@@ -9,7 +9,7 @@ Partial Public Class Veri_Yolla
     Public Sub Gonder_Stok_NCR(ByVal Veri_Yolu As String, ByVal Bar_Tart_Ek As String, ByVal Bar_Adet_Ek As String, ByVal CID As Long)
 
         Dim MyDataTable As New DataTable
-        Dim MySqlCmutcluyet As String = ""
+        Dim SQL As String = ""
         Dim i As Integer = 0
         Dim Mus_Kayit As String = ""
         Dim Kayit As String = ""
@@ -19,12 +19,12 @@ Partial Public Class Veri_Yolla
         Dim Sube_id As Integer = 0
         Dim fiyon As Integer = 0
 
-        MySqlCmutcluyet = "Select a_magaza, a_fiyon"
-        MySqlCmutcluyet = MySqlCmutcluyet & " FROM " & KUL.tfrm & "sys_cihaz"
-        MySqlCmutcluyet = MySqlCmutcluyet & " WHERE(a_id = " & CID & ")"
+        SQL = "Select a_magaza, a_fiyon"
+        SQL = SQL & " FROM " & KUL.tfrm & "sys_cihaz"
+        SQL = SQL & " WHERE(a_id = " & CID & ")"
         ' The device row supplies the branch used for the price list lookup and the price level
         ' (fiyon). Both are read once and applied to every product.
-        MyDataTable = SQL_TABLO(MySqlCmutcluyet, "T", False, False, False)
+        MyDataTable = SQL_TABLO(SQL, "T", False, False, False)
         Sube_id = NULN(MyDataTable, 0, "a_magaza")
         fiyon = NULN(MyDataTable, 0, "a_fiyon")
 
@@ -197,17 +197,17 @@ Partial Public Class Veri_Yolla
                 ' other product always takes its price from the device price level.
                 If NULA(D_Stok, i, "a_stokbirim") = "ANA" Then
 
-                    MySqlCmutcluyet = "Select FDET.a_fiyat"
-                    MySqlCmutcluyet = MySqlCmutcluyet & " FROM "
-                    MySqlCmutcluyet = MySqlCmutcluyet & " " & KUL.tfrm & "flistem AS FMAS INNER JOIN"
-                    MySqlCmutcluyet = MySqlCmutcluyet & " " & KUL.tfrm & "flisted AS FDET ON FMAS.a_id = FDET.a_fid"
+                    SQL = "Select FDET.a_fiyat"
+                    SQL = SQL & " FROM "
+                    SQL = SQL & " " & KUL.tfrm & "flistem AS FMAS INNER JOIN"
+                    SQL = SQL & " " & KUL.tfrm & "flisted AS FDET ON FMAS.a_id = FDET.a_fid"
                     ' Only an active list ('A') of this device's branch with no group (a_hgrp =
                     ' '') and no customer (a_c_id = 0) applies. A product missing from such a list
                     ' falls back to the device price level.
-                    MySqlCmutcluyet = MySqlCmutcluyet & " WHERE     (FMAS.a_subeid = " & Sube_id & ") AND (FMAS.a_durum = 'A') AND (FDET.a_sid = " & NULA(D_Stok, i, "a_id") & ")"
-                    MySqlCmutcluyet = MySqlCmutcluyet & " AND FMAS.a_hgrp ='' AND FMAS.a_c_id = 0  "
+                    SQL = SQL & " WHERE     (FMAS.a_subeid = " & Sube_id & ") AND (FMAS.a_durum = 'A') AND (FDET.a_sid = " & NULA(D_Stok, i, "a_id") & ")"
+                    SQL = SQL & " AND FMAS.a_hgrp ='' AND FMAS.a_c_id = 0  "
 
-                    My2DataTable = SQL_TABLO(MySqlCmutcluyet, "T", False, False, False)
+                    My2DataTable = SQL_TABLO(SQL, "T", False, False, False)
 
                     ' With no ORDER BY, if several matching lists hold the product, which row
                     ' comes first is not defined. Only row 0 is read.
@@ -297,14 +297,14 @@ Partial Public Class Veri_Yolla
 
 
                 'KDV KISMI
-                MySqlCmutcluyet = "SELECT a_oran, a_kisim, a_ack "
-                MySqlCmutcluyet = MySqlCmutcluyet & " FROM " & KUL.tfrm & "sys_kdvkisim"
+                SQL = "SELECT a_oran, a_kisim, a_ack "
+                SQL = SQL & " FROM " & KUL.tfrm & "sys_kdvkisim"
                 ' The VAT department is looked up per device and by the exact VAT rate of the
                 ' product, and only the first row is used. Each device can map the same rate to a
                 ' different department.
-                MySqlCmutcluyet = MySqlCmutcluyet & " Where a_cihaz = " & CID & " AND a_oran = " & NULD(D_Stok, i, "a_sakdvor") & ""
-                MySqlCmutcluyet = MySqlCmutcluyet & " ORDER BY a_oran"
-                MyDataTable = SQL_TABLO(MySqlCmutcluyet, "T", False, False, False)
+                SQL = SQL & " Where a_cihaz = " & CID & " AND a_oran = " & NULD(D_Stok, i, "a_sakdvor") & ""
+                SQL = SQL & " ORDER BY a_oran"
+                MyDataTable = SQL_TABLO(SQL, "T", False, False, False)
 
                 Mus_Kayit = ""
                 Mus_Kayit = NULA(MyDataTable, 0, "a_kisim")

@@ -125,8 +125,8 @@ Partial Public Class Veri_Yolla
         ' Only device type 300 gets a file; other types are skipped.
         For i = 0 To Gonder_Tanim.Rows.Count - 1
             Select Case NULN(Gonder_Tanim, i, "a_chztur")
-                Case 300 'EKLNDI YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....
-                Case 301 'EKLNDI YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....
+                Case 300
+                Case 301
                 Case 302
                 Case 303
                 Case 304
@@ -135,7 +135,7 @@ Partial Public Class Veri_Yolla
 
         For i = 0 To Gonder_Tanim.Rows.Count - 1
             Select Case NULN(Gonder_Tanim, i, "a_chztur")
-                Case 300 'EKLNDI YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....
+                Case 300
                     tur = "1"
                     Try
                         FileOpen(1, NULA(Gonder_Tanim, i, "a_cklas"), OpenMode.Output, OpenAccess.Write, OpenShare.Default, -1)
@@ -148,7 +148,7 @@ Partial Public Class Veri_Yolla
                         ' even when some writes failed.
                         Label1.Text = ex.Message
                     End Try
-                Case 301 'EKLNDI YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....
+                Case 301
                 Case 302
                 Case 303
                 Case 304
@@ -161,7 +161,7 @@ Partial Public Class Veri_Yolla
         Dim TRC As String = ""
         Dim A_TABLE As DataTable = New DataTable
         Dim I As Integer = 0
-        Dim CNVMS As String = ""
+        Dim YeniKod As String = ""
 
         TRC = ""
 
@@ -172,34 +172,34 @@ Partial Public Class Veri_Yolla
         A_TABLE = SQL_TABLO(TRC, "T", False, False, False)
 
         For I = 0 To A_TABLE.Rows.Count - 1
-            CNVMS = NULA(A_TABLE, I, "a_kod")
+            YeniKod = NULA(A_TABLE, I, "a_kod")
             ' Mid from position 3 keeps everything after the first two characters.
-            CNVMS = Mid(CNVMS, 3, Len(CNVMS))
+            YeniKod = Mid(YeniKod, 3, Len(YeniKod))
             TRC = "UPDATE "
             TRC += " " & KUL.tfrm & "stok "
             TRC += " SET "
             ' Every scale item loses the first two characters of its code, and the result becomes
             ' both a_kod and a_barkod, e.g. "27012345" becomes "012345". Each run strips two more,
             ' and a code of two characters or fewer ends up empty.
-            TRC += " a_kod    = '" & Replace(CNVMS, "'", "''") & "' ,"
-            TRC += " a_barkod = '" & Replace(CNVMS, "'", "''") & "' "
+            TRC += " a_kod    = '" & Replace(YeniKod, "'", "''") & "' ,"
+            TRC += " a_barkod = '" & Replace(YeniKod, "'", "''") & "' "
             TRC += " WHERE a_id = " & NULN(A_TABLE, I, "a_id") & ""
             SQL_KOS(TRC, False)
         Next
         MessageBox.Show("Bitti")
     End Sub
 
-    Private Sub Kullanici_Gonder() 'EKLNDI YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....'EKLENDİ YENİ CHZ MENÜ....
+    Private Sub Kullanici_Gonder()
 
 
         Dim TRC As String = ""
         Dim A_TABLE As DataTable = New DataTable
         Dim I As Integer = 0
         Dim tur As String = ""
-        Dim RND As String = ""
-        Dim OPTMS As String = ""
-        Dim TRM As String = ""
-        Dim CNVMS As String = ""
+        Dim SiraAlan As String = ""
+        Dim Cikti As String = ""
+        Dim KodAlan As String = ""
+        Dim AdAlan As String = ""
 
         If Gonder_Tanim.Rows.Count = 0 Then
             MKUTU("Lütfen Verileri Göndereceğiniz Cihazları Seçiniz.", "T", "Uyarı")
@@ -208,7 +208,7 @@ Partial Public Class Veri_Yolla
         End If
 
 
-        OPTMS = ""
+        Cikti = ""
         TRC = ""
 
         TRC = "SELECT  a_kod, a_adi, a_sirano"
@@ -221,21 +221,21 @@ Partial Public Class Veri_Yolla
         ' "000345Z". Longer values keep their first four or six characters.
         For I = 0 To A_TABLE.Rows.Count - 1
             If Len(NULA(A_TABLE, I, "a_kod")) < 4 Then
-                TRM = "1" & New String("0"c, 4 - Len(NULA(A_TABLE, I, "a_kod"))) & NULA(A_TABLE, I, "a_kod")
+                KodAlan = "1" & New String("0"c, 4 - Len(NULA(A_TABLE, I, "a_kod"))) & NULA(A_TABLE, I, "a_kod")
             Else
-                TRM = "1" & Mid(NULA(A_TABLE, I, "a_kod"), 1, 4)
+                KodAlan = "1" & Mid(NULA(A_TABLE, I, "a_kod"), 1, 4)
             End If
-            CNVMS = Yasla(NULA(A_TABLE, I, "a_adi"), 20, "SOL")
+            AdAlan = Yasla(NULA(A_TABLE, I, "a_adi"), 20, "SOL")
 
             If Len(NULA(A_TABLE, I, "a_sirano")) < 6 Then
-                RND = New String("0"c, 6 - Len(NULA(A_TABLE, I, "a_sirano"))) & NULA(A_TABLE, I, "a_sirano") & "Z"
+                SiraAlan = New String("0"c, 6 - Len(NULA(A_TABLE, I, "a_sirano"))) & NULA(A_TABLE, I, "a_sirano") & "Z"
             Else
-                RND = Mid(NULA(A_TABLE, I, "a_sirano"), 1, 6) & "Z"
+                SiraAlan = Mid(NULA(A_TABLE, I, "a_sirano"), 1, 6) & "Z"
             End If
-            OPTMS = OPTMS & TRM & CNVMS & RND & vbCrLf
+            Cikti = Cikti & KodAlan & AdAlan & SiraAlan & vbCrLf
         Next
         ' The text passes through TURK once and the same result goes to every device.
-        OPTMS = TURK(OPTMS, 1)
+        Cikti = TURK(Cikti, 1)
         '*** GÖNDERMELER TBLSİNDEN BAYİ BİLGİLERİ KULLANILIR.
         '******************TERAZİ PERSONELİ GÖNDERİYOR
         For I = 0 To Gonder_Tanim.Rows.Count - 1
@@ -244,7 +244,7 @@ Partial Public Class Veri_Yolla
                     ' a_vklas is joined to the file name directly, so it must already end with a
                     ' path separator. Output mode replaces any earlier file.
                     FileOpen(1, NULA(Gonder_Tanim, I, "a_vklas") & "KASIYER.DAT", OpenMode.Output, OpenAccess.Write, OpenShare.Default, -1)
-                    PrintLine(1, OPTMS)
+                    PrintLine(1, Cikti)
                     FileClose(1)
             End Select
         Next

@@ -61,13 +61,12 @@ Partial Public Class Veri_Yolla
     ''' </summary>
     Public Sub Gonder_Stok_Sharp(ByVal Komut_Yolu As String, ByVal Veri_Yolu As String, ByVal Bar_Tart_Ek As String, ByVal Bar_Adet_Ek As String, ByVal CID As Int64)
         Dim SQL As String = "", TABLO As DataTable = New DataTable
-        Dim SATIR As String = ""
         Dim DURUM As String = ""
         Dim EANA As String = ""
         Dim EAD As String = ""
         Dim EKC As String = ""
         Dim BARTIP As String = ""
-        Dim BAR As String = "", BARNO As Int64 = 0, STOKNO As String = "", FIY As String = ""
+        Dim BAR As String = "", BARNO As Int64 = 0, SATIR As String = "", FIY As String = ""
         Dim FISTABLO As DataTable = New DataTable
         Dim POSMAGAZA As Integer = 0, POSFIYAT As Integer = 0
         Dim FIYAT As Double = 0
@@ -218,19 +217,19 @@ Partial Public Class Veri_Yolla
                         ' Only the first matching VAT section row is used. Its value is
                         ' zero-padded to two characters before it goes into the line.
                         sharpkdv = Trim(NULA(TABLO, 0, "a_kisim"))
-                        STOKNO = ""
+                        SATIR = ""
                         'BarKod Yapısı Belirlenecek ve ürün Satırı Hazırlanacak
                         If Mid(BarKod, 1, 1) = "0" Then
                             If Len(BarKod) < 13 Then BarKod = StrDup(13 - Len(BarKod), "0") & BarKod
-                            STOKNO = "4" & BarKod
+                            SATIR = "4" & BarKod
                         Else
                             Select Case Len(BarKod)
                                 ' The 13-digit and 8-digit branches both give a 14-character code,
                                 ' "0" plus 13 or "100000" plus 8.
                                 Case 13
-                                    STOKNO = "0" & BarKod
+                                    SATIR = "0" & BarKod
                                 Case 8
-                                    STOKNO = "100000" & BarKod
+                                    SATIR = "100000" & BarKod
                                 ' A 5-digit TERAZİ code gets Bar_Tart_Ek and an ADETLİ code gets
                                 ' Bar_Adet_Ek, each followed by six zeros. Any other 5-digit code
                                 ' goes out as "0" plus its 5 digits, so the field is shorter.
@@ -245,20 +244,20 @@ Partial Public Class Veri_Yolla
                                             olcekod = " "
                                         End If
                                     End If
-                                    STOKNO = "0" & BarKod
+                                    SATIR = "0" & BarKod
                                 ' Other lengths are cut to 13, left-padded to 13 and prefixed with
                                 ' "5", e.g. "123456" becomes "50000000123456".
                                 Case Else
                                     BarKod = Mid(BarKod, 1, 13)
                                     If Len(BarKod) < 13 Then BarKod = StrDup(13 - Len(BarKod), "0") & BarKod
-                                    STOKNO = "5" & BarKod
+                                    SATIR = "5" & BarKod
                             End Select
                         End If
-                        STOKNO = STOKNO & " "
+                        SATIR = SATIR & " "
                         If Len(sharpkdv) = 1 Then sharpkdv = "0" & sharpkdv
-                        STOKNO = STOKNO & sharpkdv
-                        STOKNO = STOKNO & "000001020000"
-                        STOKNO = STOKNO & " "
+                        SATIR = SATIR & sharpkdv
+                        SATIR = SATIR & "000001020000"
+                        SATIR = SATIR & " "
                         ' Price goes out in hundredths. Str always writes "." as the decimal
                         ' point, so swapping it for "a" makes Val stop there and drop any fraction
                         ' of a hundredth. Example: 12.345 becomes 1234.5, then "1234a5", then
@@ -271,10 +270,10 @@ Partial Public Class Veri_Yolla
                         ' are left-padded with zeros to exactly 8.
                         FiyatMetni = Mid(FiyatMetni, 1, 8)
                         If Len(FiyatMetni) < 8 Then FiyatMetni = StrDup(8 - Len(FiyatMetni), "0") & FiyatMetni
-                        STOKNO = STOKNO & FiyatMetni
-                        STOKNO = STOKNO & " "
-                        STOKNO = STOKNO & Urun
-                        PrintLine(1, STOKNO)
+                        SATIR = SATIR & FiyatMetni
+                        SATIR = SATIR & " "
+                        SATIR = SATIR & Urun
+                        PrintLine(1, SATIR)
 
                     End If
 
@@ -344,28 +343,28 @@ Partial Public Class Veri_Yolla
                         SQL = SQL & " ORDER BY a_oran"
                         TABLO = SQL_TABLO(SQL, "T", False, False, False)
                         sharpkdv = Trim(NULA(TABLO, 0, "a_kisim"))
-                        STOKNO = ""
+                        SATIR = ""
 
                         ' The PLU number is the first 6 characters of the barcode, trimmed and
                         ' left-padded with zeros to 6, e.g. "42" becomes "000042".
                         BarKod = Trim(Mid(BarKod, 1, 6))
                         If Len(BarKod) < 6 Then BarKod = StrDup(6 - Len(BarKod), "0") & BarKod
-                        STOKNO = BarKod
-                        STOKNO = STOKNO & " "
+                        SATIR = BarKod
+                        SATIR = SATIR & " "
                         If Len(sharpkdv) = 1 Then sharpkdv = "0" & sharpkdv
-                        STOKNO = STOKNO & sharpkdv
-                        STOKNO = STOKNO & "00000102000000"
-                        STOKNO = STOKNO & " "
+                        SATIR = SATIR & sharpkdv
+                        SATIR = SATIR & "00000102000000"
+                        SATIR = SATIR & " "
                         FIYAT = FIYAT * 100
                         FiyatMetni = Trim(Str(FIYAT))
                         FiyatMetni = FiyatMetni.Replace(".", "a")
                         FiyatMetni = Trim(Str(Val(FiyatMetni)))
                         FiyatMetni = Mid(FiyatMetni, 1, 8)
                         If Len(FiyatMetni) < 8 Then FiyatMetni = StrDup(8 - Len(FiyatMetni), "0") & FiyatMetni
-                        STOKNO = STOKNO & FiyatMetni
-                        STOKNO = STOKNO & " "
-                        STOKNO = STOKNO & Urun
-                        PrintLine(2, STOKNO)
+                        SATIR = SATIR & FiyatMetni
+                        SATIR = SATIR & " "
+                        SATIR = SATIR & Urun
+                        PrintLine(2, SATIR)
 
                     End If
 

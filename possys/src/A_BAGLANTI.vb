@@ -127,7 +127,7 @@ Public Class A_BAGLANTI
     ''' the grid empty, and a line that fails to read or decrypt is skipped.
     ''' </summary>
     Sub Dosya_oku()
-        Dim dosya, bana, it As String
+        Dim Ad, Icerik, Onek As String
         Dim say As Int64
         DGV1.RowCount = 0
         Try
@@ -137,16 +137,16 @@ Public Class A_BAGLANTI
         End Try
         While EOF(1) = False
             Try
-                dosya = LineInput(1)
-                dosya = Kripto(dosya, 0)
-                dosya = Trim(dosya)
-                bana = LineInput(1)
-                bana = Kripto(bana, 0)
-                bana = Trim(bana)
+                Ad = LineInput(1)
+                Ad = Kripto(Ad, 0)
+                Ad = Trim(Ad)
+                Icerik = LineInput(1)
+                Icerik = Kripto(Icerik, 0)
+                Icerik = Trim(Icerik)
                 say += 1
                 ' Str adds a leading space, so say=1 gives "A01" and say=10 gives "A10".
-                it = "A" + New String("0", 3 - (Len(Str(say))))
-                DGV1.Rows.Add(it & say, dosya, bana)
+                Onek = "A" + New String("0", 3 - (Len(Str(say))))
+                DGV1.Rows.Add(Onek & say, Ad, Icerik)
             Catch ex As Exception
             End Try
         End While

@@ -380,7 +380,7 @@ Public Class CARI_Y
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Marking Enter as handled keeps the character out of the text box. Focus then moves to
         ' the grid, so a second Enter picks a row.
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
 
             Call XBUL_Click(sender, e)
@@ -397,7 +397,7 @@ Public Class CARI_Y
     End Sub
 
     Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             Me.ComboBox4.Focus()
         End If
@@ -405,7 +405,7 @@ Public Class CARI_Y
     End Sub
 
     Private Sub ComboBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox4.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             Me.TextBox1.Focus()
         End If

@@ -241,7 +241,7 @@ Partial Public Class Cihaz
     ''' <summary>
     ''' The form is hidden instead of closed unless Ana.Tag is "999".
     ''' </summary>
-    Private Sub Gorusme_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Cihaz_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         Me.Visible = False
         If Ana.Tag <> "999" Then e.Cancel = True

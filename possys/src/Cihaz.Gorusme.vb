@@ -166,7 +166,7 @@ Partial Public Class Cihaz
 
 
         If OPF.ShowDialog() = DialogResult.OK Then
-            TextBox4.Text = OPF.FileName.ToString()
+            TextBox4.Text = OPF.FileName
 
         End If
         TextBox4.Focus()
@@ -180,7 +180,7 @@ Partial Public Class Cihaz
 
         Dim path As String
         Dim OPF As New OpenFileDialog
-        Dim dali As String = ""
+        Dim DosyaAdi As String = ""
         path = CurDir()
 
         OPF.Filter = "Pos Veri Klasörü (*.*)|*.*"
@@ -190,11 +190,11 @@ Partial Public Class Cihaz
         If OPF.ShowDialog() = DialogResult.OK Then
 
             TextBox5.Text = OPF.FileName
-            dali = OPF.SafeFileName
+            DosyaAdi = OPF.SafeFileName
 
             ' The dialog returns a full file path, and removing the file name leaves the folder
             ' with its trailing separator, e.g. "C:\veri\a.dat" becomes "C:\veri\".
-            TextBox5.Text = TextBox5.Text.Replace(dali, "")
+            TextBox5.Text = TextBox5.Text.Replace(DosyaAdi, "")
 
         End If
         TextBox5.Focus()

@@ -312,11 +312,11 @@ Partial Public Class Cihaz
     End Sub
 
     ''' <summary>
-    ''' This handler is wired to ComboBox4. Enter moves focus to Button1, and e.Handled stays False,
+    ''' A second handler of ComboBox4. Enter moves focus to Button1, and e.Handled stays False,
     ''' so the key is not suppressed.
     ''' </summary>
-    Private Sub ComboBox13_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox4.KeyPress
-        If e.KeyChar = Chr(13) Then
+    Private Sub ComboBox4_KeyPress_1(sender As Object, e As KeyPressEventArgs) Handles ComboBox4.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = False
             Button1.Focus()
         End If

@@ -242,7 +242,7 @@ Public Class FListe
         Dim VT3 As New DataTable
         Dim VT4 As New DataTable
         Dim id As Long = 0
-        Dim Kayit_talasi, Kayit_bitti As String
+        Dim Kayit_basladi, Kayit_bitti As String
         ' With no current cell, the lookup throws. It is treated as "nothing selected".
         Try
             id = DGV1.X_NULN(DGV1.CurrentCell.RowIndex, "a_id")
@@ -290,16 +290,16 @@ Public Class FListe
         TbTarih4.TextBox1.Text = Mid(NULA(VT, 0, "a_starih"), 1, 10)
 
 
-        Kayit_talasi = ""
+        Kayit_basladi = ""
         Kayit_bitti = ""
-        Kayit_talasi = Trim(Mid(NULA(VT, 0, "a_btarih"), 12, 8))
+        Kayit_basladi = Trim(Mid(NULA(VT, 0, "a_btarih"), 12, 8))
         Kayit_bitti = Trim(Mid(NULA(VT, 0, "a_starih"), 12, 8))
 
         ' A missing time falls back to the start or end of the day, so an untimed list covers the
         ' whole day range.
-        If Kayit_talasi = "" Then Kayit_talasi = "00:00:00"
+        If Kayit_basladi = "" Then Kayit_basladi = "00:00:00"
         If Kayit_bitti = "" Then Kayit_bitti = "23:59:00"
-        TbSaat1.TextBox1.Text = Kayit_talasi
+        TbSaat1.TextBox1.Text = Kayit_basladi
         TbSaat2.TextBox1.Text = Kayit_bitti
 
         ' A five-character "HH:mm" time gets ":00" added, so the field always holds eight
@@ -410,7 +410,7 @@ Public Class FListe
 
 
     End Sub
-    Private Sub Gorusme_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FListe_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
 
     End Sub

@@ -40,7 +40,7 @@ Public Class FR_Goster
         FReport.Preview = PreviewControl1
         SORGU = "CREATE VIEW dbo.VIEW1"
         SORGU = SORGU & " AS"
-        ' SQL Server accepts ORDER BY in a view only together with TOP, hence the large TOP.
+        ' Baglanti Server accepts ORDER BY in a view only together with TOP, hence the large TOP.
         SORGU = SORGU & " SELECT TOP 100000000 a_kod, a_adi, a_birim, a_kalan, '" & Replace(KUL.FIRAD, "'", "''") & "' as firma"
         SORGU = SORGU & " FROM " & KUL.TFRM & "stok"
         ' This is a prefix match, so an empty TextBox1 matches every stock row.
@@ -77,14 +77,14 @@ Public Class FR_Goster
         Result = "Data Source=" & sERVER & ";AttachDbFilename=;Initial Catalog=" & VeriTabani & ";Integrated Security=False;Persist Security Info=False;User ID=" & KulAdi & ";Password=" & Pas & ""
 
 
-        Dim EXCELFILE = RaporYol & "stok.frx"
-        FReport.Load(EXCELFILE)
-        Label1.Text = EXCELFILE
-        Dim sql As Object = FReport.FindObject("Connection")
-        If sql Is Nothing Then
+        Dim RaporDosya = RaporYol & "stok.frx"
+        FReport.Load(RaporDosya)
+        Label1.Text = RaporDosya
+        Dim Baglanti As Object = FReport.FindObject("Connection")
+        If Baglanti Is Nothing Then
             MsgBox("SQL Bağlantısı Bulunamadı")
         Else
-            sql.connectionstring = Result
+            Baglanti.connectionstring = Result
         End If
         FReport.Prepare()
         FReport.ShowPrepared()
@@ -197,7 +197,7 @@ Public Class FR_Goster
         Dim SORGU As String = ""
         Dim dt As New DataTable
         Dim Result As String = ""
-        Dim Rosya As String = ""
+        Dim Dosya As String = ""
 
 
         FReport.Preview = PreviewControl1
@@ -227,13 +227,13 @@ Public Class FR_Goster
             Exit Sub
         End If
         Result = "Data Source=" & ip & ";AttachDbFilename=;Initial Catalog=" & dataname & ";Integrated Security=False;Persist Security Info=False;User ID=" & user & ";Password=" & pass & ""
-        Dim sqlPOZI As Object = FReport.FindObject("Connection")
-        If sqlPOZI Is Nothing Then
+        Dim Baglanti As Object = FReport.FindObject("Connection")
+        If Baglanti Is Nothing Then
         Else
-            sqlPOZI.connectionstring = Result
+            Baglanti.connectionstring = Result
         End If
 
-        Rosya = ""
+        Dosya = ""
         If Not System.IO.Directory.Exists(ryol & "kultanrap\") Then
             Try
                 MkDir(ryol & "kultanrap\")
@@ -245,19 +245,19 @@ Public Class FR_Goster
         ' A user copy in kultanrap wins over the original, so a refresh shows layouts edited
         ' through the protected design path.
         If Not System.IO.File.Exists(ryol & "kultanrap\" & R_DOSYA) Then
-            Rosya = ryol & R_DOSYA
+            Dosya = ryol & R_DOSYA
         Else
-            Rosya = ryol & "kultanrap\" & R_DOSYA
+            Dosya = ryol & "kultanrap\" & R_DOSYA
         End If
         Try
-            FReport.Load(Rosya)
+            FReport.Load(Dosya)
         Catch EX As Exception
             MKUTU(EX.Message, "T", "Uyarı")
             Exit Sub
         End Try
         ' Label1 holds the path of the loaded layout. Design, save and the delete-on-close code
         ' all read it back from here.
-        Label1.Text = Rosya
+        Label1.Text = Dosya
 
         ' Each DATAn registers VERI through VERIn. These names must match the data sources inside
         ' the layout. Any other R_TUR registers nothing.
@@ -340,8 +340,8 @@ Public Class FR_Goster
         Dim n As Long = 0
         Dim m As Long = 0
         Dim i As Long = 0
-        Dim as1 As String = ""
-        Dim rfayl() As Byte
+        Dim Metin As String = ""
+        Dim ZipBaytlari() As Byte
         Dim Server As String = ""
         Dim KulAdi As String = ""
         Dim Pas As String = ""
@@ -381,10 +381,10 @@ Public Class FR_Goster
 
         d = ""
 
-        as1 = ""
+        Metin = ""
         Try
             ' The layout is read using the system default ANSI encoding.
-            as1 = My.Computer.FileSystem.ReadAllText(Label1.Text, System.Text.Encoding.Default)
+            Metin = My.Computer.FileSystem.ReadAllText(Label1.Text, System.Text.Encoding.Default)
         Catch EX As Exception
             MKUTU("Dosya Hatası" & EX.Message, "T", "Uyarı")
             Exit Sub
@@ -401,19 +401,19 @@ Public Class FR_Goster
         Dim oFileStream As New IO.FileStream(RaporYol & "tmp.zip", IO.FileMode.Create)
         Dim oGZipStream As New IO.Compression.GZipStream(oFileStream, IO.Compression.CompressionMode.Compress)
         Dim oStreamWriter As New IO.StreamWriter(oGZipStream)
-        oStreamWriter.Write(as1)
+        oStreamWriter.Write(Metin)
         oStreamWriter.Close()
         oGZipStream.Close()
         oFileStream.Close()
         Try
-            rfayl = My.Computer.FileSystem.ReadAllBytes(RaporYol & "tmp.zip")
+            ZipBaytlari = My.Computer.FileSystem.ReadAllBytes(RaporYol & "tmp.zip")
         Catch EX As Exception
             MKUTU("Dosya Hatası" & EX.Message, "T", "Uyarı")
             Exit Sub
         End Try
         ' UBound is length minus one. For a 120-byte archive m is 119, so the loop covers every
         ' byte.
-        m = UBound(rfayl)
+        m = UBound(ZipBaytlari)
 
         Try
             ' Binary mode does not truncate an existing file, so a shorter write would leave old
@@ -430,12 +430,12 @@ Public Class FR_Goster
             Exit Sub
         End Try
         For n = 0 To m
-            d = Hexd(rfayl(n))
+            d = Hexd(ZipBaytlari(n))
             FilePut(1, d)
         Next
         FileClose(1)
         Try
-            as1 = My.Computer.FileSystem.ReadAllText(RaporYol & "tmp.hex", System.Text.Encoding.Default)
+            Metin = My.Computer.FileSystem.ReadAllText(RaporYol & "tmp.hex", System.Text.Encoding.Default)
         Catch EX As Exception
             MKUTU("Dosya Hatası" & EX.Message, "T", "Uyarı")
             Exit Sub
@@ -444,7 +444,7 @@ Public Class FR_Goster
         SORGU = "Update TBL_FR_RAPOR"
         SORGU = SORGU & " SET "
         ' a_file receives the hex text of the gzipped layout.
-        SORGU = SORGU & " a_file   = '" & as1 & "' "
+        SORGU = SORGU & " a_file   = '" & Metin & "' "
         SORGU = SORGU & " WHERE(a_id = " & Me.R_ID & ")"
         ' The confirmation is shown only when SQL_KOS returns True.
         If SQL_KOS(SORGU, True) = True Then

@@ -22,7 +22,7 @@ Public Class Fr_Rapor
     ''' B_Cik2.
     ''' </summary>
     Public Sub EYAZ_KeyPress(ByVal Ad As String, ByVal Sender As Object, ByVal e As KeyPressEventArgs)
-        If e.KeyChar = Chr(27) Then
+        If e.KeyChar = ChrW(Keys.Escape) Then
             e.Handled = True
             B_Cik2.PerformClick()
 
@@ -122,7 +122,7 @@ Public Class Fr_Rapor
     ''' ComboBox2 items must match the Case labels in B_Bul_Click exactly, or no comparison operator
     ''' gets chosen.
     ''' </summary>
-    Private Sub Firma_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Fr_Rapor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer = 0
         ComboBox1.Items.Clear()
         ComboBox1.Items.Add("Adı")
@@ -455,14 +455,14 @@ Public Class Fr_Rapor
     Private Sub TextBox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
     End Sub
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             B_Bul.PerformClick()
             e.Handled = True
             If DGV1.Rows.Count <> 0 Then
                 DGV1.Focus()
             End If
         End If
-        If e.KeyChar = Chr(27) Then
+        If e.KeyChar = ChrW(Keys.Escape) Then
             e.Handled = True
             DGV1.Focus()
         End If
@@ -482,7 +482,7 @@ Public Class Fr_Rapor
         End If
     End Sub
     Private Sub DGV1_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles DGV1.KeyPress
-        If e.KeyChar = Chr(27) Then
+        If e.KeyChar = ChrW(Keys.Escape) Then
             e.Handled = True
             TextBox1.Focus()
         End If
@@ -670,13 +670,13 @@ Public Class Fr_Rapor
 
     End Sub
     Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             ComboBox2.Focus()
         End If
     End Sub
     Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             TextBox1.Focus()
         End If

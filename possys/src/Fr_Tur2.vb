@@ -83,7 +83,7 @@ Public Class Fr_Tur2
     Private Sub B_Cik2_Click(sender As Object, e As EventArgs) Handles B_Cik2.Click
         TabControl1.Tag = "1" : TabControl1.SelectedIndex = 0 : TabControl1.Tag = "0"
     End Sub
-    Private Sub Firma_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Fr_Tur2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim Sql As String = ""
         Dim Dt As DataTable = New DataTable
         '/////////////////////////////////////////////////////////////////////////////////

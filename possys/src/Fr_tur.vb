@@ -84,7 +84,7 @@ Public Class Fr_tur
         TabControl1.Tag = "0"
     End Sub
 
-    Private Sub Firma_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub Fr_tur_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ComboBox1.Items.Clear()
         ComboBox1.Items.Add("Adı")
         ComboBox1.SelectedIndex = 0
@@ -113,7 +113,7 @@ Public Class Fr_tur
         Dim DKayit As New DataTable
         Dim Alan_ As String = "", Esit1 As String = "", Cumle As String = ""
         ' Alan_ is set only for the combo texts listed here. These must match the items added in
-        ' Firma_Load.
+        ' Fr_tur_Load.
         Select Case ComboBox1.Text
             Case "Adı"
                 Alan_ = "a_adi"

@@ -28,7 +28,6 @@ Public Class Kasa_Ent_Ipt
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim SQL As String = ""
-        Dim sort As New DataTable
 
         SQL = ""
         SQL = "SELECT " & KUL.tper & "faturakapat.a_tarih, " & KUL.tper & "faturakapat.a_cihazid, " & KUL.tfrm & "sys_cihaz.a_kod, " & KUL.tfrm & "sys_cihaz.a_adi"
@@ -40,8 +39,7 @@ Public Class Kasa_Ent_Ipt
         ' Grouping collapses the many faturakapat rows of one device and day into a single grid
         ' row. Deleting that grid row later undoes all of them.
         SQL += " GROUP BY " & KUL.tper & "faturakapat.a_tarih, " & KUL.tper & "faturakapat.a_cihazid, " & KUL.tfrm & "sys_cihaz.a_kod, " & KUL.tfrm & "sys_cihaz.a_adi"
-        sort = SQL_TABLO(SQL, "T", False, False, False)
-        DGV1.DataSource = sort
+        DGV1.DataSource = SQL_TABLO(SQL, "T", False, False, False)
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click

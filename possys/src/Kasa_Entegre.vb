@@ -629,10 +629,10 @@ Public Class Kasa_Entegre
     ''' Posts each DGV2 device for every day in the range, in bulk or one-to-one mode.
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        Dim sql As String = ""
+        Dim Bilinmeyen As String = ""
         Dim i As Integer = 0
         Dim l As Integer = 0
-        Dim recid As String = ""
+        Dim Gun As String = ""
         Dim ETipi As String = ""
         Dim sayi As Integer = 0
 
@@ -683,34 +683,34 @@ Public Class Kasa_Entegre
         ' The loop is inclusive of both dates. 01.03 to 03.03 gives sayi = 2, so l runs 0, 1, 2
         ' for three days. Each day runs every device in DGV2 through five posting calls.
         For l = 0 To sayi
-            ' recid holds the day as a String converted from the Date. That string, not trh, is
+            ' Gun holds the day as a String converted from the Date. That string, not trh, is
             ' what the posting routines receive.
-            recid = DateAdd(DateInterval.Day, l, CDate(TbTarih1.TextBox1.Text))
-            trh = CDate(recid)
+            Gun = DateAdd(DateInterval.Day, l, CDate(TbTarih1.TextBox1.Text))
+            trh = CDate(Gun)
 
             For i = 0 To DGV2.Rows.Count - 1
-                sql = ""
+                Bilinmeyen = ""
                 ' Both modes share Entegre_Et_Fis_Cari, Entegre_Et_Fat and Entegre_Et_GPS. Only
                 ' the slip and return routines differ between "G" and "T".
                 If ETipi = "G" Then
-                    Entegre_Et_Fis(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_Fis_Cari(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_Fat(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_Iade(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_GPS(NULN(DGV2, i, "a_id"), recid, sql)
+                    Entegre_Et_Fis(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_Fis_Cari(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_Fat(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_Iade(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_GPS(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
                 End If
 
                 If ETipi = "T" Then
-                    Entegre_Et_Fis_1To1(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_Fis_Cari(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_Fat(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_Iade_1To1(NULN(DGV2, i, "a_id"), recid, sql)
-                    Entegre_Et_GPS(NULN(DGV2, i, "a_id"), recid, sql)
+                    Entegre_Et_Fis_1To1(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_Fis_Cari(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_Fat(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_Iade_1To1(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
+                    Entegre_Et_GPS(NULN(DGV2, i, "a_id"), Gun, Bilinmeyen)
                 End If
 
-                ' Whatever text sql holds after each device's calls is appended to TextBox1, one
+                ' Whatever text Bilinmeyen holds after each device's calls is appended to TextBox1, one
                 ' block per device per day. The panel showing it opens at the end.
-                TextBox1.Text = TextBox1.Text & vbCrLf & sql
+                TextBox1.Text = TextBox1.Text & vbCrLf & Bilinmeyen
 
             Next
         Next

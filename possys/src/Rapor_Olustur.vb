@@ -181,19 +181,19 @@ Partial Public Class SGruplar
     Private Sub G1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles G1.KeyPress
         ' Enter (13) moves focus to the next picker. Handled stops the key from being processed
         ' further.
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             G2.Focus()
         End If
     End Sub
     Private Sub G2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles G2.KeyPress
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             G3.Focus()
         End If
     End Sub
     Private Sub G3_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles G3.KeyPress
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             G4.Focus()
         End If

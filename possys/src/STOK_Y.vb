@@ -874,7 +874,7 @@ Public Class STOK_Y
     ''' box.
     ''' </summary>
     Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             XBUL_Click(sender, e)
             DGV1.Focus()
@@ -885,11 +885,11 @@ Public Class STOK_Y
     ''' Enter walks row 1 from the field to the criterion and then to the value.
     ''' </summary>
     Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
-        If e.KeyChar = Chr(13) Then e.Handled = True : ComboBox4.Focus()
+        If e.KeyChar = ChrW(Keys.Enter) Then e.Handled = True : ComboBox4.Focus()
     End Sub
 
     Private Sub ComboBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox4.KeyPress
-        If e.KeyChar = Chr(13) Then e.Handled = True : TextBox1.Focus()
+        If e.KeyChar = ChrW(Keys.Enter) Then e.Handled = True : TextBox1.Focus()
     End Sub
     ''' <summary>
     ''' Appends every selected grid row to tbl_fatklm as an a_gc 'X' line of the current user, with
@@ -1249,7 +1249,7 @@ Public Class STOK_Y
     ''' Enter in any size box runs the search, as Enter does in TextBox1.
     ''' </summary>
     Private Sub Tsayi1_xEYAZ_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Tsayi1.xEYAZ_KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             XBUL_Click(sender, e)
             DGV1.Focus()
@@ -1262,7 +1262,7 @@ Public Class STOK_Y
 
     End Sub
     Private Sub Tsayi2_xEYAZ_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Tsayi2.xEYAZ_KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             XBUL_Click(sender, e)
             DGV1.Focus()
@@ -1271,7 +1271,7 @@ Public Class STOK_Y
     End Sub
 
     Private Sub Tsayi3_xEYAZ_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Tsayi3.xEYAZ_KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             XBUL_Click(sender, e)
             DGV1.Focus()

@@ -225,7 +225,6 @@ Public Class Fr_Tur2
     Private Sub B_Kaydet_Click(sender As Object, e As EventArgs) Handles B_Kaydet.Click
         Dim Sql As String = ""
         Dim Dt As DataTable = New DataTable
-        Dim ENB As Int64 = 0
         Dim YER As Int64 = 0
 
 
@@ -256,23 +255,16 @@ Public Class Fr_Tur2
                 Tmetin2.Focus() : Exit Sub
             End If
 
-            Sql = ""
-            Sql = "SELECT MAX(a_id) AS EB"
-            Sql = Sql & " FROM TBL_FR_GRUP2"
-            Dt = SQL_TABLO(Sql, "firma", False, False, False)
             ' New ids follow the current maximum. For example, if the highest a_id is 41, the new
             ' record gets 42.
-            ENB = NULN(Dt, 0, "EB") + 1
-
-
             Sql = ""
             Sql = "INSERT INTO TBL_FR_GRUP2"
             Sql = Sql & " (a_id, a_adi, a_a_id)"
-            Sql = Sql & " VALUES ("
-            Sql = Sql & " " & ENB & ", "
+            Sql = Sql & " SELECT"
+            Sql = Sql & " ISNULL(MAX(a_id), 0) + 1, "
             Sql = Sql & " '" & Replace(Tmetin2.Metin.Text, "'", "''") & "', "
             Sql = Sql & " " & Val(ComboBox3.SelectedValue) & " "
-            Sql = Sql & " )"
+            Sql = Sql & " FROM TBL_FR_GRUP2 WITH (UPDLOCK, HOLDLOCK)"
             If SQL_KOS(Sql, True) Then
                 Call MKUTU("Kayıt Eklendi", "T", "Bilgi")
                 TabControl1.Tag = "1" : TabControl1.SelectedIndex = 0 : TabControl1.Tag = "0"

@@ -165,6 +165,9 @@ Namespace eyaz
             ' CLUSTERED / ON [PRIMARY]
             s = Rx("\b(NON)?CLUSTERED\b").Replace(s, "")
             s = Rx("\bON\s+\[PRIMARY\]").Replace(s, "")
+            ' ISNULL(a, b) and table hints such as WITH (UPDLOCK, HOLDLOCK)
+            s = Rx("\bISNULL\s*\(").Replace(s, "IFNULL(")
+            s = Rx("\bWITH\s*\(\s*(NOLOCK|UPDLOCK|HOLDLOCK|ROWLOCK)(\s*,\s*\w+)*\s*\)").Replace(s, "")
             ' TOP
             Dim gorunum = Rx("^\s*CREATE\s+VIEW\b").IsMatch(s)
             Dim ust = ""

@@ -622,6 +622,11 @@ Public Class Kasa_Entegre
             Label7.Text = Format(topnettut, "##,###.#0")
 
         Catch ex As Exception
+            DGV4.DataSource = Nothing
+            Label5.Text = ""
+            Label6.Text = ""
+            Label7.Text = ""
+            If DGV3.CurrentCell IsNot Nothing Then MKUTU(ex.Message, "T", "Uyarı")
         End Try
     End Sub
 

@@ -481,7 +481,7 @@ Public Class Kasa_Hareket
         Dim TBL3 As New DataTable
 
         ' CurrentCell is Nothing while DGV3 is cleared or empty, so reading RowIndex throws. The
-        ' Catch then leaves DGV4 showing its previous data.
+        ' Catch then clears DGV4.
         Try
             SQL = ""
             SQL = "SELECT "
@@ -527,6 +527,8 @@ Public Class Kasa_Hareket
 
             DGV4.DataSource = TBL3
         Catch ex As Exception
+            DGV4.DataSource = Nothing
+            If DGV3.CurrentCell IsNot Nothing Then EYAZ.MKUTU(ex.Message, "T", "Uyarı")
 
         End Try
 

@@ -9,12 +9,14 @@ Public Class Ozellik
     ''' its indexes do not line up with this list.
     ''' </summary>
     Public OX As New ArrayList
+    Private KAYIT_HATA As Boolean = False
 
     Public Sub KAYIT()
         Dim K As Integer = 0
         Dim SQL As String = ""
         Dim FN As String = ""
         Dim H As oz1 = PropertyGrid1.SelectedObject
+        KAYIT_HATA = False
         Try
             ' A null or non-oz1 SelectedObject throws here and is reported as no selection.
             If H.Adi = "" Then
@@ -30,7 +32,8 @@ Public Class Ozellik
 
 
         ' Delete then insert keeps one row per user, form and control. If the insert fails, the
-        ' error is swallowed and the old row is already gone.
+        ' old row is written back and the error is shown.
+        Dim ESKI As DataTable = SQL_TABLO_P("SELECT * FROM tbl_ozellikler WHERE a_proje = 'T-SET' AND a_userid = @p0 AND a_fadi = @p1 AND a_Name = @p2", Val(KUL.KOD), F.Name, H.Adi)
         SQL = "DELETE "
         SQL &= " FROM tbl_ozellikler"
         SQL &= " WHERE "
@@ -72,11 +75,18 @@ Public Class Ozellik
             SQL &= " '" & H.Yeri.ToString & "', "
             SQL &= " '" & H.Ebat.ToString & "' "
             SQL &= " )"
-            SQL_KOS(SQL, False)
+            KAYIT_HATA = Not SQL_KOS(SQL, True)
 
         Catch ex As Exception
-
+            KAYIT_HATA = True
+            SORU("Uyarı", "Kayıt yapılamadı: " & ex.Message, "T")
         End Try
+        If KAYIT_HATA Then
+            For Each R As DataRow In ESKI.Rows
+                SQL_KOS_P("INSERT INTO tbl_ozellikler (a_proje, a_userid, a_fadi, a_Name, a_Enabled, a_Visible, a_BackColor, a_Font, a_ForeColor, a_Text, a_TextAlign, a_Location, a_Size) VALUES ('T-SET', @p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11)", False,
+                          Val(KUL.KOD), R("a_fadi"), R("a_Name"), R("a_Enabled"), R("a_Visible"), R("a_BackColor"), R("a_Font"), R("a_ForeColor"), R("a_Text"), R("a_TextAlign"), R("a_Location"), R("a_Size"))
+            Next
+        End If
 
     End Sub
     Private Sub Ozellik_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -160,7 +170,7 @@ Public Class Ozellik
 
 
         KAYIT()
-        SORU("Bilgi", "Kayıt Tamamlandı", "T")
+        If Not KAYIT_HATA Then SORU("Bilgi", "Kayıt Tamamlandı", "T")
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click

@@ -238,7 +238,7 @@ Public Class RAPOR_YARAT
         KOMUT = KOMUT & "WHERE Name = '" + Replace(Goruntu_Adi, "'", "''") + "' "
         KOMUT = KOMUT & "AND TYPE = 'v')" + vbNewLine
         KOMUT = KOMUT & "BEGIN" + vbNewLine
-        KOMUT = KOMUT & "DROP VIEW " + Goruntu_Adi + vbNewLine
+        KOMUT = KOMUT & "DROP VIEW [" + Replace(Goruntu_Adi, "]", "]]") + "]" + vbNewLine
         KOMUT = KOMUT & "END"
 
         SQL_KOS(KOMUT)

@@ -205,10 +205,10 @@ Public Class STOK_Y
                     ' so on.
                     If ComboBox1.GetItemText(ComboBox1.SelectedItem).ToString = Sozlukde_Bul("Kombine", L_LISAN) Then
                         WHERE_KONTROL = " Where "
-                        WHERE_KONTROL = WHERE_KONTROL & " " & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox1.Text) & STR & "'"
+                        WHERE_KONTROL = WHERE_KONTROL & " (" & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox1.Text) & STR & "'"
                         WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_adi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox1.Text) & STR & "'"
                         WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_aadi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox1.Text) & STR & "'"
-                        WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox1.Text) & STR & "'"
+                        WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox1.Text) & STR & "')"
                     Else
                         WHERE_KONTROL = " Where " & KATEGORI & " " & SARTI & " N'" & DEGER & SQL_Metin(TextBox1.Text) & STR & "'"
                     End If
@@ -304,20 +304,20 @@ Public Class STOK_Y
 
                         If ComboBox2.GetItemText(ComboBox2.SelectedItem).ToString = Sozlukde_Bul("Kombine", L_LISAN) Then
                             WHERE_KONTROL = " Where "
-                            WHERE_KONTROL = WHERE_KONTROL & " " & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " (" & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_adi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_aadi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
-                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "')"
                         Else
                             WHERE_KONTROL = " Where " & KATEGORI & " " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
                         End If
                     Else
                         If ComboBox2.GetItemText(ComboBox2.SelectedItem).ToString = Sozlukde_Bul("Kombine", L_LISAN) Then
                             WHERE_KONTROL = WHERE_KONTROL & ARA_SARTI
-                            WHERE_KONTROL = WHERE_KONTROL & " " & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " (" & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_adi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_aadi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
-                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "')"
                         Else
                             WHERE_KONTROL = WHERE_KONTROL & ARA_SARTI & " " & KATEGORI & " " & SARTI & " N'" & DEGER & SQL_Metin(TextBox2.Text) & STR & "'"
                         End If
@@ -415,20 +415,20 @@ Public Class STOK_Y
 
                         If ComboBox5.GetItemText(ComboBox5.SelectedItem).ToString = Sozlukde_Bul("Kombine", L_LISAN) Then
                             WHERE_KONTROL = " Where "
-                            WHERE_KONTROL = WHERE_KONTROL & " " & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " (" & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_adi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_aadi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
-                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "')"
                         Else
                             WHERE_KONTROL = " Where " & KATEGORI & " " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
                         End If
                     Else
                         If ComboBox5.GetItemText(ComboBox5.SelectedItem).ToString = Sozlukde_Bul("Kombine", L_LISAN) Then
                             WHERE_KONTROL = WHERE_KONTROL & ARA_SARTI
-                            WHERE_KONTROL = WHERE_KONTROL & " " & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " (" & KUL.tfrm & "stok.a_kod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_adi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
                             WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_aadi " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
-                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
+                            WHERE_KONTROL = WHERE_KONTROL & " OR " & KUL.tfrm & "stok.a_okod " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "')"
                         Else
                             WHERE_KONTROL = WHERE_KONTROL & ARA_SARTI & " " & KATEGORI & " " & SARTI & " N'" & DEGER & SQL_Metin(TextBox3.Text) & STR & "'"
                         End If
@@ -1035,6 +1035,7 @@ Public Class STOK_Y
         Dim X_ As Integer = 0
 
         STR1 = " WHERE " & KUL.tfrm & "stok.a_id <> 0 "
+        Me.Text = "Stok Listesi  "
 
         If e.Node.Level = 1 Then
             STR1 = STR1 & "  AND " & KUL.tfrm & "stok.a_grup1 = N'" & SQL_Metin(e.Node.Text) & "' "

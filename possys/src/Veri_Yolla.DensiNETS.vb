@@ -47,6 +47,7 @@ Partial Public Class Veri_Yolla
         OLEBAG_Str &= "data source=" & Veri_Yolu & SONO & ";"
         OLEBAG_Str &= "Extended Properties=Excel 8.0;"
         Dim app = CreateObject("Excel.Application")
+        Try
         Dim excelBook = app.Workbooks.Add()
         Dim excelSheet = excelBook.Worksheets(1)
         excelSheet.Name = "sheet1"
@@ -212,8 +213,11 @@ Partial Public Class Veri_Yolla
         ' References are dropped and collected after Quit so the Excel process can exit.
         excelSheet = Nothing
         excelBook = Nothing
+        Finally
+        FARE(Me, 0)
         app.Quit()
         app = Nothing
         GC.Collect()
+        End Try
     End Sub
 End Class

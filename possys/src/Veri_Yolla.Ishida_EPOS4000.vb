@@ -61,6 +61,7 @@ Partial Public Class Veri_Yolla
         Try
             indis = (D_Stok.Rows.Count - 1)
         Catch ex As Exception
+            FileClose(1)
             Exit Sub
         End Try
 
@@ -209,6 +210,7 @@ Partial Public Class Veri_Yolla
         FARE(Me, 1)
         ISLEM_X.Visible = True
 
+        Try
         FileOpen(1, Veri_Yolu & "URUN.DAT", OpenMode.Output, OpenAccess.Write)
 
         FileOpen(2, Veri_Yolu & "BARKOD.IDX", OpenMode.Output, OpenAccess.Write)
@@ -432,6 +434,7 @@ Partial Public Class Veri_Yolla
             PrintLine(2, YAZI)
         Next
 
+        Finally
         ' All three files stay open until every table has been written.
         FileClose(1)
         FileClose(2)
@@ -439,6 +442,7 @@ Partial Public Class Veri_Yolla
 
         FARE(Me, 0)
         ISLEM_X.Visible = False
+        End Try
     End Sub
 
 End Class

@@ -53,6 +53,7 @@ Partial Public Class Veri_Yolla
 
         ' File numbers 1 to 3 are fixed, so no other code may hold them open during this call.
         ' OpenMode.Output empties any existing file first.
+        Try
         FileOpen(1, Veri_Yolu & "URUN.DAT", OpenMode.Output, OpenAccess.Write)
         FileOpen(2, Veri_Yolu & "BARKOD.IDX", OpenMode.Output, OpenAccess.Write)
         FileOpen(3, Veri_Yolu & "PLUNO.IDX", OpenMode.Output, OpenAccess.Write)
@@ -172,8 +173,7 @@ Partial Public Class Veri_Yolla
                 EKLE_BOS = Trim(NULA(X_URUN, FF, "a_dep"))
             Else
                 ' A product with a blank a_dep needs a sys_kdvkisim row for this terminal at
-                ' exactly its a_sakdvor rate. With no such row, NR(0) throws and the export stops
-                ' with all three files still open.
+                ' exactly its a_sakdvor rate. With no such row, NR(0) throws and the export stops.
                 Dim NR = T_KLSSIRA.Select("a_oran = " & NULD(X_URUN, FF, "a_sakdvor"))
                 EKLE_BOS = ""
                 EKLE_BOS = Trim(NR(0)("a_kisim"))
@@ -263,12 +263,14 @@ Partial Public Class Veri_Yolla
             PrintLine(2, BIRLESIK)
         Next
 
+        Finally
         FileClose(1)
         FileClose(2)
         FileClose(3)
 
         FARE(Me, 0)
         ISLEM_X.Visible = False
+        End Try
     End Sub
     ''' <summary>
     ''' Writes CARI.DAT, CARIKOD.IDX and CARINO.IDX from D_Cari, D_Cari_Plu and D_Cari_Kod, which

@@ -24,6 +24,7 @@ Partial Public Class Veri_Yolla
 
         ' Output mode replaces any existing file, and file numbers 1 and 2 stay bound until the
         ' FileClose below.
+        Try
         FileOpen(1, Veri_Yolu & "POOLPLU.DAT", OpenMode.Output, OpenAccess.Write)
         FileOpen(2, Veri_Yolu & "POOLCST.DAT", OpenMode.Output, OpenAccess.Write)
         ' Each D_Stok row writes one line to each file. With no rows, both files are left empty.
@@ -241,9 +242,11 @@ Partial Public Class Veri_Yolla
             DOS_Satir = DOS_Satir & "00" & Space(6)
             PrintLine(2, TURK(DOS_Satir, 1))
         Next SAYAC
+        Finally
         FileClose(1) : FileClose(2)
         FARE(Me, 0)
         ISLEM_X.Visible = False
+        End Try
 
     End Sub
 

@@ -155,6 +155,7 @@ Partial Public Class Veri_Yolla
             ' Fiyat holds the culture-formatted price, so either decimal separator is turned into
             ' a comma. For example, 12.5 formats to "12.50" and is written as "12,50".
             Fiyat = Fiyat.Replace(".", ",")
+            If Fiyat.StartsWith(",") Then Fiyat = "0" & Fiyat
             If Fiyat = "0,00" Then Fiyat = "0"
 
             ' Fiyat is reused below for the department code and the barcode, so the sales price is

@@ -127,6 +127,7 @@ Partial Public Class Veri_Yolla
             FileOpen(2, Veri_Yolu & "Shrplu.Txt", OpenMode.Output)
         Catch ex As Exception
             SORU("Hata : ", Veri_Yolu & "Shrplu.Txt " & ex.Message, "T")
+            FileClose(1)
             Exit Sub
         End Try
 
@@ -382,10 +383,10 @@ Partial Public Class Veri_Yolla
 
             olcekod = Veri_Yolu & "SEAN.BAT"
             If Uygulama_Calisiyormu("SharpCom") = False Then
-                Shell(olcekod, AppWinStyle.NormalFocus)
+                Shell(olcekod, AppWinStyle.NormalFocus, True)
             End If
-            ' The pause gives SEAN.BAT time to start SharpCom. The loop below then waits for it to
-            ' exit, so SPLU.BAT never runs alongside it.
+            ' The call waits for SEAN.BAT to finish, and the pause gives it time to start SharpCom.
+            ' The loop below then waits for it to exit, so SPLU.BAT never runs alongside it.
             Thread.Sleep(5000)
             Do Until Uygulama_Calisiyormu("SharpCom") = False
             Loop

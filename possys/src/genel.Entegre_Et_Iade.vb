@@ -137,9 +137,9 @@ Partial Module genel
 
         ZSQL = ZSQL & " " & NULN(Dta, 0, "a_magaza") & " as a_sube_id"
 
-        ' The result is not checked, so the lines are inserted even if this insert fails.
-        If SQL_KOS(ZSQL) = True Then
-
+        ' If this insert fails, nothing else is written and the receipts stay 'H'.
+        If SQL_KOS(ZSQL) = False Then
+            Exit Sub
         End If
 
         For i = 0 To DTD.Rows.Count - 1
@@ -233,14 +233,13 @@ Partial Module genel
             ZSQL = ZSQL & " " & NULD(DTD, i, "a_inyuz") & " as a_gsisko,"
             ZSQL = ZSQL & " " & NULD(DTD, i, "IND_TUT") & " as a_gsiskt"
 
-            If SQL_KOS(ZSQL) = True Then
-
+            If SQL_KOS(ZSQL) = False Then
+                Exit Sub
             End If
 
         Next
 
-        ' Totals are read back from the stored lines, so skipped barcodes and failed line inserts
-        ' are left out.
+        ' Totals are read back from the stored lines, so skipped barcodes are left out.
         ZSQL = ""
         ZSQL = "SELECT SUM(a_kdvtut) AS KDV, SUM(a_tutar) AS TUT"
         ZSQL = ZSQL & " FROM " & KUL.tper & "stkcdet"

@@ -346,7 +346,6 @@ LineError:
                         ' returns 0.
                         KDV_Yuzdesi = CDbl(ST_KART.SKART.S08_sakdvor)
                         KDV_bf = 1 + (KDV_Yuzdesi / 100)
-                        Br_BirimFiyat /= KDV_bf
                         bTutar = Br_BirimFiyat * bMiktar
 
                         ' The discount rate comes from the cancel row, not from the line being
@@ -364,7 +363,7 @@ LineError:
                         SS &= " a_sbrmmik = " & bMiktar & ", "
                         SS &= " a_isktut  = " & indirim_fark & ", "
                         SS &= " a_kdvtut  = " & bKdvTop & ", "
-                        SS &= " a_tutar   = " & (bMiktar * Br_BirimFiyat) + bKdvTop & ""
+                        SS &= " a_tutar   = " & bTutar + bKdvTop & ""
                         SS &= " WHERE (a_tur = " & B_Tur & ") AND (a_id = " & B_Id & ") AND (a_sira = " & NULN(Rc, masterIndex, "a_sira") & ")"
                         SQL_KOS(SS, False)
 

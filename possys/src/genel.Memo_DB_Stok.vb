@@ -17,6 +17,7 @@ Partial Module genel
                 CX = CX + 1
             End If
         Next
+        SndPing.Dispose()
 
         If CX >= 3 Then
             Return True

@@ -297,7 +297,7 @@ Partial Module genel
                         ' price and discount. Only lines holding at least the cancelled quantity
                         ' qualify.
                         Sql += " WHERE (a_tur = " & sc_tur & ") AND (a_id = " & sc_tid & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (ROUND(a_brmfiy, 2) = " & kurus(Sbr_Fiy, 2) & ")"
-                        Sql += " AND (a_mik >= " & Sbr_Mik & ") AND (a_isktut / a_mik = " & NULD(SbarTAB, IDAL, "IND_TUT") / NULD(SbarTAB, IDAL, "TMIK") & ") "
+                        Sql += " AND (a_mik >= " & Sbr_Mik & ") AND (a_isktut / a_mik = " & NULD(SbarTAB, IDAL, "IND_TUT") / Sbr_Mik & ") "
                         DETTAB = SQL_TABLO(Sql, "T", False, False, False)
                         If DETTAB.Rows.Count = 0 Then
                             ' If no line matches the discount as well, the search is repeated on

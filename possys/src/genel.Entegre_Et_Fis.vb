@@ -279,7 +279,7 @@ Partial Module genel
                 s = "SELECT     a_tur, a_id, a_sira, a_stok_id, a_brmfiy, a_mik, a_isktut, a_isktut / a_mik AS Brm_Isk"
                 s = s & " FROM " & KUL.tper & "stkcdet "
                 s = s & " WHERE (a_tur = " & TUR & ") AND (a_id = " & ID & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (ROUND(a_brmfiy, 2) = " & kurus(SL_FIY, 2) & ")"
-                s = s & " AND (a_mik >= " & SL_MIK & ") AND (a_isktut / a_mik = " & NULD(T_D, I, "IND_TUT") / NULD(T_D, I, "TMIK") & ") "
+                s = s & " AND (a_mik >= " & SL_MIK & ") AND (a_isktut / a_mik = " & NULD(T_D, I, "IND_TUT") / SL_MIK & ") "
                 HRMAS = SQL_TABLO(s, "T", False, False, False)
                 ' If no line has the same discount per unit, the search runs again without that
                 ' condition. A cancelled item can then reduce a line that was sold at another
@@ -288,7 +288,7 @@ Partial Module genel
                     s = ""
                     s = "SELECT a_tur, a_id, a_sira, a_stok_id, a_brmfiy, a_mik"
                     s = s & " FROM " & KUL.tper & "stkcdet "
-                    s = s & " WHERE (a_tur = " & TUR & ") AND (a_id = " & ID & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (ROUND(a_brmfiy, 2) = " & SL_FIY & ")"
+                    s = s & " WHERE (a_tur = " & TUR & ") AND (a_id = " & ID & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (ROUND(a_brmfiy, 2) = " & kurus(SL_FIY, 2) & ")"
                     s = s & " AND (a_mik >= " & SL_MIK & ")"
                     HRMAS = SQL_TABLO(s, "T", False, False, False)
                 End If

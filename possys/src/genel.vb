@@ -208,29 +208,19 @@ Bas:
     ''' </summary>
     Public Sub Ajanda_Kayit(xTarih As String, xSaat As Long, xNotlar As String)
 
-        Dim DT As DataTable = New DataTable
         Dim SQL As String = ""
-        Dim NNo As Long = 0
 
-        SQL = "SELECT MAX(a_id) AS EbID"
-        SQL = SQL & " FROM tbl_user_not"
-
-        DT = SQL_TABLO(SQL)
-
-        NNo = NULN(DT, 0, "EbID") + 1
-
-        SQL = ""
         SQL = "INSERT INTO tbl_user_not"
         SQL = SQL & " (a_id, a_userid, a_tarih, a_saat, a_not)"
-        SQL = SQL & " VALUES ("
-        SQL = SQL & " " & NNo & ", "
+        SQL = SQL & " SELECT"
+        SQL = SQL & " ISNULL(MAX(a_id), 0) + 1, "
         SQL = SQL & " " & Val(KUL.KOD) & ", "
         ' The date is converted from Turkish to UK order before it is written, so callers pass it
         ' in Turkish format.
         SQL = SQL & " '" & Replace(TTAR.TR2UK(xTarih), "'", "''") & "', "
         SQL = SQL & " " & xSaat & ", "
         SQL = SQL & " '" & TIRNAK(xNotlar) & "'"
-        SQL = SQL & " )"
+        SQL = SQL & " FROM tbl_user_not WITH (UPDLOCK, HOLDLOCK)"
 
         SQL_KOS(SQL, False)
 

@@ -145,7 +145,9 @@ Partial Module genel
         s = s & " " & 0 & " as a_otvtop,"
         s = s & " " & 0 & " as a_kdvyuv,"
         s = s & " " & NULN(T_, 0, "a_magaza") & " as a_sube_id"
-        If SQL_KOS(s) = True Then
+        ' If this insert fails, nothing else is written and the receipts stay 'H'.
+        If SQL_KOS(s) = False Then
+            Exit Sub
         End If
 
         For I = 0 To T_D.Rows.Count - 1
@@ -224,7 +226,8 @@ Partial Module genel
                 s = s & " " & NULN(T_, 0, "a_magaza") & " as a_sube_id, "
                 s = s & " " & NULD(T_D, I, "a_inyuz") & " as a_gsisko,"
                 s = s & " " & NULD(T_D, I, "IND_TUT") & " as a_gsiskt"
-                If SQL_KOS(s) = True Then
+                If SQL_KOS(s) = False Then
+                    Exit Sub
                 End If
             End If
         Next

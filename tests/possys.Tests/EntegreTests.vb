@@ -142,6 +142,16 @@ Public Class EntegreTests
     End Sub
 
     <Fact>
+    Public Sub A_partly_cancelled_expense_voucher_line_keeps_its_net_price()
+        Fis("10:40", "GPS", "C2", {{"111", 4, 11.8, "GAL"}, {"111", 1, 11.8, "IPT"}}, {{"NAK", "0", 35.4, 0}})
+        Entegre_Et(True)
+        ' 3 left at the stored net price 10: 30, VAT 5.40.
+        Assert.Equal(3.0, Deger("SELECT a_mik AS d FROM " & KUL.tper & "stkgdet"))
+        Assert.Equal(35.4, Deger("SELECT a_tutar AS d FROM " & KUL.tper & "stkgdet"), 2)
+        Assert.Equal(5.4, Deger("SELECT a_kdvtut AS d FROM " & KUL.tper & "stkgdet"), 2)
+    End Sub
+
+    <Fact>
     Public Sub Posting_refuses_a_missing_date_dates_out_of_order_and_no_device()
         Dim F As New Kasa_Entegre
         F.Show()

@@ -145,7 +145,7 @@ Public Class VeriYollaTests
             Case 302 : Assert.Equal("107000000000000" & vbCrLf, bayrak()) : Assert.Contains("BEYAZ PEYNIR", Oku(klasor & "URUN.DAT"))
             Case 303 : Assert.StartsWith("0599POOLCUST.DAT@1" & Space(66) & "0199POOLPLU.DAT@1", bayrak()) : Assert.Contains("T001", Oku(klasor & "POOLCST.DAT"))
             Case 304 : Assert.Contains("REYON NO 1", Oku(klasor & "CONDTIMP.DAT"))
-            Case 305 : Assert.Contains("SIGNATURE=GNDPLU.GDF", Oku(klasor & "GNDPLUF.GTF"))
+            Case 305 : Assert.Contains("SIGNATURE=GNDPLU.GDF", Oku(klasor & "GNDPLUF.GTF")) : Assert.DoesNotContain(",00", Oku(klasor & "GNDPLUF.GTF")) ' P001's price 0 is written as 0
         End Select
     End Sub
 

@@ -208,6 +208,11 @@ Public Class PickerTests
         f.ComboBox7.Text = XL_Pasif
         f.STOK_ARA()
         Assert.Equal({"S003"}, Kodlar(f.DGV1))
+        ' The combined field (code, name, other name, other code) stays one condition beside the status.
+        Satir(f, f.ComboBox1, f.ComboBox4, f.TextBox1, "Kombine", "Benzer", "S00")
+        f.STOK_ARA()
+        Assert.Equal({"S003"}, Kodlar(f.DGV1))
+        Temizle(f)
         f.ComboBox7.Text = XL_Tumu
         f.ComboBox18.Text = "Arçelik"
         f.STOK_ARA()

@@ -4,6 +4,7 @@
 '   N'..' -> '..';  COLLATE Turkish_CI_AS -> a registered SQLite collation of that name (Turkish, case-insensitive);
 '   LIKE is replaced by one that ignores case as Turkish_CI_AS does (SQLite's folds ASCII only)
 '   PRIMARY KEY CLUSTERED / NONCLUSTERED -> PRIMARY KEY;  ON [PRIMARY] -> dropped;  [bracketed] names stay (SQLite reads them)
+'   ISNULL(a, b) -> IFNULL(a, b);  table hints WITH (UPDLOCK, HOLDLOCK) -> dropped (SQLite locks the whole file when writing)
 '   ALTER TABLE t ADD c1 .., c2 .. -> one ALTER TABLE t ADD COLUMN per column, all or none (one transaction)
 '   ALTER TABLE t ALTER COLUMN c ... -> checks t.c exists (SQLite does not enforce nvarchar lengths)
 '   dbo. / <db>.dbo. qualifiers -> dropped;  USE <db> -> dropped (one database file)

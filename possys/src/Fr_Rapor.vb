@@ -382,15 +382,10 @@ Public Class Fr_Rapor
 
         ' The whole file is read as gzip and the decompressed text is written as UTF-8. The
         ' streams are closed reader first, then the gzip stream, then the file.
-        Using ZIPDAT1 As System.IO.FileStream = New System.IO.FileStream(R_PTH & "TMP.ZIP", IO.FileMode.Open)
-            Using UNZ1 As System.IO.Compression.GZipStream = New System.IO.Compression.GZipStream(ZIPDAT1, System.IO.Compression.CompressionMode.Decompress)
-                Using oku1 As New IO.StreamReader(UNZ1)
-                    My.Computer.FileSystem.WriteAllText(R_PTH & DOSYAX, oku1.ReadToEnd, False, System.Text.Encoding.UTF8)
-                    oku1.Close()
-                End Using
-                UNZ1.Close()
-            End Using
-            ZIPDAT1.Close()
+        Using ZIPDAT1 As System.IO.FileStream = New System.IO.FileStream(R_PTH & "TMP.ZIP", IO.FileMode.Open),
+              UNZ1 As System.IO.Compression.GZipStream = New System.IO.Compression.GZipStream(ZIPDAT1, System.IO.Compression.CompressionMode.Decompress),
+              oku1 As New IO.StreamReader(UNZ1)
+            My.Computer.FileSystem.WriteAllText(R_PTH & DOSYAX, oku1.ReadToEnd, False, System.Text.Encoding.UTF8)
         End Using
         Dim F As New FR_Goster
         F.R_ID = IDD

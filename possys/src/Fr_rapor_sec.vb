@@ -105,21 +105,15 @@ Public Class Fr_rapor_Sec
         End Try
 
         ' The bytes are gzip data. The unpacked text is saved as UTF-8 under DOSYA.
-        Dim fileStream As FileStream = Nothing
-        Dim unzippingStream As GZipStream = Nothing
-        Dim streamReader As StreamReader = Nothing
         Try
-            fileStream = New FileStream(a_yolx & "TMP.ZIP", FileMode.Open)
-            unzippingStream = New GZipStream(fileStream, CompressionMode.Decompress)
-            streamReader = New StreamReader(unzippingStream)
-            My.Computer.FileSystem.WriteAllText(a_yolx & DOSYA, streamReader.ReadToEnd, False, System.Text.Encoding.UTF8)
+            Using fileStream As New FileStream(a_yolx & "TMP.ZIP", FileMode.Open),
+                  unzippingStream As New GZipStream(fileStream, CompressionMode.Decompress),
+                  streamReader As New StreamReader(unzippingStream)
+                My.Computer.FileSystem.WriteAllText(a_yolx & DOSYA, streamReader.ReadToEnd, False, System.Text.Encoding.UTF8)
+            End Using
         Catch ex As Exception
             SORU("Uyarı", ex.Message, "T")
             Exit Sub
-        Finally
-            If streamReader IsNot Nothing Then streamReader.Close()
-            If unzippingStream IsNot Nothing Then unzippingStream.Close()
-            If fileStream IsNot Nothing Then fileStream.Close()
         End Try
 
 

@@ -729,6 +729,7 @@ Partial Module genel
 
 
         Dim eksfltur$ = ""
+        Dim Aktarildi As Boolean
         '-----------------------------------------------------------------------------
         '-----------------------------------------------------------------------------
 
@@ -784,9 +785,7 @@ Partial Module genel
             Sorgu$ = Sorgu$ & " '" & TTAR.TR2UK(TTAR.TARIH()) & "',"
             Sorgu$ = Sorgu$ & " '" & TTAR.TR2UK(TTAR.TARIH()) & " " & Now.ToShortTimeString & "'"
             Sorgu$ = Sorgu$ & " )"
-            If SQL_KOS(Sorgu$, False) Then
-
-            End If
+            Aktarildi = SQL_KOS(Sorgu$, False)
 
             '-------------------------------------------------------
             Sorgu$ = "SELECT a_id, a_sid, a_fiyat, a_cuser, a_cdate, a_ctime, a_muser, a_mdate, a_mtime"
@@ -804,7 +803,8 @@ Partial Module genel
                 Sorgu$ = Sorgu$ & " ("
                 Sorgu$ = Sorgu$ & " " & Rec & ","
                 ' flisted is keyed on (a_fid, a_sid). If an old list holds the same a_sid twice,
-                ' the second insert hits the primary key and that row is not copied.
+                ' the second insert hits the primary key, that row is not copied and the old list
+                ' is kept.
                 Sorgu$ = Sorgu$ & " " & NULN(MTB2, Rec3, "a_sid") & ","
                 ' The single old price fills a_afiyat, a_sfiyat and a_fiyat alike. Right after
                 ' migration all three are equal.
@@ -820,21 +820,23 @@ Partial Module genel
                 Sorgu$ = Sorgu$ & " '" & TTAR.TR2UK(TTAR.TARIH()) & " " & Now.ToShortTimeString & "'"
                 Sorgu$ = Sorgu$ & " )"
                 '---------------------------------
-                If SQL_KOS(Sorgu$, False) Then
-
-                End If
+                If Not SQL_KOS(Sorgu$, False) Then Aktarildi = False
 
             Next Rec3
             '-------------------------------------------------------
-            Sorgu$ = "DELETE FROM " & KUL.tfrm & "sys_sfiydet WHERE a_id = " & NULN(MTB1, Rec2, "a_id") & " "
-            If SQL_KOS(Sorgu$, False) Then
+            ' The old list is deleted only when its master and every detail row were copied.
+            If Aktarildi Then
+                Sorgu$ = "DELETE FROM " & KUL.tfrm & "sys_sfiydet WHERE a_id = " & NULN(MTB1, Rec2, "a_id") & " "
+                If SQL_KOS(Sorgu$, False) Then
 
-            End If
-            ' Deleting the migrated master and its detail rows is what stops the next run from
-            ' copying the same list again. The loop only sees rows still left in sys_sfiymas.
-            Sorgu$ = "DELETE FROM " & KUL.tfrm & "sys_sfiymas WHERE a_id = " & NULN(MTB1, Rec2, "a_id") & " "
-            If SQL_KOS(Sorgu$, False) Then
+                End If
+                ' Deleting the migrated master and its detail rows is what stops the next run from
+                ' copying the same list again. The loop only sees rows still left in sys_sfiymas,
+                ' so a list kept after a failed copy is copied again on the next run.
+                Sorgu$ = "DELETE FROM " & KUL.tfrm & "sys_sfiymas WHERE a_id = " & NULN(MTB1, Rec2, "a_id") & " "
+                If SQL_KOS(Sorgu$, False) Then
 
+                End If
             End If
         Next Rec2
 

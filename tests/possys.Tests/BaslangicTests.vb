@@ -43,6 +43,11 @@ Public Class BaslangicTests
         SQL_KOS("INSERT INTO " & KUL.tfrm & "flistem (a_id, a_starih) VALUES (1, '2024-03-05 23:59:00')", False)
         Baslangic.Sema_Kur()
         Assert.Equal("2024-03-05 23:59:00", NULA(SQL_TABLO("SELECT a_starih FROM " & KUL.tfrm & "flistem"), 0, "a_starih"))
+        ' An old price list that can't be copied whole (its stock twice) stays in the old tables.
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_sfiymas (a_id, a_adi, a_durum) VALUES (5, 'Eski', 'A')", False)
+        SQL_KOS("INSERT INTO " & KUL.tfrm & "sys_sfiydet (a_id, a_sid, a_fiyat) VALUES (5, 1, 10), (5, 1, 12)", False)
+        genel.db_create()
+        Assert.Equal(2, SQL_TABLO("SELECT a_fiyat FROM " & KUL.tfrm & "sys_sfiydet WHERE a_id = 5").Rows.Count)
 
         ' The SQL error collector (genel.SQL_Hatalarini_Yakala on its thread) picks up a failing statement.
         Baslangic.Hata_Toplayici_Baslat()

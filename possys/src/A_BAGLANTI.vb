@@ -59,9 +59,12 @@ Public Class A_BAGLANTI
 
             Next
             If Len(BN) > 1 Then BN = Mid(BN, 1, Len(BN) - 1)  '= sona gelen ; kaldýrýlýyor.,,
-            ' Writes into the selected row of DGV1, so a current cell must exist.
-            DGV1("a_kod", DGV1.CurrentCell.RowIndex).Value = TextBox1.Text
-            DGV1("a_adi", DGV1.CurrentCell.RowIndex).Value = BN
+            ' Writes into the selected row of DGV1, or into row 0 when no cell is current.
+            If DGV1.RowCount > 0 Then
+                S = If(DGV1.CurrentCell Is Nothing, 0, DGV1.CurrentCell.RowIndex)
+                DGV1("a_kod", S).Value = TextBox1.Text
+                DGV1("a_adi", S).Value = BN
+            End If
         End If
         Uygula = True
     End Function
@@ -144,8 +147,9 @@ Public Class A_BAGLANTI
                 Icerik = Kripto(Icerik, 0)
                 Icerik = Trim(Icerik)
                 say += 1
-                ' Str adds a leading space, so say=1 gives "A01" and say=10 gives "A10".
-                Onek = "A" + New String("0", 3 - (Len(Str(say))))
+                ' Str adds a leading space, so say=1 gives "A01", say=10 gives "A10" and say=100
+                ' gives "A100".
+                Onek = "A" + New String("0", Math.Max(0, 3 - (Len(Str(say)))))
                 DGV1.Rows.Add(Onek & say, Ad, Icerik)
             Catch ex As Exception
             End Try
@@ -256,14 +260,16 @@ Public Class A_BAGLANTI
         Next
         FileClose(1)
         ' The reload renumbers the rows. The same index is selected again, or row 0 if that index
-        ' no longer exists.
+        ' no longer exists and any row is left.
         Dosya_oku()
         Try
             DGV1.CurrentCell = DGV1("a_kod", SIRA)
             Parcala(SIRA)
         Catch ex As Exception
-            DGV1.CurrentCell = DGV1("a_kod", 0)
-            Parcala(0)
+            If DGV1.RowCount > 0 Then
+                DGV1.CurrentCell = DGV1("a_kod", 0)
+                Parcala(0)
+            End If
         End Try
 
         MKUTU("Kayıt Tamamlandı.", "T", "Bilgi")

@@ -94,6 +94,19 @@ Public Class BaslangicTests
         Assert.Contains("Merkez kaydı silinsin mi ?", MesajKutusu.Metinler())
         Assert.Contains("Initial Catalog=magaza_Şube", Baslangic.Ilk_Baglanti())
         Assert.Equal(2, File.ReadAllLines("dbcon.ini").Length)
+        ' The last one can be deleted too; a name saved on the empty list is kept nowhere.
+        MesajKutusu.Cevaplar.Enqueue(XL_Evet)
+        f.Button5.PerformClick()
+        Assert.Empty(File.ReadAllLines("dbcon.ini"))
+        f.TextBox1.Text = "Yeni"
+        f.Button1.PerformClick()
+        Assert.Equal("Kayıt Tamamlandı.", MesajKutusu.SonMetin)
+        f.Close()
+
+        File.WriteAllLines("dbcon.ini", Enumerable.Range(1, 100).SelectMany(Function(i) {genel.Kripto("B" & i, 1), genel.Kripto("Data Source=.", 1)}))
+        f = New A_BAGLANTI
+        f.Show()
+        Assert.Equal(100, f.DGV1.RowCount)
         f.Close()
     End Sub
 

@@ -79,7 +79,8 @@ Public Class FR_Goster
 
         Dim RaporDosya = RaporYol & "stok.frx"
         FReport.Load(RaporDosya)
-        Label1.Text = RaporDosya
+        ' In SQL mode Label1 keeps the written report file, which closing deletes; stok.frx is shared.
+        If R_TUR <> "SQL" Then Label1.Text = RaporDosya
         Dim Baglanti As Object = FReport.FindObject("Connection")
         If Baglanti Is Nothing Then
             MsgBox("SQL Bağlantısı Bulunamadı")
@@ -227,11 +228,6 @@ Public Class FR_Goster
             Exit Sub
         End If
         Result = "Data Source=" & ip & ";AttachDbFilename=;Initial Catalog=" & dataname & ";Integrated Security=False;Persist Security Info=False;User ID=" & user & ";Password=" & pass & ""
-        Dim Baglanti As Object = FReport.FindObject("Connection")
-        If Baglanti Is Nothing Then
-        Else
-            Baglanti.connectionstring = Result
-        End If
 
         Dosya = ""
         If Not System.IO.Directory.Exists(ryol & "kultanrap\") Then
@@ -258,6 +254,12 @@ Public Class FR_Goster
         ' Label1 holds the path of the loaded layout. Design, save and the delete-on-close code
         ' all read it back from here.
         Label1.Text = Dosya
+        ' The loaded layout's own connection gives way to the configured server.
+        Dim Baglanti As Object = FReport.FindObject("Connection")
+        If Baglanti Is Nothing Then
+        Else
+            Baglanti.connectionstring = Result
+        End If
 
         ' Each DATAn registers VERI through VERIn. These names must match the data sources inside
         ' the layout. Any other R_TUR registers nothing.

@@ -67,6 +67,7 @@ Public Class RaporTests
         SQL_KOS("INSERT INTO " & KUL.tfrm & "stok (a_id, a_kod, a_adi, a_birim, a_kalan) VALUES (2, 'S2', 'ARMUT', 'KG', 7)", False)
         Dim frm As New FR_Goster With {.R_DOSYA = "stok.frx"}
         frm.Show()
+        Assert.StartsWith("Data Source=127.0.0.1;", frm.FReport.FindObject("Connection").ConnectionString)
         frm.TextBox1.Text = "EL"
         frm.Button1.PerformClick()
         Assert.Equal(RYOL & "stok.frx", frm.Label1.Text)
@@ -282,8 +283,11 @@ Public Class RaporTests
         Tikla(gos, "Button5_Click")
         Assert.Equal("Rapor Veri Tabanına Kaydedildi.", MesajKutusu.SonMetin)
         Assert.Contains("ReportInfo.Name=""Tasarlanan Rapor""", Sablon(id))
+        ' The stock list shown on top of it doesn't make closing delete the shared stok.frx.
+        gos.Button1.PerformClick()
         Tikla(gos, "Button2_Click")
         Assert.False(IO.File.Exists(dosya))
+        Assert.True(IO.File.Exists(RYOL & "stok.frx"))
     End Sub
 
     ' The reports of class X_SINIF are listed; the one picked is shown for record X_Id, which goes

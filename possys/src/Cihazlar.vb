@@ -72,6 +72,9 @@ Module Cihazlar
         KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
         T_S = eyaz.eyazdll4.SQL_TABLO(KOMUT, "T", False)
         D_Sayi = NULN(T_S, 0, "a_byte")
+        ' a_zaman starts with the date of the log that a_byte was counted in. A log of
+        ' another date is read from its start.
+        If Left(NULA(T_S, 0, "a_zaman"), 10) <> eyaz.eyazdll4.TTAR.TARIH() Then D_Sayi = 0
 
         Dim Dsize As Long = 0
         Try
@@ -90,16 +93,17 @@ Module Cihazlar
             If D_Sayi > Dsize Then D_Sayi = 0
             Try
                 Dosya_Fare = FreeFile()
-                ' Each pass positions on record q and appends one Char. The loop runs from the
-                ' stored offset up to the file size.
+                ' Each pass positions on record q and appends one Char. Records count from 1, so
+                ' the loop runs from the byte after the stored offset up to the file size.
                 FileOpen(Dosya_Fare, D_Yol, OpenMode.Random, OpenAccess.Read, , 1)
-                For q = D_Sayi To Dsize
+                For q = D_Sayi + 1 To Dsize
                     Seek(Dosya_Fare, q)
                     FileGet(Dosya_Fare, S_Kimden, -1)
                     S_Veri = S_Veri & S_Kimden
                 Next
                 FileClose(Dosya_Fare)
             Catch ex As Exception
+                FileClose(Dosya_Fare)
                 Return False
             End Try
             ' The new bytes are parsed before a_byte is moved. If parsing throws, the offset
@@ -109,7 +113,7 @@ Module Cihazlar
             KOMUT = "UPDATE " & eyaz.eyazdll4.KUL.tfrm & "sys_okuma "
             KOMUT = KOMUT & " SET "
             KOMUT = KOMUT & " a_byte  = " & Dsize & ","
-            KOMUT = KOMUT & " a_zaman = '" & Now.ToShortDateString & " " & Now.ToLongTimeString & "'"
+            KOMUT = KOMUT & " a_zaman = '" & eyaz.eyazdll4.TTAR.TARIH() & " " & Now.ToLongTimeString & "'"
             KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
             eyaz.eyazdll4.SQL_KOS(KOMUT, False)
             Return True
@@ -118,8 +122,7 @@ Module Cihazlar
 
     ''' <summary>
     ''' An incremental import of the EsPos4000 log for the given date. a_byte is keyed by device
-    ''' only, not by file, so the stored offset is whatever this device's last run left,
-    ''' whichever date that run read.
+    ''' only, not by file, so a_zaman keeps the date of the log it was counted in.
     ''' </summary>
     Public Sub EsPos4000_Hareket_Al(Cihaz As Long, Dyol As String, C_Kod As String, XTarih As String, ByRef Lst As ListBox)
         Dim KOMUT As String = ""
@@ -171,6 +174,9 @@ Module Cihazlar
         KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
         T_S = eyaz.eyazdll4.SQL_TABLO(KOMUT, "T", False)
         D_Sayi = NULN(T_S, 0, "a_byte")
+        ' a_zaman starts with the date of the log that a_byte was counted in. A log of
+        ' another date is read from its start.
+        If Left(NULA(T_S, 0, "a_zaman"), 10) <> XTarih Then D_Sayi = 0
 
         Dim Dsize As Long = 0
         Try
@@ -189,7 +195,7 @@ Module Cihazlar
             If D_Sayi > Dsize Then D_Sayi = 0
             Dosya_Fare = FreeFile()
             FileOpen(Dosya_Fare, D_Yol, OpenMode.Random, OpenAccess.Read, , 1)
-            For q = D_Sayi To Dsize
+            For q = D_Sayi + 1 To Dsize
                 Seek(Dosya_Fare, q)
                 FileGet(Dosya_Fare, S_Kimden, -1)
                 S_Veri = S_Veri & S_Kimden
@@ -201,7 +207,7 @@ Module Cihazlar
             KOMUT = "UPDATE " & eyaz.eyazdll4.KUL.tfrm & "sys_okuma "
             KOMUT = KOMUT & " SET "
             KOMUT = KOMUT & " a_byte  = " & Dsize & ","
-            KOMUT = KOMUT & " a_zaman = '" & Now.ToShortDateString & " " & Now.ToLongTimeString & "'"
+            KOMUT = KOMUT & " a_zaman = '" & XTarih & " " & Now.ToLongTimeString & "'"
             KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
             eyaz.eyazdll4.SQL_KOS(KOMUT, False)
 
@@ -473,7 +479,7 @@ Module Cihazlar
                 KOMUT = KOMUT & " WHERE a_id=" & S_V_MIK
                 VDV = eyaz.eyazdll4.SQL_TABLO(KOMUT, "ST", False)
 
-                S_B_KOD = eyaz.eyazdll4.NULN(VDV, 0, "a_barkod")
+                S_B_KOD = eyaz.eyazdll4.NULA(VDV, 0, "a_barkod")
 
 
 
@@ -512,7 +518,7 @@ Module Cihazlar
                 KOMUT = KOMUT & " WHERE a_id=" & S_V_MIK
                 VDV = eyaz.eyazdll4.SQL_TABLO(KOMUT, "ST", False)
 
-                S_B_KOD = eyaz.eyazdll4.NULN(VDV, 0, "a_barkod")
+                S_B_KOD = eyaz.eyazdll4.NULA(VDV, 0, "a_barkod")
 
 
 
@@ -657,6 +663,9 @@ Module Cihazlar
         KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
         T_S = eyaz.eyazdll4.SQL_TABLO(KOMUT, "T", False)
         D_Sayi = NULN(T_S, 0, "a_byte")
+        ' a_zaman starts with the date of the log that a_byte was counted in. A log of
+        ' another date is read from its start.
+        If Left(NULA(T_S, 0, "a_zaman"), 10) <> L_TARIH Then D_Sayi = 0
 
         Dim Dsize As Long = 0
         Try
@@ -673,7 +682,7 @@ Module Cihazlar
             If D_Sayi > Dsize Then D_Sayi = 0
             Dosya_Fare = FreeFile()
             FileOpen(Dosya_Fare, D_Yol, OpenMode.Random, OpenAccess.Read, , 1)
-            For q = D_Sayi To Dsize
+            For q = D_Sayi + 1 To Dsize
                 Seek(Dosya_Fare, q)
                 FileGet(Dosya_Fare, S_Kimden, -1)
                 S_Veri = S_Veri & S_Kimden
@@ -685,7 +694,7 @@ Module Cihazlar
             KOMUT = "UPDATE " & eyaz.eyazdll4.KUL.tfrm & "sys_okuma "
             KOMUT = KOMUT & " SET "
             KOMUT = KOMUT & " a_byte  = " & Dsize & ","
-            KOMUT = KOMUT & " a_zaman = '" & Now.ToShortDateString & " " & Now.ToLongTimeString & "'"
+            KOMUT = KOMUT & " a_zaman = '" & L_TARIH & " " & Now.ToLongTimeString & "'"
             KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
             eyaz.eyazdll4.SQL_KOS(KOMUT, False)
 
@@ -2586,6 +2595,9 @@ Module Cihazlar
         KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
         T_S = eyaz.eyazdll4.SQL_TABLO(KOMUT, "T", False)
         D_Sayi = NULN(T_S, 0, "a_byte")
+        ' a_zaman starts with the date of the log that a_byte was counted in. A log of
+        ' another date is read from its start.
+        If Left(NULA(T_S, 0, "a_zaman"), 10) <> L_TARIH Then D_Sayi = 0
 
         Dim Dsize As Long = 0
         Try
@@ -2604,7 +2616,7 @@ Module Cihazlar
             If D_Sayi > Dsize Then D_Sayi = 0
             Dosya_Fare = FreeFile()
             FileOpen(Dosya_Fare, D_Yol, OpenMode.Random, OpenAccess.Read, , 1)
-            For q = D_Sayi To Dsize
+            For q = D_Sayi + 1 To Dsize
                 Seek(Dosya_Fare, q)
                 FileGet(Dosya_Fare, S_Kimden, -1)
                 S_Veri = S_Veri & S_Kimden
@@ -2615,7 +2627,7 @@ Module Cihazlar
             KOMUT = "UPDATE " & eyaz.eyazdll4.KUL.tfrm & "sys_okuma "
             KOMUT = KOMUT & " SET "
             KOMUT = KOMUT & " a_byte  = " & Dsize & ","
-            KOMUT = KOMUT & " a_zaman = '" & Now.ToShortDateString & " " & Now.ToLongTimeString & "'"
+            KOMUT = KOMUT & " a_zaman = '" & L_TARIH & " " & Now.ToLongTimeString & "'"
             KOMUT = KOMUT & " WHERE(a_cihaz = " & Cihaz & ")"
             eyaz.eyazdll4.SQL_KOS(KOMUT, False)
 

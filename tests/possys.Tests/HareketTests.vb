@@ -73,8 +73,11 @@ Public Class HareketTests
 
     <Fact>
     Public Sub EsPos4000_whole_file_and_a_missing_file()
+        SQL_KOS_P("UPDATE " & KUL.tfrm & "stok SET a_barkod = '0' || a_barkod", True)
         Dim F = Al(Nothing, 2)
         Assert.Equal("FIS2=90 | IPT=20 SAT=110 | KRD2=40 NAK0=50 |", Ozet(2))
+        ' Barcodes are kept as text, leading zero and all.
+        Assert.Empty(SQL_TABLO_P("SELECT a_sbar FROM " & KUL.tfrm & "sys_hrsdet WHERE a_sbar NOT LIKE '0869%'").Rows)
         Assert.EndsWith("Hareketler Aktarıldı : " & VERI & "HR050324.002", F.ListBox1.Items(0).ToString())
         Al(F, 2, Tarih:="06.03.2024")
         Assert.EndsWith("Hareket Dosyası Bulunamadı : " & VERI & "HR060324.002", F.ListBox1.Items(1).ToString())
@@ -92,6 +95,10 @@ Public Class HareketTests
             "18,002,00,SAT,000001000001,00000000000000002500", "19,002,00,TOP,,2500", "20,002,00,NAK,,2500", "21,002,00,SON,,,"}) & vbCrLf)
         F.Button1.PerformClick()
         Assert.Equal("FIS3=115 | IPT=20 SAT=135 | KRD2=40 NAK0=75 |", Ozet(2))
+        ' The next day's log is read from its start, not from the offset left in the day before's.
+        IO.File.WriteAllText(GeciciKlasor & "HR060324.002", IO.File.ReadAllText(GeciciKlasor & "HR050324.002").Replace("05/03/2024", "06/03/2024"))
+        Al(F, 2, Butun:=False, Tarih:="06.03.2024")
+        Assert.Equal("FIS6=230 | IPT=40 SAT=270 | KRD2=80 NAK0=150 |", Ozet(2))
     End Sub
 
     <Fact>

@@ -123,7 +123,7 @@ Public Class FListe
                 id = NULN(XGrid1, Satirx, "a_id")
                 ST_KART.BUL(id)
 
-                DGV1.GridView1.SetRowCellValue(Satirx, "a_kod", ST_KART.SKART.S01_kod)
+                XGrid1.GridView1.SetRowCellValue(Satirx, "a_kod", ST_KART.SKART.S01_kod)
             End If
 
             Return
@@ -1460,7 +1460,7 @@ Public Class FListe
                 End If
                 F_STOK.ShowDialog()
                 ' A multi-row pick appends rows and skips the code check below.
-                If F_STOK.DGV1.SelectedRowsCount > 1 Then
+                If F_STOK.Tag = "SEC" AndAlso F_STOK.DGV1.SelectedRowsCount > 1 Then
                     Secilenleri_Ekle(F_STOK.DGV1)
 
                     Exit Sub
@@ -1537,7 +1537,7 @@ Public Class FListe
                 End If
                 '-----------------------------------------------------------------------------------
                 F_STOK.ShowDialog()
-                If F_STOK.DGV1.SelectedRowsCount > 1 Then
+                If F_STOK.Tag = "SEC" AndAlso F_STOK.DGV1.SelectedRowsCount > 1 Then
                     Secilenleri_Ekle(F_STOK.DGV1)
 
                     Exit Sub

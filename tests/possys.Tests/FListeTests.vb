@@ -184,6 +184,10 @@ Public Class FListeTests
         ' a code typed into the line fills it from the card (sale price through FIYAT_BUL)
         KodYaz(0, "S001")
         Assert.Equal({"1", "Elma", "ADET", "10.5", "5"}, {"a_id", "a_adi", "a_birim", "a_sfiyat", "a_afiyat"}.Select(Function(a) F.XGrid1.X_NULA(0, a)).ToArray())
+        ' an unknown code typed over it, with no new card opened, gives the line its code back
+        MesajKutusu.Cevaplar.Enqueue(XL_Hayir)
+        KodYaz(0, "YOK")
+        Assert.Equal("S001", F.XGrid1.X_NULA(0, "a_kod"))
         ' an unknown code is asked about and cleared
         F.XGrid1.GridView1.AddNewRow()
         KodYaz(1, "YOK")
@@ -261,6 +265,14 @@ Public Class FListeTests
         Isle(F, "XGrid1_XGrid_But_Click", New DevExpress.XtraEditors.Controls.ButtonPressedEventArgs())
         Assert.Equal({"S001", "S003", "", "S002", "S004"}, Kolon(F.XGrid1, "a_kod"))
         Assert.Equal({"Elma", "Çay", "", "Armut", "Şeker"}, Kolon(F.XGrid1, "a_adi"))
+        ' F3 again, two stocks selected and the picker closed without a choice: nothing is added.
+        F.XGrid1.GridView1.FocusedColumn = F.XGrid1.GridView1.Columns("a_kod")
+        Diyalogda(Of STOK_Y)(Sub(s)
+                                 s.DGV1.GridView1.SelectRow(1) : s.DGV1.GridView1.SelectRow(3)
+                                 Isle(s, "XCIK_Click")
+                             End Sub)
+        tus(Keys.F3)
+        Assert.Equal(5, F.XGrid1.RowCount)
     End Sub
 
     <Fact>

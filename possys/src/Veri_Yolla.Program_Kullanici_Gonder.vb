@@ -242,10 +242,16 @@ Partial Public Class Veri_Yolla
             Select Case NULN(Gonder_Tanim, I, "a_chztur")
                 Case 300
                     ' a_vklas is joined to the file name directly, so it must already end with a
-                    ' path separator. Output mode replaces any earlier file.
-                    FileOpen(1, NULA(Gonder_Tanim, I, "a_vklas") & "KASIYER.DAT", OpenMode.Output, OpenAccess.Write, OpenShare.Default, -1)
-                    PrintLine(1, Cikti)
-                    FileClose(1)
+                    ' path separator. Output mode replaces any earlier file. A folder that can't
+                    ' be written shows its error in Label1, as the flag files below do.
+                    Try
+                        FileOpen(1, NULA(Gonder_Tanim, I, "a_vklas") & "KASIYER.DAT", OpenMode.Output, OpenAccess.Write, OpenShare.Default, -1)
+                        PrintLine(1, Cikti)
+                    Catch ex As Exception
+                        Label1.Text = ex.Message
+                    Finally
+                        FileClose(1)
+                    End Try
             End Select
         Next
         '******************CASH GÖNDERİYOR MUAVİN BTCH SERVİS ÇİZİGİDE

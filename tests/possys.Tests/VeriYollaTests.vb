@@ -252,6 +252,9 @@ Public Class VeriYollaTests
     <Fact>
     Public Sub Kasiyerler_KASIYER_DAT_ile_gider()
         Dim k = Cihaz(1, 300)
+        ' A second device whose folder can't be reached doesn't stop the send.
+        Cihaz(2, 300)
+        SQL_KOS("UPDATE " & KUL.tfrm & "sys_cihaz SET a_vklas = '" & Kok & "/yok/' WHERE a_id = 2", False)
         Formda(Sub(F) F.ComboBox5.Text = "Kullanıcı Bilgileri", Function(F) F.Button8)
         Assert.Equal("10007ALI KASIYER         000012Z" & vbCrLf & vbCrLf, Oku(k & "KASIYER.DAT"))
         Assert.Equal("1090000000000000000000000000000000" & vbCrLf, Oku(k & "KOMUT.TXT"))

@@ -78,6 +78,7 @@ Partial Public Class Cihaz
         SQL = SQL & " " & ENB & ", "
         SQL = SQL & " '" & "" & "', "
         SQL = SQL & " " & 0 & ", "
+        SQL = SQL & " '" & "" & "', "
         SQL = SQL & " 'Gorusme', "
         SQL = SQL & " 'Beklemede', "
         SQL = SQL & " " & KUL.PERSONEL_ID & ", "

@@ -236,7 +236,9 @@ Partial Module genel
                         If SQL_KOS(Sql) = True Then
 
                         Else
-                            ' SATIR EKLENEMEDİ
+                            ' SATIR EKLENEMEDİ: the run stops before totals, stock and payments,
+                            ' so this receipt and the ones after it stay 'H'.
+                            Exit Sub
                         End If
                         '************** SATIR SON **************************************************************
                     End If
@@ -650,8 +652,8 @@ Partial Module genel
                     End Select
                 Next
                 ' The receipt is marked as posted last, keyed by device, date and time, the same
-                ' key used to read its lines and payments. Failed line or payment inserts above do
-                ' not prevent this.
+                ' key used to read its lines and payments. Failed payment inserts above do not
+                ' prevent this.
                 Sql = "UPDATE " & KUL.tfrm & "sys_hrmas"
                 Sql += " SET "
                 Sql += " a_entegre = 'E' "

@@ -255,9 +255,9 @@ Partial Module genel
                     B = "SELECT a_tur, a_id, a_sira, a_stok_id, a_brmfiy, a_mik"
                     B &= " FROM " & KUL.tper & "stkcdet "
                     ' A cancellation only finds sale lines of this invoice with the same stock and
-                    ' a stored unit price exactly equal to the computed FIY. That happens only
-                    ' when the sale row's a_tutar equals its quantity times its price.
-                    B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (a_brmfiy = " & FIY & ")"
+                    ' a stored unit price equal to the computed FIY, both rounded to two places,
+                    ' so a price that is a non-terminating fraction after unit conversion matches.
+                    B &= " WHERE (a_tur = " & STK_FTUR & ") AND (a_id = " & STK_FID & ") AND (a_stok_id = " & ST_KART.SKART.S00_id & ") AND (ROUND(a_brmfiy, 2) = " & kurus(FIY, 2) & ")"
                     MAS = SQL_TABLO(B, "T", False, False, False)
 
                     ' Walks the sale lines that match this cancellation. An equal quantity deletes

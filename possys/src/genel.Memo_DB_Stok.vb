@@ -12,7 +12,7 @@ Partial Module genel
         Dim SndPingReply As System.Net.NetworkInformation.PingReply
 
         For X = 1 To 5
-            SndPingReply = SndPing.Send(Ip, 2)
+            SndPingReply = SndPing.Send(Ip, 1000)
             If (SndPingReply.Status = System.Net.NetworkInformation.IPStatus.Success) Then
                 CX = CX + 1
             End If

@@ -225,6 +225,10 @@ Partial Module genel
                     SQL += " " & eyaz.NULD(tablo, j, "a_inyuz") & " as a_gsisko,"
                     SQL += " " & eyaz.NULD(tablo, j, "a_intut") & " as a_gsiskt"
                     If eyaz.SQL_KOS(SQL) = True Then
+                    Else
+                        ' A failed line stops the run before totals, stock and payments, so this
+                        ' receipt and the ones after it stay 'H'.
+                        Exit Sub
                     End If
                 End If
             Next

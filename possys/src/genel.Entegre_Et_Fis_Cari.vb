@@ -223,6 +223,10 @@ Partial Module genel
                     B &= " " & NULD(DTS, FY, "a_intut") & " as a_gsiskt"
                     If SQL_KOS(B) = True Then
 
+                    Else
+                        ' A failed line stops the run before totals, stock and payments, so this
+                        ' receipt and the ones after it stay 'H'.
+                        Exit Sub
                     End If
                 End If
             Next

@@ -273,6 +273,10 @@ Partial Module genel
                 SS &= " " & NULD(R, I_Id, "a_intut") & " as a_gsiskt"
 
                 If SQL_KOS(SS) = True Then
+                Else
+                    ' A failed line stops the run before totals, stock and payments, so this
+                    ' receipt and the ones after it stay 'H'.
+                    Exit Sub
                 End If
 ' Target for rows with an unknown barcode. The loop moves on to the next item.
 LineError:

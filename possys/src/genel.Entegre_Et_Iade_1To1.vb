@@ -243,16 +243,18 @@ Partial Module genel
                     B = B & " " & NULD(DT_HRSDET, J, "IND_TUT") & " as a_gsiskt"
 
 
-                    ' A failed line insert is not reported. That line is simply missing from the
-                    ' totals and the stock copy.
                     If SQL_KOS(B) Then
 
+                    Else
+                        ' A failed line stops the run before totals, stock and payments, so this
+                        ' receipt and the ones after it stay 'H'.
+                        Exit Sub
                     End If
                 Next
 
                 B = ""
                 ' Header totals are summed from the lines actually stored. Lines skipped for an
-                ' unknown barcode, and lines whose insert failed, are therefore not counted.
+                ' unknown barcode are therefore not counted.
                 B = "SELECT SUM(a_kdvtut) AS KDV, SUM(a_tutar) AS TUT"
                 B = B & " FROM " & KUL.tper & "stkcdet"
                 B = B & " WHERE (a_tur = " & TUR & ") AND (a_id = " & ID & ")"
@@ -556,8 +558,9 @@ Partial Module genel
                     End If
                 Next
 
-                ' The receipt is marked 'E' only when its invoice header was written. Failed line,
-                ' stock or voucher writes do not stop the marking, so a rerun will not retry them.
+                ' The receipt is marked 'E' only when its invoice header and lines were written.
+                ' Failed stock or voucher writes do not stop the marking, so a rerun will not retry
+                ' them.
                 ' A receipt whose header insert failed stays 'H' and is picked up by the next run.
                 B = "UPDATE " & KUL.tfrm & "sys_hrmas"
                 B = B & " SET "

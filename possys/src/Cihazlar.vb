@@ -1911,7 +1911,7 @@ Module Cihazlar
                     tutar = Val(IBM_Deger_Oku(A_Veri(i), SatisSatir(10)).Replace(",", "."))
                     ' The field at characters 107–121 is taken as the line's discount amount.
                     ' With tutar 90 and 10 there, a_inyuz is 10 * 100 / (90 + 10) = 10,
-                    ' a_intut is 10 and a_nettut is 80.
+                    ' a_intut is 10 and a_nettut is 80. A line of 0 with no discount gets 0.
                     Ind_Tutar = Val(IBM_Deger_Oku(A_Veri(i), SatisSatir(12)).Replace(",", "."))
                     tutar2 = tutar - Ind_Tutar
                     If stok_H_K <> "" Then
@@ -1953,7 +1953,7 @@ Module Cihazlar
                     KOMUT = KOMUT & " " & Str(miktar).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " " & Str(fiyat).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " " & Str(tutar).Replace(",", ".") & ", "
-                    KOMUT = KOMUT & " " & Str(Ind_Tutar * 100 / (tutar + Ind_Tutar)).Replace(",", ".") & ", "
+                    KOMUT = KOMUT & " " & Str(If(tutar + Ind_Tutar = 0, 0, Ind_Tutar * 100 / (tutar + Ind_Tutar))).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " " & Str(Ind_Tutar).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " " & Str(tutar2).Replace(",", ".") & ", "
                     KOMUT = KOMUT & " '" & kasiyer & "', "

@@ -146,6 +146,8 @@ Public Class HareketTests
         T.Stop()
         Assert.NotEqual("", Kapanan)
         Assert.Equal("FIS2=90 | IPT=20 SAT=110 | KRD5=40 NAK0=50 |", Ozet(5))
+        ' Line 4 of the first receipt is a free item (0,00 with no discount): it is stored with a_inyuz 0.
+        Assert.Equal(1.0, NULD(SQL_TABLO_P("SELECT COUNT(*) AS N FROM " & KUL.tfrm & "sys_hrsdet WHERE a_cihaz = 5 AND a_sira = 4 AND a_inyuz = 0"), 0, "N"))
     End Sub
 
     <Fact>
